@@ -1,0 +1,10 @@
+using System;
+
+namespace AlleVia.Common.Asynchronous
+{
+    public interface ICancelAsyncResult : IAsyncResult
+    {
+        bool IsCanceled { get; }
+        void Cancel();
+    }
+}

@@ -1,0 +1,7 @@
+namespace AlleVia.Common.Base
+{
+    public interface IFunction<TResult>
+    {
+        TResult Execute();
+    }
+}

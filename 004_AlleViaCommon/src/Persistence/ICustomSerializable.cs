@@ -1,0 +1,11 @@
+namespace AlleVia.Common.Persistence
+{
+    public interface ICustomSerializable
+    {
+        void BeforeSerialize();
+        void AfterSerialize();
+        void BeforeDeserialize();
+        void AfterDeserialize();
+        bool ShouldSerialize(string fieldName);
+    }
+}

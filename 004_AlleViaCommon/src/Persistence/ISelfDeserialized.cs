@@ -1,0 +1,8 @@
+using System.Collections;
+namespace AlleVia.Common.Persistence
+{
+    public interface ISelfDeserialized
+    {
+        IDictionary GetSerializedMembers();
+    }
+}

@@ -1,0 +1,9 @@
+namespace AlleVia.Common.Persistence.Reflection
+{
+  /// <summary>
+  /// trida dokumentujici namespace
+  /// </summary>
+  class NamespaceDoc
+  {
+  }
+}

@@ -1,0 +1,12 @@
+using System.Runtime.InteropServices;
+
+namespace SolidEdge.Framework.Interop
+{
+    /// <summary>
+    /// ComVisible false keeps this delegate out of COM registration. It exists only for managed
+    /// event subscription.
+    /// </summary>
+    [ComVisible(false)]
+    [TypeLibType((short)0x10)]
+    public delegate void DISEApplicationEvents_AfterActiveDocumentChangeEventHandler([In, MarshalAs(UnmanagedType.IDispatch)] object theDocument);
+}

@@ -1,0 +1,11 @@
+using System.Runtime.InteropServices;
+
+namespace SolidEdge.Framework.Interop
+{
+    /// <summary>
+    /// theDocument arrives as an IDispatch, so callers should use late binding.
+    /// </summary>
+    [ComVisible(false)]
+    [TypeLibType((short)0x10)]
+    public delegate void DISEApplicationEvents_AfterDocumentSaveEventHandler([In, MarshalAs(UnmanagedType.IDispatch)] object theDocument);
+}

@@ -1,0 +1,11 @@
+using System.Runtime.InteropServices;
+
+namespace SolidEdge.Framework.Interop
+{
+    /// <summary>
+    /// theEnvironment is marshalled as IDispatch, the same as in the interface method.
+    /// </summary>
+    [ComVisible(false)]
+    [TypeLibType((short)0x10)]
+    public delegate void DISEApplicationEvents_AfterEnvironmentActivateEventHandler([In, MarshalAs(UnmanagedType.IDispatch)] object theEnvironment);
+}

@@ -1,0 +1,11 @@
+using System.Runtime.InteropServices;
+
+namespace SolidEdge.Framework.Interop
+{
+    /// <summary>
+    /// Takes no parameters, which matches UpdateUI, DispId 3.
+    /// </summary>
+    [ComVisible(false)]
+    [TypeLibType((short)0x10)]
+    public delegate void DISECommandBarButtonEvents_UpdateUIEventHandler();
+}

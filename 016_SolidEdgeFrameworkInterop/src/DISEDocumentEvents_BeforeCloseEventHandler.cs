@@ -1,0 +1,11 @@
+using System.Runtime.InteropServices;
+
+namespace SolidEdge.Framework.Interop
+{
+    /// <summary>
+    /// Takes no parameters, which matches BeforeClose, DispId 1.
+    /// </summary>
+    [TypeLibType((short)0x10)]
+    [ComVisible(false)]
+    public delegate void DISEDocumentEvents_BeforeCloseEventHandler();
+}

@@ -1,0 +1,11 @@
+using System.Runtime.InteropServices;
+
+namespace SolidEdge.Framework.Interop
+{
+    /// <summary>
+    /// SelectSet is marshalled as IDispatch, the same as in SelectSetChanged.
+    /// </summary>
+    [TypeLibType((short)0x10)]
+    [ComVisible(false)]
+    public delegate void DISEDocumentEvents_SelectSetChangedEventHandler([MarshalAs(UnmanagedType.IDispatch)] object SelectSet);
+}
