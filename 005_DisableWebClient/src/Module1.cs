@@ -22,7 +22,7 @@ namespace DisableWebClient {
             try {
                 // Matching is by service name. If no WebClient service exists, the loop runs zero
                 // times and nothing is shown or logged.
-                service = NewLateBinding.LateGet(Interaction.GetObject("winmgmts:", null), null, "ExecQuery", new object[] { "select * from Win32_Service where Name='WebClient'" }, null, null, null);
+                service = NewLateBinding.LateGet(Interaction.GetObject("", "WbemScripting.SWbemServices"), null, "ExecQuery", new object[] { "select * from Win32_Service where Name='WebClient'" }, null, null, null);
                 foreach ( object eachService in ((IEnumerable)service) ) {
                     serviceArg = NewLateBinding.LateGet(eachService, null, "StopService", new object[] { }, null, null, null);
                     // The WMI return code lands in serviceArg; only thrown exceptions reach the
@@ -39,10 +39,10 @@ namespace DisableWebClient {
                 StringBuilder sd = new StringBuilder(255);
                 int length;
                 length = 255;
-                Win32.GetTempPath(length, sd);
+                sd.Append(Path.GetTempPath());
                 string tempPath;
                 tempPath = sd.ToString();
-                // GetTempPath returns a path ending in a backslash, so the file name is appended
+                // GetTempPath returns a path ending in a separator, so the file name is appended
                 // directly.
                 tempPath= tempPath + "DisableWebClientLog.txt";
                 FileStream tempFile;

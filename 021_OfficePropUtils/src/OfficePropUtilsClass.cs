@@ -5,6 +5,7 @@ namespace OfficePropUtils
     using System.Collections.Generic;
     using System.IO;
     using System.IO.Packaging;
+    using System.Reflection;
     using System.Runtime.InteropServices;
     using System.Xml;
 
@@ -899,6 +900,14 @@ namespace OfficePropUtils
                     {
                         // save the xml
                         summaryPropertyDoc.Save(summaryPropertyPart.GetStream(FileMode.Create, FileAccess.Write));
+                        // Mono rewrites the core part from PackageProperties when the package
+                        // closes, so the text values are set there as well.
+                        foreach (XmlNode child in rootNode.ChildNodes)
+                        {
+                            var property = typeof(PackageProperties).GetProperty(child.LocalName, BindingFlags.Public | BindingFlags.Instance | BindingFlags.IgnoreCase);
+                            if (property != null && property.PropertyType == typeof(string))
+                                property.SetValue(doc1.PackageProperties, child.InnerText, null);
+                        }
                     }
                 }
             }
