@@ -76,7 +76,9 @@ Module CallDLL
     End Function
 
     Public Sub LoadDefaults()
+        Dim rcode As Short
         SetFileDefaults()
+        rcode = ReadOptions(Options)
     End Sub
 
     Public Sub SaveDefaults()

@@ -60,7 +60,8 @@ Module Utils
 
     End Sub
     ''' <summary>
-    ''' The result is whatever the call leaves in the 2048-character buffer for the "PathName" item.
+    ''' The result is the text the call leaves in the 2048-character buffer for the "PathName" item, up to its first
+    ''' null character, so it is empty when the item is not set.
     ''' </summary>
     Function Get_SE_Path() As String
         Dim ProductPath As Integer
@@ -70,7 +71,7 @@ Module Utils
         PathName = "PathName"
         InfoBuffer = New FixedLengthString(2048)
         ProductPath = GetCurrentVersionProductInfoString(PathName, InfoBuffer.Value)
-        Get_SE_Path = InfoBuffer.Value
+        Get_SE_Path = Split(InfoBuffer.Value, Chr(0))(0)
 
     End Function
 

@@ -49,8 +49,6 @@ Friend Class frmMain
 
             Me.Command1(0).Enabled = False
             Me.Command1(0).Visible = False
-            Me.Command1(1).Enabled = False
-            Me.Command1(1).Visible = False
 
             Me.LicenseMessage.Enabled = True
             Me.LicenseMessage.Visible = True

@@ -3,8 +3,6 @@ using System.Collections.Generic;
 using System.Drawing;
 using System.Windows.Forms;
 using System.Drawing.Design;
-using AlleVia.Common.Design;
-using AlleVia.Common.Drawing;
 
 namespace AlleVia.Common
 {

@@ -1,5 +1,4 @@
 using System;
-using LRSCommon;
 
 namespace AlleVia.Common
 {

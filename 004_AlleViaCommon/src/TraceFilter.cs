@@ -7,9 +7,9 @@ namespace AlleVia.Common
     public abstract class TraceFilter<TTraceInfo> : TraceFilter
         where TTraceInfo : struct
     {
-        public abstract bool ShouldTrace(TraceEventCache cache, string source, TraceEventType eventType, TTraceInfo? activityInfo, IEnumerable<TTraceInfo> infos);
+        public abstract bool ShouldTrace(TraceEventCache cache, string source, System.Diagnostics.TraceEventType eventType, TTraceInfo? activityInfo, IEnumerable<TTraceInfo> infos);
 
-        public override bool ShouldTrace(TraceEventCache cache, string source, TraceEventType eventType, int id, string formatOrMessage, object[] args, object data1, object[] data)
+        public override bool ShouldTrace(TraceEventCache cache, string source, System.Diagnostics.TraceEventType eventType, int id, string formatOrMessage, object[] args, object data1, object[] data)
         {
             TTraceInfo? activityInfo = null;
             // Starts from an empty sequence so the typed ShouldTrace never sees a null infos,

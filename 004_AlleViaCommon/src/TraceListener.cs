@@ -12,7 +12,7 @@ namespace AlleVia.Common
         /// Sealed so every listener decodes the raw data array the same way before the typed
         /// TraceInfo runs.
         /// </summary>
-        public sealed override void TraceData(TraceEventCache eventCache, string source, TraceEventType eventType, int id, params object[] data)
+        public sealed override void TraceData(TraceEventCache eventCache, string source, System.Diagnostics.TraceEventType eventType, int id, params object[] data)
         {
             TTraceInfo? activityInfo = null;
             IEnumerable<TTraceInfo> infos = null;
@@ -21,7 +21,7 @@ namespace AlleVia.Common
             TraceInfo(eventCache, source, activityInfo, eventType, infos);
         }
 
-        public virtual void TraceInfo(TraceEventCache eventCache, string source, TTraceInfo? activityInfo, TraceEventType eventType, IEnumerable<TTraceInfo> infos)
+        public virtual void TraceInfo(TraceEventCache eventCache, string source, TTraceInfo? activityInfo, System.Diagnostics.TraceEventType eventType, IEnumerable<TTraceInfo> infos)
         {
             // A null infos, possible when the data carries none, produces no output.
             if (infos == null)

@@ -6,7 +6,6 @@ namespace AlleVia.Common
     using System.Runtime.Remoting;
     using System.Reflection;
     using System.Text.RegularExpressions;
-    using AlleVia.Common.Registry;
     using Microsoft.Win32;
     using System.Collections;
 

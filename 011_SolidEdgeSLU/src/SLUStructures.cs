@@ -28,8 +28,8 @@ namespace SolidEdgeSLU
          public const string RH_PARAMS =
              "INST:=#INST#||PRD:=#PRD#||SYSN:=#SYSN#||PVR:=#PVR#||RPKY:=INSTALLCOMPLETE||RPVL:=#RPSTATUS#||UVR:=#UVR#||TM:=#TM#||";
 
-        public const string TEST_URL = @"https://cst.licensing.example/LicenseService/V1/WS?";
-        public const string BASE_URL = @"https://cs.licensing.example/LicenseService/V1/WS?";
+        public static readonly string TEST_URL = System.Configuration.ConfigurationManager.AppSettings["TEST_URL"] ?? @"https://cst.licensing.example/LicenseService/V1/WS?";
+        public static readonly string BASE_URL = System.Configuration.ConfigurationManager.AppSettings["BASE_URL"] ?? @"https://cs.licensing.example/LicenseService/V1/WS?";
 
         public int intProcessStatus;
 

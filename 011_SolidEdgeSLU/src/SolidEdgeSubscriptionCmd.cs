@@ -268,7 +268,7 @@ namespace SolidEdgeSLU
                 GetStringResourceHanlde();
             }
             // Create a string builder
-            StringBuilder sbld = new StringBuilder();
+            StringBuilder sbld = new StringBuilder(1024);
             sbld.Length = 1024;
             // Load the requested string
             try

@@ -100,6 +100,11 @@ namespace SolidEdgeSLU
 
                     objSearcher.Dispose();
                 }
+                catch (NotImplementedException)
+                {
+                    // no WMI here (Mono): SystemInformation.Network stands
+                    lbReturn = true;
+                }
                 catch (Exception)
                 {
                 }
@@ -116,11 +121,11 @@ namespace SolidEdgeSLU
 
             if (File.Exists(thisSLUData.strProgramFolder + "SolidEdgeSLU.gotest"))
             {
-                strTempURL = "https://cst.license-service.example/LicenseService/V1/WS?";
+                strTempURL = SLUData.TEST_URL;
             }
             else
             {
-                strTempURL = "https://cs.license-service.example/LicenseService/V1/WS?";
+                strTempURL = SLUData.BASE_URL;
             }
 
             if (bReportHomeURL)
@@ -434,7 +439,7 @@ namespace SolidEdgeSLU
             if (thisSLUData.bFirstTimeActivation)
             {
                 //First time activation.
-                thisSLUData.strTM = DateTime.Now.ToString("mmddyyyy");
+                thisSLUData.strTM = DateTime.Now.ToString("MMddyyyy");
             }
             else
             {

@@ -17,10 +17,12 @@ namespace SolidEdge.Framework.Interop
 
         /// <summary>
         /// Prompt reaches the handler as out, so the handler must assign it and cannot read the
-        /// incoming text. Status and PromptSize pass by ref both ways.
+        /// incoming text. Status and PromptSize pass by ref both ways. With no handler, Prompt
+        /// goes back null.
         /// </summary>
-        public void OnCommandUpdateUI(Int32 pLibID, ref Int32 Status, ref string Prompt, ref Int32 PromptSize)
+        public void OnCommandUpdateUI(Int32 pLibID, ref Int32 Status, out string Prompt, ref Int32 PromptSize)
         {
+            Prompt = null;
             if (((this.m_OnCommandUpdateUIDelegate != null)))
             {
                 this.m_OnCommandUpdateUIDelegate(pLibID, ref Status, out Prompt, ref PromptSize);

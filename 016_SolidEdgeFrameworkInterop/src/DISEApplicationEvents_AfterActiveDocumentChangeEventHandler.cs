@@ -7,6 +7,5 @@ namespace SolidEdge.Framework.Interop
     /// event subscription.
     /// </summary>
     [ComVisible(false)]
-    [TypeLibType((short)0x10)]
     public delegate void DISEApplicationEvents_AfterActiveDocumentChangeEventHandler([In, MarshalAs(UnmanagedType.IDispatch)] object theDocument);
 }

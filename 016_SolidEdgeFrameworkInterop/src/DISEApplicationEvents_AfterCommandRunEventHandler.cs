@@ -6,6 +6,5 @@ namespace SolidEdge.Framework.Interop
     /// theCommandID is passed as a raw int with no range check.
     /// </summary>
     [ComVisible(false)]
-    [TypeLibType((short)0x10)]
     public delegate void DISEApplicationEvents_AfterCommandRunEventHandler(int theCommandID);
 }

@@ -5,7 +5,6 @@ namespace SolidEdge.Framework.Interop
     /// <summary>
     /// Its signature must match AfterDocumentOpen, DispId 3, parameter for parameter.
     /// </summary>
-    [TypeLibType((short)0x10)]
     [ComVisible(false)]
     public delegate void DISEApplicationEvents_AfterDocumentOpenEventHandler([In, MarshalAs(UnmanagedType.IDispatch)] object theDocument);
 }

@@ -6,6 +6,5 @@ namespace SolidEdge.Framework.Interop
     /// ModelToDC and Rect are by reference, so a handler could replace either array.
     /// </summary>
     [ComVisible(false)]
-    [TypeLibType((short)0x10)]
     public delegate void DISEApplicationEvents_AfterDocumentPrintEventHandler([In, MarshalAs(UnmanagedType.IDispatch)] object theDocument, [In] int hDC, [In] ref double[] ModelToDC, [In] ref int[] Rect);
 }

@@ -6,6 +6,5 @@ namespace SolidEdge.Framework.Interop
     /// theDocument arrives as an IDispatch, so callers should use late binding.
     /// </summary>
     [ComVisible(false)]
-    [TypeLibType((short)0x10)]
     public delegate void DISEApplicationEvents_AfterDocumentSaveEventHandler([In, MarshalAs(UnmanagedType.IDispatch)] object theDocument);
 }

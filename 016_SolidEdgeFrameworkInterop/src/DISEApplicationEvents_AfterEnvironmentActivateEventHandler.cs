@@ -6,6 +6,5 @@ namespace SolidEdge.Framework.Interop
     /// theEnvironment is marshalled as IDispatch, the same as in the interface method.
     /// </summary>
     [ComVisible(false)]
-    [TypeLibType((short)0x10)]
     public delegate void DISEApplicationEvents_AfterEnvironmentActivateEventHandler([In, MarshalAs(UnmanagedType.IDispatch)] object theEnvironment);
 }

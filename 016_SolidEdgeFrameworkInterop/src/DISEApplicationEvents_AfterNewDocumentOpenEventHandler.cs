@@ -5,7 +5,6 @@ namespace SolidEdge.Framework.Interop
     /// <summary>
     /// Written as decimal 16, this has the same value as 0x10 in the sibling files.
     /// </summary>
-    [TypeLibType((short)16)]
     [ComVisible(false)]
     public delegate void DISEApplicationEvents_AfterNewDocumentOpenEventHandler([In, MarshalAs(UnmanagedType.IDispatch)] object theDocument);
 }

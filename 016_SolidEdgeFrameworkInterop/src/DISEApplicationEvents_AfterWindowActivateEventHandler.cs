@@ -5,7 +5,6 @@ namespace SolidEdge.Framework.Interop
     /// <summary>
     /// theWindow is marshalled as IDispatch, the same as in AfterWindowActivate.
     /// </summary>
-    [TypeLibType((short)0x10)]
     [ComVisible(false)]
     public delegate void DISEApplicationEvents_AfterWindowActivateEventHandler([In, MarshalAs(UnmanagedType.IDispatch)] object theWindow);
 }

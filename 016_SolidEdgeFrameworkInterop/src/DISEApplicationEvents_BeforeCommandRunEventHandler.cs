@@ -5,7 +5,6 @@ namespace SolidEdge.Framework.Interop
     /// <summary>
     /// This signature must match BeforeCommandRun, DispId 10, exactly.
     /// </summary>
-    [TypeLibType((short)0x10)]
     [ComVisible(false)]
     public delegate void DISEApplicationEvents_BeforeCommandRunEventHandler(int theCommandID);
 }

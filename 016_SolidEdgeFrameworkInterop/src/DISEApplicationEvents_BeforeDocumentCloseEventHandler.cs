@@ -5,7 +5,6 @@ namespace SolidEdge.Framework.Interop
     /// <summary>
     /// Raised through BeforeDocumentClose, DispId 11, with the document as IDispatch.
     /// </summary>
-    [TypeLibType((short)0x10)]
     [ComVisible(false)]
     public delegate void DISEApplicationEvents_BeforeDocumentCloseEventHandler([In, MarshalAs(UnmanagedType.IDispatch)] object theDocument);
 }

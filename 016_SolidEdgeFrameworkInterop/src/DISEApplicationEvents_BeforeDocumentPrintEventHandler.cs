@@ -5,7 +5,6 @@ namespace SolidEdge.Framework.Interop
     /// <summary>
     /// Same parameters as the after-print delegate. Arrays are passed by reference.
     /// </summary>
-    [TypeLibType((short)0x10)]
     [ComVisible(false)]
     public delegate void DISEApplicationEvents_BeforeDocumentPrintEventHandler([In, MarshalAs(UnmanagedType.IDispatch)] object theDocument, [In] int hDC, [In] ref double[] ModelToDC, [In] ref int[] Rect);
 }

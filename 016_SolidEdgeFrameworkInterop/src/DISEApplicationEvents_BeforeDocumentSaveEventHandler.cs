@@ -5,7 +5,6 @@ namespace SolidEdge.Framework.Interop
     /// <summary>
     /// Matches BeforeDocumentSave, which uses DispId 16, not 12.
     /// </summary>
-    [TypeLibType((short)0x10)]
     [ComVisible(false)]
     public delegate void DISEApplicationEvents_BeforeDocumentSaveEventHandler([In, MarshalAs(UnmanagedType.IDispatch)] object theDocument);
 }

@@ -5,7 +5,6 @@ namespace SolidEdge.Framework.Interop
     /// <summary>
     /// Matches BeforeEnvironmentDeactivate, DispId 13, with the environment passed as IDispatch.
     /// </summary>
-    [TypeLibType((short)0x10)]
     [ComVisible(false)]
     public delegate void DISEApplicationEvents_BeforeEnvironmentDeactivateEventHandler([In, MarshalAs(UnmanagedType.IDispatch)] object theEnvironment);
 }

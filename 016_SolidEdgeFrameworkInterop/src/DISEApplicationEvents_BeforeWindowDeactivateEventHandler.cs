@@ -5,7 +5,6 @@ namespace SolidEdge.Framework.Interop
     /// <summary>
     /// Matches BeforeWindowDeactivate, DispId 14, with the window passed as IDispatch.
     /// </summary>
-    [TypeLibType((short)0x10)]
     [ComVisible(false)]
     public delegate void DISEApplicationEvents_BeforeWindowDeactivateEventHandler([In, MarshalAs(UnmanagedType.IDispatch)] object theWindow);
 }

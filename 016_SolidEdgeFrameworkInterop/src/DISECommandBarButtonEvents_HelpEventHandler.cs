@@ -6,6 +6,5 @@ namespace SolidEdge.Framework.Interop
     /// Both the frame window and the help command arrive as plain ints.
     /// </summary>
     [ComVisible(false)]
-    [TypeLibType((short)0x10)]
     public delegate void DISECommandBarButtonEvents_HelpEventHandler([In] int hFrameWnd, [In] int uHelpCommand);
 }

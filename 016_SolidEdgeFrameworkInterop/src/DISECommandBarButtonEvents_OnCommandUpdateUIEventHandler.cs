@@ -7,6 +7,5 @@ namespace SolidEdge.Framework.Interop
     /// before return.
     /// </summary>
     [ComVisible(false)]
-    [TypeLibType((short)0x10)]
     public delegate void DISEAddInEvents_OnCommandUpdateUIEventHandler([In] int nCmdID, [In, Out] ref int lCmdFlags, [MarshalAs(UnmanagedType.BStr)] out string MenuItemText, [In, Out] ref int nIDBitmap);
 }

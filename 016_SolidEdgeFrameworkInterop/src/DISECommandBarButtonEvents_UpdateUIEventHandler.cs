@@ -6,6 +6,5 @@ namespace SolidEdge.Framework.Interop
     /// Takes no parameters, which matches UpdateUI, DispId 3.
     /// </summary>
     [ComVisible(false)]
-    [TypeLibType((short)0x10)]
     public delegate void DISECommandBarButtonEvents_UpdateUIEventHandler();
 }

@@ -6,6 +6,5 @@ namespace SolidEdge.Framework.Interop
     /// pbMore is by reference, so a handler's write is seen by the caller.
     /// </summary>
     [ComVisible(false)]
-    [TypeLibType((short)0x10)]
     public delegate void DISECommandEvents_IdleEventHandler(int lCount, ref bool pbMore);
 }

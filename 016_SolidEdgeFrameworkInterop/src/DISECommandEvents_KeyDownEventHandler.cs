@@ -5,7 +5,6 @@ namespace SolidEdge.Framework.Interop
     /// <summary>
     /// KeyCode is by reference so a handler can change it, while Shift stays by value.
     /// </summary>
-    [TypeLibType((short)0x10)]
     [ComVisible(false)]
     public delegate void DISECommandEvents_KeyDownEventHandler(ref short KeyCode, short Shift);
 }

@@ -6,6 +6,5 @@ namespace SolidEdge.Framework.Interop
     /// Same shape as KeyDown, with KeyCode changeable by the handler.
     /// </summary>
     [ComVisible(false)]
-    [TypeLibType((short)0x10)]
     public delegate void DISECommandEvents_KeyUpEventHandler(ref short KeyCode, short Shift);
 }

@@ -5,7 +5,6 @@ namespace SolidEdge.Framework.Interop
     /// <summary>
     /// Takes no parameters, which matches Terminate, DispId 3.
     /// </summary>
-    [TypeLibType((short)0x10)]
     [ComVisible(false)]
     public delegate void DISECommandEvents_TerminateEventHandler();
 }

@@ -6,6 +6,5 @@ namespace SolidEdge.Framework.Interop
     /// lResult is out, so every subscribed handler must assign it before returning.
     /// </summary>
     [ComVisible(false)]
-    [TypeLibType((short)0x10)]
     public delegate void DISECommandWindowEvents_WindowProcEventHandler([In, MarshalAs(UnmanagedType.IDispatch)] object pUnkDoc, [In, MarshalAs(UnmanagedType.IDispatch)] object pUnkView, [In] int nMsg, [In] int wParam, [In] int lParam, out int lResult);
 }

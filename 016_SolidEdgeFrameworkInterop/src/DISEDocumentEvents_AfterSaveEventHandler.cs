@@ -6,6 +6,5 @@ namespace SolidEdge.Framework.Interop
     /// Takes no parameters, which matches AfterSave, DispId 3, on the document events.
     /// </summary>
     [ComVisible(false)]
-    [TypeLibType((short)0x10)]
     public delegate void DISEDocumentEvents_AfterSaveEventHandler();
 }

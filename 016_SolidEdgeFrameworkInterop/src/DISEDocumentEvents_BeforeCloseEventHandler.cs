@@ -5,7 +5,6 @@ namespace SolidEdge.Framework.Interop
     /// <summary>
     /// Takes no parameters, which matches BeforeClose, DispId 1.
     /// </summary>
-    [TypeLibType((short)0x10)]
     [ComVisible(false)]
     public delegate void DISEDocumentEvents_BeforeCloseEventHandler();
 }

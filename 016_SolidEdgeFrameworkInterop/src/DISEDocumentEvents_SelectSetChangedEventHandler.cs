@@ -5,7 +5,6 @@ namespace SolidEdge.Framework.Interop
     /// <summary>
     /// SelectSet is marshalled as IDispatch, the same as in SelectSetChanged.
     /// </summary>
-    [TypeLibType((short)0x10)]
     [ComVisible(false)]
     public delegate void DISEDocumentEvents_SelectSetChangedEventHandler([MarshalAs(UnmanagedType.IDispatch)] object SelectSet);
 }

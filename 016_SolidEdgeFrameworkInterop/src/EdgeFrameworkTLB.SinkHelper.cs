@@ -611,12 +611,11 @@ namespace SolidEdge.Framework.Interop
 		}
 
 		/// <summary>
-		/// Runs the finalizer's cleanup now and suppresses the later finalizer call, so that
-		/// cleanup does not run twice.
+		/// Only suppresses finalization; subscriptions end through the remove methods, which
+		/// release the connection point after the last handler.
 		/// </summary>
 		public void Dispose()
 		{
-			Finalize();
 			global::System.GC.SuppressFinalize(this);
 		}
 	}
@@ -636,9 +635,11 @@ namespace SolidEdge.Framework.Interop
 		/// The host passes both arrays by ref, but the handler receives them as out, so it must
 		/// assign both. Whatever it assigns replaces the arrays the host passed in.
 		/// </summary>
-		public void BuildMenu(string bstrMenuName, ShortCutMenuContextConstants eContext, object Parent, ref string[] pbstrItems, ref int[] pItemIDs)
+		public void BuildMenu(string bstrMenuName, ShortCutMenuContextConstants eContext, object Parent, out string[] pbstrItems, out int[] pItemIDs)
 		{
-			// With no handler, pbstrItems and pItemIDs return to the host unchanged.
+			// With no handler, pbstrItems and pItemIDs return to the host null.
+			pbstrItems = null;
+			pItemIDs = null;
 			if (m_BuildMenuDelegate != null)
 			{
 				m_BuildMenuDelegate(bstrMenuName, eContext, Parent, out pbstrItems, out pItemIDs);
@@ -748,7 +749,6 @@ namespace SolidEdge.Framework.Interop
 
 		public void Dispose()
 		{
-			Finalize();
 			global::System.GC.SuppressFinalize(this);
 		}
 	}
@@ -1022,7 +1022,6 @@ namespace SolidEdge.Framework.Interop
 
 		public void Dispose()
 		{
-			Finalize();
 			global::System.GC.SuppressFinalize(this);
 		}
 	}

@@ -94,7 +94,6 @@ namespace SolidEdge.Framework.Interop
 		}
 		public void Dispose()
 		{
-			this.Finalize();
 			GC.SuppressFinalize(this);
 		}
 	}

@@ -509,7 +509,6 @@ namespace SolidEdge.Framework.Interop
 
         public void Dispose()
         {
-            this.Finalize();
             System.GC.SuppressFinalize(this);
         }
         #endregion

@@ -30,15 +30,12 @@ namespace SolidEdge.Framework.Interop
 		void BeforeMemberDocumentDeleted([In][MarshalAs(UnmanagedType.IDispatch)] object theMember);
 	}
 
-	[TypeLibType(TypeLibTypeFlags.FHidden)]
 	[ComVisible(false)]
 	public delegate void ISEFamilyOfPartsEvents_AfterMemberDocumentCreatedEventHandler([In][MarshalAs(UnmanagedType.IDispatch)] object theMember);
 
-	[TypeLibType(TypeLibTypeFlags.FHidden)]
 	[ComVisible(false)]
 	public delegate void ISEFamilyOfPartsEvents_AfterMemberDocumentRenamedEventHandler([In][MarshalAs(UnmanagedType.IDispatch)] object theMember, [In][MarshalAs(UnmanagedType.BStr)] string OldName);
 
-	[TypeLibType(TypeLibTypeFlags.FHidden)]
 	[ComVisible(false)]
 	public delegate void ISEFamilyOfPartsEvents_BeforeMemberDocumentDeletedEventHandler([In][MarshalAs(UnmanagedType.IDispatch)] object theMember);
 }

@@ -28,15 +28,12 @@ namespace SolidEdge.Framework.Interop
 		void BeforeMemberDocumentDeleted([In][MarshalAs(UnmanagedType.IDispatch)] object theMember);
 	}
 
-	[TypeLibType(TypeLibTypeFlags.FHidden)]
 	[ComVisible(false)]
 	public delegate void ISEFamilyOfPartsExEvents_AfterMemberDocumentCreatedEventHandler([In][MarshalAs(UnmanagedType.IDispatch)] object theMember, [In] bool DocumentExists);
 
-	[TypeLibType(TypeLibTypeFlags.FHidden)]
 	[ComVisible(false)]
 	public delegate void ISEFamilyOfPartsExEvents_AfterMemberDocumentRenamedEventHandler([In][MarshalAs(UnmanagedType.IDispatch)] object theMember, [In][MarshalAs(UnmanagedType.BStr)] string OldName);
 
-	[TypeLibType(TypeLibTypeFlags.FHidden)]
 	[ComVisible(false)]
 	public delegate void ISEFamilyOfPartsExEvents_BeforeMemberDocumentDeletedEventHandler([In][MarshalAs(UnmanagedType.IDispatch)] object theMember);
 }

@@ -49,27 +49,21 @@ namespace SolidEdge.Framework.Interop
 	/// Hidden from the type library and from COM; these delegates exist only for the managed event
 	/// wrappers and are not part of the COM contract.
 	/// </summary>
-	[TypeLibType(TypeLibTypeFlags.FHidden)]
 	[ComVisible(false)]
 	public delegate void ISEFileUIEvents_OnCreateInPlacePartUIEventHandler([MarshalAs(UnmanagedType.BStr)] out string Filename, [MarshalAs(UnmanagedType.BStr)] out string AppendToTitle, [MarshalAs(UnmanagedType.BStr)] out string Template);
 
-	[TypeLibType(TypeLibTypeFlags.FHidden)]
 	[ComVisible(false)]
 	public delegate void ISEFileUIEvents_OnFileNewUIEventHandler([MarshalAs(UnmanagedType.BStr)] out string Filename, [MarshalAs(UnmanagedType.BStr)] out string AppendToTitle);
 
-	[TypeLibType(TypeLibTypeFlags.FHidden)]
 	[ComVisible(false)]
 	public delegate void ISEFileUIEvents_OnFileOpenUIEventHandler([MarshalAs(UnmanagedType.BStr)] out string Filename, [MarshalAs(UnmanagedType.BStr)] out string AppendToTitle);
 
-	[TypeLibType(TypeLibTypeFlags.FHidden)]
 	[ComVisible(false)]
 	public delegate void ISEFileUIEvents_OnFileSaveAsImageUIEventHandler([MarshalAs(UnmanagedType.BStr)] out string Filename, [MarshalAs(UnmanagedType.BStr)] out string AppendToTitle, [In][Out] ref int Width, [In][Out] ref int Height, [In][Out] ref SeImageQualityType ImageQuality);
 
-	[TypeLibType(TypeLibTypeFlags.FHidden)]
 	[ComVisible(false)]
 	public delegate void ISEFileUIEvents_OnFileSaveAsUIEventHandler([MarshalAs(UnmanagedType.BStr)] out string Filename, [MarshalAs(UnmanagedType.BStr)] out string AppendToTitle);
 
-	[TypeLibType(TypeLibTypeFlags.FHidden)]
 	[ComVisible(false)]
 	public delegate void ISEFileUIEvents_OnPlacePartUIEventHandler([MarshalAs(UnmanagedType.BStr)] out string Filename, [MarshalAs(UnmanagedType.BStr)] out string AppendToTitle);
 }

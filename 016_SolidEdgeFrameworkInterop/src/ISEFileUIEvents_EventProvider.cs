@@ -400,8 +400,7 @@ namespace SolidEdge.Framework.Interop
 		}
 		public void Dispose()
 		{
-			// SuppressFinalize stops the finalizer from running again after this call.
-			this.Finalize();
+			// Only suppresses finalization; subscriptions end through the remove methods.
 			GC.SuppressFinalize(this);
 		}
 	}

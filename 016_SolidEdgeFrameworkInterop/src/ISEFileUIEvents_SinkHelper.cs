@@ -24,27 +24,34 @@ namespace SolidEdge.Framework.Interop
 		public ISEFileUIEvents_OnFileNewUIEventHandler  m_OnFileNewUIDelegate;
 		public ISEFileUIEvents_OnFileSaveAsUIEventHandler  m_OnFileSaveAsUIDelegate;
 		public ISEFileUIEvents_OnFileOpenUIEventHandler  m_OnFileOpenUIDelegate;
-		public void OnCreateInPlacePartUI(ref System.String  OptionsList,ref System.String  Message,ref System.String  FilePath)
+		public void OnCreateInPlacePartUI(out System.String  OptionsList,out System.String  Message,out System.String  FilePath)
 		{
+			OptionsList = null;
+			Message = null;
+			FilePath = null;
 			if (m_OnCreateInPlacePartUIDelegate != null )
 			{
 				// The strings are passed as out, so the handler cannot read what the application
-				// sent and must assign all three. Its values go back through the ref parameters.
-				// With no handler set, they come back unchanged.
+				// sent and must assign all three. Its values go back through the out parameters.
+				// With no handler set, they come back null.
 				m_OnCreateInPlacePartUIDelegate(out OptionsList , out Message , out FilePath );
 			}
 			
 		}
-		public void OnPlacePartUI(ref System.String  OptionsList,ref System.String  FilePath)
+		public void OnPlacePartUI(out System.String  OptionsList,out System.String  FilePath)
 		{
+			OptionsList = null;
+			FilePath = null;
 			if (m_OnPlacePartUIDelegate != null )
 			{
 				m_OnPlacePartUIDelegate(out OptionsList , out FilePath );
 			}
 			
 		}
-		public void OnFileSaveAsImageUI(ref System.String  OptionsList,ref System.String  FilePath,ref System.Int32  DpiX,ref System.Int32  DpiY,ref SolidEdge.Framework.Interop.SeImageQualityType  ImageQualityType)
+		public void OnFileSaveAsImageUI(out System.String  OptionsList,out System.String  FilePath,ref System.Int32  DpiX,ref System.Int32  DpiY,ref SolidEdge.Framework.Interop.SeImageQualityType  ImageQualityType)
 		{
+			OptionsList = null;
+			FilePath = null;
 			if (m_OnFileSaveAsImageUIDelegate != null )
 			{
 				// DpiX, DpiY and ImageQualityType stay ref, so the handler sees the incoming
@@ -53,24 +60,30 @@ namespace SolidEdge.Framework.Interop
 			}
 			
 		}
-		public void OnFileNewUI(ref System.String  OptionsList,ref System.String  FilePath)
+		public void OnFileNewUI(out System.String  OptionsList,out System.String  FilePath)
 		{
+			OptionsList = null;
+			FilePath = null;
 			if (m_OnFileNewUIDelegate != null )
 			{
 				m_OnFileNewUIDelegate(out OptionsList , out FilePath );
 			}
 			
 		}
-		public void OnFileSaveAsUI(ref System.String  OptionsList,ref System.String  FilePath)
+		public void OnFileSaveAsUI(out System.String  OptionsList,out System.String  FilePath)
 		{
+			OptionsList = null;
+			FilePath = null;
 			if (m_OnFileSaveAsUIDelegate != null )
 			{
 				m_OnFileSaveAsUIDelegate(out OptionsList , out FilePath );
 			}
 			
 		}
-		public void OnFileOpenUI(ref System.String  OptionsList,ref System.String  FilePath)
+		public void OnFileOpenUI(out System.String  OptionsList,out System.String  FilePath)
 		{
+			OptionsList = null;
+			FilePath = null;
 			if (m_OnFileOpenUIDelegate != null )
 			{
 				m_OnFileOpenUIDelegate(out OptionsList , out FilePath );

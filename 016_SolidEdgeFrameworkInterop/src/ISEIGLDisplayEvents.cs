@@ -31,10 +31,8 @@ namespace SolidEdge.Framework.Interop
     /// <summary>
     /// Only the parameterless display events have delegates here.
     /// </summary>
-    [TypeLibType(System.Runtime.InteropServices.TypeLibTypeFlags.FHidden)]
     [ComVisibleAttribute(false)]
     public delegate void ISEIGLDisplayEvents_BeginDisplayEventHandler();
-    [TypeLibType(System.Runtime.InteropServices.TypeLibTypeFlags.FHidden)]
     [ComVisibleAttribute(false)]
     public delegate void ISEIGLDisplayEvents_EndDisplayEventHandler();
 } 

@@ -43,27 +43,21 @@ namespace SolidEdge.Framework.Interop
 		void BeforeModelIsDeleted([In][MarshalAs(UnmanagedType.IDispatch)] object Model);
 	}
 
-	[TypeLibType(TypeLibTypeFlags.FHidden)]
 	[ComVisible(false)]
 	public delegate void ISEModelRecomputeEvents_AfterFeatureIsAddedEventHandler([In] SeFeatureAddFlag AddFlag, [In][MarshalAs(UnmanagedType.IDispatch)] object Feature);
 
-	[TypeLibType(TypeLibTypeFlags.FHidden)]
 	[ComVisible(false)]
 	public delegate void ISEModelRecomputeEvents_AfterFeatureIsModifiedEventHandler([In] SeFeatureModifyFlag ModifyFlag, [In][MarshalAs(UnmanagedType.IDispatch)] object Feature);
 
-	[TypeLibType(TypeLibTypeFlags.FHidden)]
 	[ComVisible(false)]
 	public delegate void ISEModelRecomputeEvents_AfterRecomputeEventHandler();
 
-	[TypeLibType(TypeLibTypeFlags.FHidden)]
 	[ComVisible(false)]
 	public delegate void ISEModelRecomputeEvents_BeforeFeatureIsDeletedEventHandler([In] SeFeatureDeleteFlag DeleteFlag, [In][MarshalAs(UnmanagedType.IDispatch)] object Feature);
 
-	[TypeLibType(TypeLibTypeFlags.FHidden)]
 	[ComVisible(false)]
 	public delegate void ISEModelRecomputeEvents_BeforeModelIsDeletedEventHandler([In][MarshalAs(UnmanagedType.IDispatch)] object Model);
 
-	[TypeLibType(TypeLibTypeFlags.FHidden)]
 	[ComVisible(false)]
 	public delegate void ISEModelRecomputeEvents_BeforeRecomputeEventHandler();
 }

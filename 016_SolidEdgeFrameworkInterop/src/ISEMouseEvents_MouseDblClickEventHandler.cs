@@ -5,7 +5,6 @@ namespace SolidEdge.Framework.Interop
 	/// <summary>
 	/// Not COM-visible; its parameter list must stay identical to ISEMouseEvents.MouseDblClick.
 	/// </summary>
-	[TypeLibType(16)]
 	[ComVisible(false)]
 	public delegate void ISEMouseEvents_MouseDblClickEventHandler([In] short sButton, [In] short sShift, [In] double dX, [In] double dY, [In] double dZ, [In][MarshalAs(UnmanagedType.IDispatch)] object pWindowDispatch, [In] int lKeyPointType, [In][MarshalAs(UnmanagedType.IDispatch)] object pGraphicDispatch);
 }

@@ -6,6 +6,5 @@ namespace SolidEdge.Framework.Interop
 	/// Not COM-visible; its parameter list must stay identical to ISEMouseEvents.MouseUp.
 	/// </summary>
 	[ComVisible(false)]
-	[TypeLibType(16)]
 	public delegate void ISEMouseEvents_MouseUpEventHandler([In] short sButton, [In] short sShift, [In] double dX, [In] double dY, [In] double dZ, [In][MarshalAs(UnmanagedType.IDispatch)] object pWindowDispatch, [In] int lKeyPointType, [In][MarshalAs(UnmanagedType.IDispatch)] object pGraphicDispatch);
 }

@@ -12,10 +12,12 @@ namespace SolidEdge.Framework.Interop
 
         /// <summary>
         /// The handler gets both strings as out parameters. It must assign them and never sees the
-        /// incoming values.
+        /// incoming values. With no handler, both go back null.
         /// </summary>
-        public void OnNewFileUI(DocumentTypeConstants DocumentType, ref string TemplateFile, ref string DoubleClickFile)
+        public void OnNewFileUI(DocumentTypeConstants DocumentType, out string TemplateFile, out string DoubleClickFile)
         {
+            TemplateFile = null;
+            DoubleClickFile = null;
             if (((this.m_OnNewFileUIDelegate != null)))
             {
                 this.m_OnNewFileUIDelegate(DocumentType, out TemplateFile, out DoubleClickFile);

@@ -217,9 +217,7 @@ namespace SolidEdge.Framework.Interop
 		}
 		public void Dispose()
 		{
-			// GC.SuppressFinalize stops the finalizer from running again after Dispose has run it
-			// here.
-			this.Finalize();
+			// Only suppresses finalization; subscriptions end through the remove methods.
 			GC.SuppressFinalize(this);
 		}
 	}

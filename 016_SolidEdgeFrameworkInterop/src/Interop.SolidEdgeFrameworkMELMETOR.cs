@@ -403,21 +403,25 @@ namespace SolidEdge.Framework.Interop
 
         public int m_dwCookie;
 
-        public void OnCreateInPlacePartUI(ref string fileName, ref string appendToTitle, ref string templateName)
+        public void OnCreateInPlacePartUI(out string fileName, out string appendToTitle, out string templateName)
         {
+            fileName = null;
+            appendToTitle = null;
+            templateName = null;
             if ((this.m_OnCreateInPlacePartUIDelegate != null))
             {
                 // COM passes these strings by reference, but the delegate takes them as out
                 // parameters. So a handler must assign all three, and whatever it assigns is
-                // returned to the caller. With no handler, the caller's values come back
-                // unchanged.
+                // returned to the caller. With no handler, they come back null.
                 this.m_OnCreateInPlacePartUIDelegate.Invoke(out fileName, out appendToTitle, out templateName);
                 return;
             }
         }
 
-        public void OnPlacePartUI(ref string fileName, ref string appendToTitle)
+        public void OnPlacePartUI(out string fileName, out string appendToTitle)
         {
+            fileName = null;
+            appendToTitle = null;
             if ((this.m_OnPlacePartUIDelegate != null))
             {
                 // The same contract applies here: the handler must set fileName and appendToTitle,
@@ -427,8 +431,10 @@ namespace SolidEdge.Framework.Interop
             }
         }
 
-        public void OnFileSaveAsImageUI(ref string fileName, ref string appendToTitle, ref int width, ref int height, ref SeImageQualityType imageQuality)
+        public void OnFileSaveAsImageUI(out string fileName, out string appendToTitle, ref int width, ref int height, ref SeImageQualityType imageQuality)
         {
+            fileName = null;
+            appendToTitle = null;
             if ((this.m_OnFileSaveAsImageUIDelegate != null))
             {
                 // Only the two strings are out. Width, height and image quality stay ref, so the
@@ -438,8 +444,10 @@ namespace SolidEdge.Framework.Interop
             }
         }
 
-        public void OnFileNewUI(ref string fileName, ref string appendToTitle)
+        public void OnFileNewUI(out string fileName, out string appendToTitle)
         {
+            fileName = null;
+            appendToTitle = null;
             if ((this.m_OnFileNewUIDelegate != null))
             {
                 // The handler must set fileName and appendToTitle; the values it sets are returned
@@ -449,8 +457,10 @@ namespace SolidEdge.Framework.Interop
             }
         }
 
-        public void OnFileSaveAsUI(ref string fileName, ref string appendToTitle)
+        public void OnFileSaveAsUI(out string fileName, out string appendToTitle)
         {
+            fileName = null;
+            appendToTitle = null;
             if ((this.m_OnFileSaveAsUIDelegate != null))
             {
                 // The handler must set fileName and appendToTitle; the values it sets are returned
@@ -460,8 +470,10 @@ namespace SolidEdge.Framework.Interop
             }
         }
 
-        public void OnFileOpenUI(ref string fileName, ref string appendToTitle)
+        public void OnFileOpenUI(out string fileName, out string appendToTitle)
         {
+            fileName = null;
+            appendToTitle = null;
             if ((this.m_OnFileOpenUIDelegate != null))
             {
                 // The handler must set fileName and appendToTitle; the values it sets are returned

@@ -263,11 +263,10 @@ namespace SolidEdge.Framework.Interop {
         }
 
         /// <summary>
-        /// Runs the finalizer's cleanup immediately, then suppresses finalization so that cleanup
-        /// does not run a second time.
+        /// Only suppresses finalization; subscriptions end through the remove methods, which
+        /// release the connection point after the last handler.
         /// </summary>
         public void Dispose() {
-            Finalize();
             GC.SuppressFinalize(this);
         }
     }
@@ -538,7 +537,6 @@ namespace SolidEdge.Framework.Interop {
         }
 
         public void Dispose() {
-            Finalize();
             GC.SuppressFinalize(this);
         }
     }
@@ -579,9 +577,10 @@ namespace SolidEdge.Framework.Interop {
 
         /// <summary>
         /// The handler receives Retry as out, so it must assign a value before returning. When no
-        /// handler is set, Retry goes back unchanged.
+        /// handler is set, Retry goes back false.
         /// </summary>
-        public void Idle(Int32 DrawMode, ref Boolean Retry) {
+        public void Idle(Int32 DrawMode, out Boolean Retry) {
+            Retry = false;
             if (m_IdleDelegate != null)
                 m_IdleDelegate(DrawMode, out Retry);
         }

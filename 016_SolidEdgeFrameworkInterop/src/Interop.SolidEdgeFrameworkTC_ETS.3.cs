@@ -477,7 +477,6 @@ namespace SolidEdge.Framework.Interop
         /// </summary>
         public void Dispose()
         {
-            Finalize();
             // Cleanup has already run, so the finalizer is told not to run it again for this
             // object.
             System.GC.SuppressFinalize(this);
@@ -941,7 +940,6 @@ namespace SolidEdge.Framework.Interop
         /// </summary>
         public void Dispose()
         {
-            Finalize();
             // Cleanup has already run, so the finalizer is told not to run it again for this
             // object.
             System.GC.SuppressFinalize(this);

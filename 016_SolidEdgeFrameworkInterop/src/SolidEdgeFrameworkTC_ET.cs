@@ -324,10 +324,9 @@ namespace SolidEdge.Framework.Interop
     }
     
     /// <summary>
-    /// ComVisible(false) keeps the handler delegate out of COM, and TypeLibType 16 is copied from
-    /// the type library; the signature has to match OnNewFileUI exactly for event binding.
+    /// ComVisible(false) keeps the handler delegate out of COM; the signature has to match
+    /// OnNewFileUI exactly for event binding.
     /// </summary>
-    [System.Runtime.InteropServices.TypeLibTypeAttribute(((short)(16)))]
     [System.Runtime.InteropServices.ComVisibleAttribute(false)]
     public delegate void ISENewFileUIEvents_OnNewFileUIEventHandler([System.Runtime.InteropServices.InAttribute()] DocumentTypeConstants DocumentType, [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)] out string Filename, [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)] out string AppendToTitle);
     
@@ -345,7 +344,6 @@ namespace SolidEdge.Framework.Interop
     }
     
     [System.Runtime.InteropServices.ComVisibleAttribute(false)]
-    [System.Runtime.InteropServices.TypeLibTypeAttribute(((short)(16)))]
     public delegate void ISEPartsListEvents_AfterUpdateEventHandler([System.Runtime.InteropServices.InAttribute()] [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.IDispatch)] object PartsList);
     
     [System.Runtime.InteropServices.ComImportAttribute()]
@@ -366,7 +364,6 @@ namespace SolidEdge.Framework.Interop
     /// Must keep the same parameter list and marshalling as BuildMenu, or connecting the event will
     /// fail at runtime.
     /// </summary>
-    [System.Runtime.InteropServices.TypeLibTypeAttribute(((short)(16)))]
     [System.Runtime.InteropServices.ComVisibleAttribute(false)]
     public delegate void ISEShortCutMenuEvents_BuildMenuEventHandler([System.Runtime.InteropServices.InAttribute()] [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)] string EnvCatID, [System.Runtime.InteropServices.InAttribute()] ShortCutMenuContextConstants Context, [System.Runtime.InteropServices.InAttribute()] [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.IDispatch)] object pGraphicDispatch, out string[] MenuStrings, out int[] CommandIDs);
     
@@ -390,15 +387,12 @@ namespace SolidEdge.Framework.Interop
     }
     
     [System.Runtime.InteropServices.ComVisibleAttribute(false)]
-    [System.Runtime.InteropServices.TypeLibTypeAttribute(((short)(16)))]
     public delegate void ISEViewEvents_ChangedEventHandler();
     
     [System.Runtime.InteropServices.ComVisibleAttribute(false)]
-    [System.Runtime.InteropServices.TypeLibTypeAttribute(((short)(16)))]
     public delegate void ISEViewEvents_DestroyedEventHandler();
     
     [System.Runtime.InteropServices.ComVisibleAttribute(false)]
-    [System.Runtime.InteropServices.TypeLibTypeAttribute(((short)(16)))]
     public delegate void ISEViewEvents_StyleChangedEventHandler();
     
     /// <summary>
@@ -429,7 +423,6 @@ namespace SolidEdge.Framework.Interop
     }
     
     [System.Runtime.InteropServices.ComVisibleAttribute(false)]
-    [System.Runtime.InteropServices.TypeLibTypeAttribute(((short)(16)))]
     public delegate void ISEhDCDisplayEvents_BeginDisplayEventHandler();
     
     /// <summary>
@@ -437,14 +430,11 @@ namespace SolidEdge.Framework.Interop
     /// keep for binding.
     /// </summary>
     [System.Runtime.InteropServices.ComVisibleAttribute(false)]
-    [System.Runtime.InteropServices.TypeLibTypeAttribute(((short)(16)))]
     public delegate void ISEhDCDisplayEvents_BeginhDCMainDisplayEventHandler([System.Runtime.InteropServices.InAttribute()] int hDC, [System.Runtime.InteropServices.InAttribute()] ref double ModelToDC, [System.Runtime.InteropServices.InAttribute()] ref int Rect);
     
     [System.Runtime.InteropServices.ComVisibleAttribute(false)]
-    [System.Runtime.InteropServices.TypeLibTypeAttribute(((short)(16)))]
     public delegate void ISEhDCDisplayEvents_EndDisplayEventHandler();
     
-    [System.Runtime.InteropServices.TypeLibTypeAttribute(((short)(16)))]
     [System.Runtime.InteropServices.ComVisibleAttribute(false)]
     public delegate void ISEhDCDisplayEvents_EndhDCMainDisplayEventHandler([System.Runtime.InteropServices.InAttribute()] int hDC, [System.Runtime.InteropServices.InAttribute()] ref double ModelToDC, [System.Runtime.InteropServices.InAttribute()] ref int Rect);
     

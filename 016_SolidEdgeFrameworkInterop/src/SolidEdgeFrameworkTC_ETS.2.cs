@@ -274,7 +274,6 @@ namespace SolidEdge.Framework.Interop
 
 		public void Dispose()
 		{
-			Finalize();
 			System.GC.SuppressFinalize(this);
 		}
 	}
@@ -506,7 +505,6 @@ namespace SolidEdge.Framework.Interop
 
 		public void Dispose()
 		{
-			Finalize();
 			System.GC.SuppressFinalize(this);
 		}
 	}
@@ -617,7 +615,6 @@ namespace SolidEdge.Framework.Interop
 
 		public void Dispose()
 		{
-			Finalize();
 			System.GC.SuppressFinalize(this);
 		}
 	}
@@ -632,11 +629,12 @@ namespace SolidEdge.Framework.Interop
 		public int m_dwCookie;
 
 		/// <summary>
-		/// COM passes f by reference, but the delegate takes it as out, so a handler must assign
-		/// it. With no delegate set, f keeps the value the caller passed in.
+		/// f is out both for COM and for the delegate, so a handler must assign it. With no
+		/// delegate set, f goes back 0.
 		/// </summary>
-		public void WindowProc(object a, object b, int c, int d, int e, ref int f)
+		public void WindowProc(object a, object b, int c, int d, int e, out int f)
 		{
+			f = 0;
 			if (m_WindowProcDelegate != null)
 			{
 				m_WindowProcDelegate(a, b, c, d, e, out f);
@@ -731,7 +729,6 @@ namespace SolidEdge.Framework.Interop
 
 		public void Dispose()
 		{
-			Finalize();
 			System.GC.SuppressFinalize(this);
 		}
 	}

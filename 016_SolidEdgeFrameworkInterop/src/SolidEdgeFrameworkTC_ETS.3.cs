@@ -437,34 +437,27 @@ namespace SolidEdge.Framework.Interop
     /// exactly.
     /// </summary>
     [ComVisible(false)]
-    [TypeLibType(((short)(16)))]
     public delegate void ISECommandEvents_ActivateEventHandler();
     
     [ComVisible(false)]
-    [TypeLibType(((short)(16)))]
     public delegate void ISECommandEvents_DeactivateEventHandler();
     
     /// <summary>
     /// The out parameter has to be assigned on every path through the handler.
     /// </summary>
     [ComVisible(false)]
-    [TypeLibType(((short)(16)))]
     public delegate void ISECommandEvents_IdleEventHandler([In()] int lCount, out bool pbMore);
     
     [ComVisible(false)]
-    [TypeLibType(((short)(16)))]
     public delegate void ISECommandEvents_KeyDownEventHandler([In()] ref short KeyCode, [In()] short Shift);
     
     [ComVisible(false)]
-    [TypeLibType(((short)(16)))]
     public delegate void ISECommandEvents_KeyPressEventHandler([In()] ref short KeyAscii);
     
     [ComVisible(false)]
-    [TypeLibType(((short)(16)))]
     public delegate void ISECommandEvents_KeyUpEventHandler([In()] ref short KeyCode, [In()] short Shift);
     
     [ComVisible(false)]
-    [TypeLibType(((short)(16)))]
     public delegate void ISECommandEvents_TerminateEventHandler();
     
     [ComImport()]
@@ -488,7 +481,6 @@ namespace SolidEdge.Framework.Interop
     /// ComAliasName markings.
     /// </summary>
     [ComVisible(false)]
-    [TypeLibType(((short)(16)))]
     [return: ComAliasName("SolidEdge.Framework.Interop.LONG_PTR")]
     public delegate int ISECommandWindowEvents_WindowProcEventHandler([In(), MarshalAs(UnmanagedType.IDispatch)] object pTheDoc, [In(), MarshalAs(UnmanagedType.IDispatch)] object pTheView, [In()] uint nMsg, [In(), ComAliasName("SolidEdge.Framework.Interop.UINT_PTR")] uint wParam, [In(), ComAliasName("SolidEdge.Framework.Interop.LONG_PTR")] int lParam);
     
@@ -520,15 +512,12 @@ namespace SolidEdge.Framework.Interop
     }
     
     [ComVisible(false)]
-    [TypeLibType(((short)(16)))]
     public delegate void ISEDividePartEvents_AfterDividePartDocumentCreatedEventHandler([In(), MarshalAs(UnmanagedType.IDispatch)] object theMember);
     
     [ComVisible(false)]
-    [TypeLibType(((short)(16)))]
     public delegate void ISEDividePartEvents_AfterDividePartDocumentRenamedEventHandler([In(), MarshalAs(UnmanagedType.IDispatch)] object theMember, [In(), MarshalAs(UnmanagedType.BStr)] string OldName);
     
     [ComVisible(false)]
-    [TypeLibType(((short)(16)))]
     public delegate void ISEDividePartEvents_BeforeDividePartDocumentDeletedEventHandler([In(), MarshalAs(UnmanagedType.IDispatch)] object theMember);
     
     /// <summary>
@@ -563,19 +552,15 @@ namespace SolidEdge.Framework.Interop
     }
     
     [ComVisible(false)]
-    [TypeLibType(((short)(16)))]
     public delegate void ISEDocumentEvents_AfterSaveEventHandler();
     
     [ComVisible(false)]
-    [TypeLibType(((short)(16)))]
     public delegate void ISEDocumentEvents_BeforeCloseEventHandler();
     
     [ComVisible(false)]
-    [TypeLibType(((short)(16)))]
     public delegate void ISEDocumentEvents_BeforeSaveEventHandler();
     
     [ComVisible(false)]
-    [TypeLibType(((short)(16)))]
     public delegate void ISEDocumentEvents_SelectSetChangedEventHandler([MarshalAs(UnmanagedType.IDispatch)] object SelectSet);
     
     [ComImport()]
@@ -593,6 +578,5 @@ namespace SolidEdge.Framework.Interop
     }
     
     [ComVisible(false)]
-    [TypeLibType(((short)(16)))]
     public delegate void ISEDrawingViewEvents_AfterUpdateEventHandler([In(), MarshalAs(UnmanagedType.IDispatch)] object DrawingView);
 }

@@ -254,12 +254,11 @@ namespace SolidEdge.Framework.Interop
         }
         
         /// <summary>
-        /// Runs the finalizer's cleanup directly, then suppresses finalization so the collector
-        /// does not run it a second time.
+        /// Only suppresses finalization; subscriptions end through the remove methods, which
+        /// release the connection point after the last handler.
         /// </summary>
         public void Dispose()
         {
-            Finalize();
             System.GC.SuppressFinalize(this);
         }
         
@@ -620,7 +619,6 @@ namespace SolidEdge.Framework.Interop
         
         public void Dispose()
         {
-            Finalize();
             System.GC.SuppressFinalize(this);
         }
         
@@ -758,7 +756,6 @@ namespace SolidEdge.Framework.Interop
         
         public void Dispose()
         {
-            Finalize();
             System.GC.SuppressFinalize(this);
         }
         
@@ -1037,11 +1034,11 @@ namespace SolidEdge.Framework.Interop
         }
         
         /// <summary>
-        /// The cleanup runs once here, and finalization is then suppressed.
+        /// Only suppresses finalization; subscriptions end through the remove methods, which
+        /// release the connection point after the last handler.
         /// </summary>
         public void Dispose()
         {
-            Finalize();
             System.GC.SuppressFinalize(this);
         }
         

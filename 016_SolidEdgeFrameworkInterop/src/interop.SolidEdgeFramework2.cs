@@ -222,6 +222,5 @@ namespace SolidEdge.Framework.Interop {
     /// managed code can subscribe to OnCommand with a normal event handler.
     /// </summary>
     [System.Runtime.InteropServices.ComVisibleAttribute(false)]
-    [System.Runtime.InteropServices.TypeLibTypeAttribute(System.Runtime.InteropServices.TypeLibTypeFlags.FHidden)]
     public delegate void DISEAddInEvents_OnCommandEventHandler([System.Runtime.InteropServices.In()] int nCmdID);
 }

@@ -707,12 +707,13 @@ namespace SolidEdge.Framework.Interop
         public ISEAddInEvents_OnCommandUpdateUIEventHandler m_OnCommandUpdateUIDelegate;
 
         // method that wraps the delegate's Invoke()
-        public void OnCommandUpdateUI(int CmdID, ref int flags, ref string bstrText, ref int iImage) 
+        public void OnCommandUpdateUI(int CmdID, ref int flags, out string bstrText, ref int iImage) 
         { 
             // The handler receives bstrText as out, so it cannot read the incoming text and must
-            // assign a new one, which goes back to the caller through the ref parameter. flags and
-            // iImage pass by ref in both directions. With no handler, all three reach the caller
-            // unchanged.
+            // assign a new one, which goes back to the caller. flags and iImage pass by ref in
+            // both directions. With no handler, flags and iImage reach the caller unchanged and
+            // bstrText goes back null.
+            bstrText = null;
             if(m_OnCommandUpdateUIDelegate != null)
               m_OnCommandUpdateUIDelegate(CmdID, ref flags, out bstrText, ref iImage); 
         }

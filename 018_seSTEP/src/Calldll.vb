@@ -35,6 +35,21 @@ Module CallDLL
 
     Public Options As Options_s
 
+    ' The model class of a STEP export; the values are the indices of the optSolidBody buttons.
+    Public Enum ModelClass
+        WIREFRAME = 0
+        SURFACE_MODEL = 1
+        MANIFOLD_SOLID = 2
+    End Enum
+
+    ' The units of a STEP export; MILLIMETERS and INCHES are the indices of the optOutUnits buttons.
+    Public Enum ModelUnits
+        UNKNOWN = 0
+        MILLIMETERS = 1
+        METERS = 2
+        INCHES = 3
+    End Enum
+
     ' DLL-level functions
     Declare Function ProcessFile Lib ".\sestep.dll" (ByRef ProcessOptions As Options_s) As Short
     Declare Function CheckSolidEdgeAdvancedParLicense Lib ".\TranUtl.dll" () As Short
@@ -101,7 +116,7 @@ Module CallDLL
 
     End Sub
     Public Sub SaveDefaults()
-
+        WriteOptions(Options)
     End Sub
     Private Sub SetFileDefaults()
 

@@ -3,7 +3,7 @@ Option Explicit On
 Imports VB = Microsoft.VisualBasic
 Imports Microsoft.VisualBasic.Compatibility
 
-Friend Class frmSTEPIn
+Partial Friend Class frmSTEPIn
 	Inherits System.Windows.Forms.Form
 	
 	Dim result As Short

@@ -58,7 +58,7 @@ Module Utils
 		Dim fixstr As New VB6.FixedLengthString(2048)
 
 		lRet = GetCurrentVersionProductInfoString("PathName", fixstr.Value)
-		Get_SE_Path = fixstr.Value
+		Get_SE_Path = Split(fixstr.Value, Chr(0))(0)
 	End Function
 
 	''' <summary>

@@ -4,6 +4,7 @@ using System.Diagnostics;
 
 namespace AlleVia.Common.Listeners
 {
+    using TraceEventType = System.Diagnostics.TraceEventType;
     public class TraceEventLog
     {
         private TraceEventLogListener _listener;

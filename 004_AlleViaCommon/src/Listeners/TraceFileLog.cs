@@ -11,6 +11,7 @@ using System.Timers;
 
 namespace AlleVia.Common.Listeners
 {
+    using TraceEventType = System.Diagnostics.TraceEventType;
     /// <summary>
     /// A file logger
     /// Important! Do not forget to dispose TraceFileLog when logging is no longer required

@@ -1,7 +1,6 @@
 namespace AlleVia.Common.Messaging
 {
 	using System.Windows.Forms;
-	using LRSCommon;
 	using AlleVia.Common;
 	/// <summary>
 	/// Static class to manage a message box.

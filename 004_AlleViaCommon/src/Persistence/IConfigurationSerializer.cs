@@ -2,12 +2,6 @@ using System.Xml;
 
 namespace AlleVia.Common.Persistence
 {
-    public interface ISettingsSerializer
-    {
-        XmlNode Serialize(object control);
-        void Deserialize(XmlNode xmlNode, object objectToChange);
-    }
-
     public class FormSettingsSerializer : ISettingsSerializer
     {
         #region IConfigurationSerializer Members

@@ -1,4 +1,4 @@
-namespace ObtaNia.Framework.Interop
+namespace SolidEdge.Framework.Interop
 {
     using System;
     using System.Runtime.CompilerServices;
