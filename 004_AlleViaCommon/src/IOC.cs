@@ -332,7 +332,7 @@ namespace AlleVia.Common
             IArchive arch = MainArchive;
             // Entries are written flat into the working folder by file name only, so same-named
             // entries from different folders overwrite each other.
-            foreach (string file in arch.GetFiles("*"))
+            foreach (string file in arch.GetFiles(new[] { "*" }))
             {
                 Stream source = IOC.GetFileStream(file);
                 // Each entry is held fully in memory before it is written.

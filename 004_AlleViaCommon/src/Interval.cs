@@ -129,12 +129,12 @@ namespace AlleVia.Common
     public class ContinuousInterval<T> : Interval<Limit<T>>, IEquatable<T>, IComparable<T> where T : IEquatable<T>, IComparable<T>
     {
         /// <summary>
-        /// An open left bound gets direction Right and an open right bound Left, a closed one Both;
+        /// An open left bound gets direction Right and an open right bound Left, a closed one None;
         /// containment then follows from comparing limits against a point of direction None.
         /// </summary>
         public ContinuousInterval(T left, bool isLeftOpen, T right, bool isRightOpen)
-            : this(new Limit<T>(left, isLeftOpen ? Limit.DirectionEnum.Right : Limit.DirectionEnum.Both),
-                    new Limit<T>(right, isRightOpen ? Limit.DirectionEnum.Left : Limit.DirectionEnum.Both)) { }
+            : this(new Limit<T>(left, isLeftOpen ? Limit.DirectionEnum.Right : Limit.DirectionEnum.None),
+                    new Limit<T>(right, isRightOpen ? Limit.DirectionEnum.Left : Limit.DirectionEnum.None)) { }
 
         protected ContinuousInterval(Limit<T> left, Limit<T> right) : base(left, right) { }
 
@@ -173,7 +173,7 @@ namespace AlleVia.Common
         /// Uses DoubleLimit so that NaN is rejected and infinite ends get a fixed direction.
         /// </summary>
         public DoubleInterval(double left, bool isLeftOpen, double right, bool isRightOpen)
-            : base(new DoubleLimit(left, isLeftOpen ? Limit.DirectionEnum.Right : Limit.DirectionEnum.Both),
-                    new DoubleLimit(right, isRightOpen ? Limit.DirectionEnum.Left : Limit.DirectionEnum.Both)) { }
+            : base(new DoubleLimit(left, isLeftOpen ? Limit.DirectionEnum.Right : Limit.DirectionEnum.None),
+                    new DoubleLimit(right, isRightOpen ? Limit.DirectionEnum.Left : Limit.DirectionEnum.None)) { }
     }
 }

@@ -2,7 +2,7 @@ Imports SolidEdge.Framework.Interop
 Imports SolidEdge.Draft.Interop
 Imports SolidEdge.Assembly.Interop
 Imports SolidEdge.Part.Interop
-Imports Scripting
+Imports Scripting.Interop
 Imports MyMessageFilter
 Imports System.Runtime.InteropServices
 
@@ -83,8 +83,6 @@ Module Module1
         bln2DTranslator = False
         blnImageTranslator = False
 
-        'Get setup to connect to or start Solid Edge
-        SEType = System.Type.GetTypeFromProgID("SolidEdge.Application")
 
         ' determine temporary folder location this app can use
         If GetTmpFolder() <> "" Then
@@ -114,7 +112,7 @@ Module Module1
         Try
             ' GetTmpFolder normally creates FSO already; this covers the case where that call
             ' failed.
-            If FSO Is Nothing Then FSO = New Scripting.FileSystemObject
+            If FSO Is Nothing Then FSO = New Scripting.Interop.FileSystemObject
             Console.Title = "Solid Edge Translation Services"
             oCommandlineArguments = My.Application.CommandLineArgs
             lngNumCommandlineArgs = oCommandlineArguments.Count
@@ -170,6 +168,7 @@ Module Module1
             ' "bracket.par" with -t=stp becomes "bracket.stp". InStrRev finds the last dot, so
             ' "a.b.par" becomes "a.b.stp".
             strTranslatedFilename = Mid(strTranslatedFilename, 1, i - 1) & "." & strExportAs
+            If strOutputFilename = "" Then strOutputFilename = strTranslatedFilename
             ' The extension is the last three characters of the input path, so "C:\in\bracket.par"
             ' gives "par". A four-letter or missing extension yields a value that IsExportAsValid
             ' rejects.
@@ -275,11 +274,11 @@ Module Module1
         End If
         If strImageQuality <> "" Then
             If UCase(strImageQuality) = "LOW" Then
-                objImageQuality = SolidEdge.Framework.Interop.SeImageQualityType.seLowImageQuality
+                objImageQuality = SolidEdge.Framework.Interop.SeImageQualityType.seImageQualityLow
             ElseIf UCase(strImageQuality) = "MEDIUM" Then
-                objImageQuality = SolidEdge.Framework.Interop.SeImageQualityType.seMediumImageQuality
+                objImageQuality = SolidEdge.Framework.Interop.SeImageQualityType.seImageQualityMedium
             ElseIf UCase(strImageQuality) = "HIGH" Then
-                objImageQuality = SolidEdge.Framework.Interop.SeImageQualityType.seHighImageQuality
+                objImageQuality = SolidEdge.Framework.Interop.SeImageQualityType.seImageQualityHigh
             Else
                 ' An unrecognised quality clears the string, so JPG falls back to medium quality.
                 strImageQuality = ""
@@ -427,7 +426,7 @@ Module Module1
                                 lngResolution = 300
                             End If
                             If strImageQuality = "" Then
-                                objImageQuality = SolidEdge.Framework.Interop.SeImageQualityType.seMediumImageQuality
+                                objImageQuality = SolidEdge.Framework.Interop.SeImageQualityType.seImageQualityMedium
                             End If
                             objView.SaveAsImage(Filename:=strOutputFilename, Width:=dblWidth, Height:=dblHeight, Resolution:=lngResolution, ImageQuality:=objImageQuality)
                             Console.WriteLine("Arguments to SE Save As Image API: " & strOutputFilename & "," & dblWidth.ToString & "," & dblHeight.ToString & "," & lngResolution.ToString & "," & objImageQuality.ToString)
@@ -560,15 +559,15 @@ close_document:     ' close the document
 exit_program:
         'Release COM objects and quit Solid Edge
         LogFiletxtStream.Close()
-        If Not LogFiletxtStream Is Nothing Then Marshal.ReleaseComObject(LogFiletxtStream)
-        If Not FSO Is Nothing Then Marshal.ReleaseComObject(FSO)
-        If Not objSheet Is Nothing Then Marshal.ReleaseComObject(objSheet)
-        If Not objView Is Nothing Then Marshal.ReleaseComObject(objView)
+        If Not LogFiletxtStream Is Nothing AndAlso Marshal.IsComObject(LogFiletxtStream) Then Marshal.ReleaseComObject(LogFiletxtStream)
+        If Not FSO Is Nothing AndAlso Marshal.IsComObject(FSO) Then Marshal.ReleaseComObject(FSO)
+        If Not objSheet Is Nothing AndAlso Marshal.IsComObject(objSheet) Then Marshal.ReleaseComObject(objSheet)
+        If Not objView Is Nothing AndAlso Marshal.IsComObject(objView) Then Marshal.ReleaseComObject(objView)
         If Not objSEApp Is Nothing Then
             ' Quit runs whether Solid Edge was started here or was already running and attached
             ' to.
             objSEApp.Quit()
-            Marshal.ReleaseComObject(objSEApp)
+            If Marshal.IsComObject(objSEApp) Then Marshal.ReleaseComObject(objSEApp)
         End If
         'Revoke message filter.
         Try
@@ -588,7 +587,7 @@ exit_program:
         'Connect to or Start Solid Edge
         Try
             ' GetActiveObject throws when no session is running. The Catch then starts a new one
-            ' from SEType.
+            ' from the ProgID.
             objSEApp = Marshal.GetActiveObject("SolidEdge.Application")
             ' Alerts are turned off so that no dialog waits for input during an unattended run.
             objSEApp.DisplayAlerts = False
@@ -603,7 +602,7 @@ exit_program:
             LogFiletxtStream.WriteLine("*** Solid Edge already running just use existing session.")
         Catch ex As Exception
             Try
-                objSEApp = Activator.CreateInstance(SEType)
+                objSEApp = CreateObject("SolidEdge.Application")
                 objSEApp.DisplayAlerts = False
                 If UCase(strSolidEdgeIsVisible) = "TRUE" Then
                     objSEApp.Visible = True
@@ -777,7 +776,7 @@ exit_program:
             LogFiletxtStream.WriteLine("Solid Edge Version information")
             Console.WriteLine("Solid Edge Version : " & strSEVersion)
             LogFiletxtStream.WriteLine("Solid Edge Version : " & strSEVersion)
-            If Not objFile Is Nothing Then Marshal.ReleaseComObject(objFile)
+            If Not objFile Is Nothing AndAlso Marshal.IsComObject(objFile) Then Marshal.ReleaseComObject(objFile)
 
         Catch Ex As System.Exception
             Console.WriteLine("Solid Edge not installed on this machine.")
@@ -787,8 +786,8 @@ exit_program:
     End Function
     Public Function GetTmpFolder() As String
         Try
-            If FSO Is Nothing Then FSO = New Scripting.FileSystemObject
-            GetTmpFolder = FSO.GetSpecialFolder(Scripting.SpecialFolderConst.TemporaryFolder).Path
+            If FSO Is Nothing Then FSO = New Scripting.Interop.FileSystemObject
+            GetTmpFolder = FSO.GetSpecialFolder(Scripting.Interop.SpecialFolderConst.TemporaryFolder).Path
         Catch ex As Exception
             Console.WriteLine("Error determining windows temporary folder location")
             LogFiletxtStream.WriteLine("Error determining windows temporary folder location")
@@ -869,14 +868,14 @@ exit_function:
                     ' Does the output DXF/DWG file already exist? It should
                     ' not, but may if we are testing, so remove it.
                     Try
-                        If FSO Is Nothing Then FSO = New Scripting.FileSystemObject
+                        If FSO Is Nothing Then FSO = New Scripting.Interop.FileSystemObject
                         If FSO.FileExists(strfname) Then
                             FSO.DeleteFile(strfname, True)
                         End If
                     Catch ex As Exception
                         MakeEachWorkingSheetActiveAndConvertIt = False
-                        If Not objSheet Is Nothing Then Marshal.ReleaseComObject(objSheet)
-                        If Not colSheet Is Nothing Then Marshal.ReleaseComObject(colSheet)
+                        If Not objSheet Is Nothing AndAlso Marshal.IsComObject(objSheet) Then Marshal.ReleaseComObject(objSheet)
+                        If Not colSheet Is Nothing AndAlso Marshal.IsComObject(colSheet) Then Marshal.ReleaseComObject(colSheet)
                         GoTo exit_function
                     End Try
 
@@ -887,19 +886,19 @@ exit_function:
                         LogFiletxtStream.WriteLine("Argument to SE Save As API: " & strfname)
                     Catch ex As Exception
                         MakeEachWorkingSheetActiveAndConvertIt = False
-                        If Not objSheet Is Nothing Then Marshal.ReleaseComObject(objSheet)
-                        If Not colSheet Is Nothing Then Marshal.ReleaseComObject(colSheet)
+                        If Not objSheet Is Nothing AndAlso Marshal.IsComObject(objSheet) Then Marshal.ReleaseComObject(objSheet)
+                        If Not colSheet Is Nothing AndAlso Marshal.IsComObject(colSheet) Then Marshal.ReleaseComObject(colSheet)
                         GoTo exit_function
                     End Try
                 End If
             Next
-            If Not objSheet Is Nothing Then Marshal.ReleaseComObject(objSheet)
-            If Not colSheet Is Nothing Then Marshal.ReleaseComObject(colSheet)
+            If Not objSheet Is Nothing AndAlso Marshal.IsComObject(objSheet) Then Marshal.ReleaseComObject(objSheet)
+            If Not colSheet Is Nothing AndAlso Marshal.IsComObject(colSheet) Then Marshal.ReleaseComObject(colSheet)
             MakeEachWorkingSheetActiveAndConvertIt = True
         Catch ex As Exception
             MakeEachWorkingSheetActiveAndConvertIt = False
-            If Not objSheet Is Nothing Then Marshal.ReleaseComObject(objSheet)
-            If Not colSheet Is Nothing Then Marshal.ReleaseComObject(colSheet)
+            If Not objSheet Is Nothing AndAlso Marshal.IsComObject(objSheet) Then Marshal.ReleaseComObject(objSheet)
+            If Not colSheet Is Nothing AndAlso Marshal.IsComObject(colSheet) Then Marshal.ReleaseComObject(colSheet)
         End Try
 exit_function:
     End Function
@@ -925,16 +924,16 @@ exit_function:
                     iSheets = objSections.Item(i).Sheets.Count
                     If iSheets > 0 Then
                         DetermineNumberOfSheets = iSheets
-                        If Not objSections Is Nothing Then Marshal.ReleaseComObject(objSections)
-                        If Not objdoc Is Nothing Then Marshal.ReleaseComObject(objdoc)
+                        If Not objSections Is Nothing AndAlso Marshal.IsComObject(objSections) Then Marshal.ReleaseComObject(objSections)
+                        If Not objdoc Is Nothing AndAlso Marshal.IsComObject(objdoc) Then Marshal.ReleaseComObject(objdoc)
                         GoTo exit_function
                     End If
                 End If
             Next
         Catch ex As Exception
             DetermineNumberOfSheets = 0
-            If Not objSections Is Nothing Then Marshal.ReleaseComObject(objSections)
-            If Not objdoc Is Nothing Then Marshal.ReleaseComObject(objdoc)
+            If Not objSections Is Nothing AndAlso Marshal.IsComObject(objSections) Then Marshal.ReleaseComObject(objSections)
+            If Not objdoc Is Nothing AndAlso Marshal.IsComObject(objdoc) Then Marshal.ReleaseComObject(objdoc)
         End Try
 exit_function:
     End Function
@@ -973,7 +972,7 @@ exit_function:
     ''' newline. AppendAllText creates the file if it is absent.
     ''' </summary>
     Public Sub WriteToLogFile(oLogFileName As String, oStringToWrite As String)
-        IO.File.AppendAllText(oLogFileName, Environment.NewLine & oStringToWrite)
+        IO.File.AppendAllText(oLogFileName, System.Environment.NewLine & oStringToWrite)
     End Sub
 
     End Module

@@ -1,7 +1,9 @@
-/* Stand-in for the kernel32 calls of part 011, the subscription licence updater; Mono finds it as libkernel32.so
-   beside the program. LoadLibraryEx loads a resource file as data (flag 2): it opens the file and hands back the
-   open descriptor as the module handle, which the user32 stand-in (LoadString) reads; FreeLibrary closes it.
-   CreateProcess starts the program file. Windows paths ("\") are read with "/". */
+/* Stand-in for the kernel32 calls of part 011, the subscription licence updater: libkernel32.so beside the
+   program, found by name ("kernel32") or through the dllmap in its .config ("kernel32.dll").
+   LoadLibraryEx loads a resource file as data (flag 2): it opens the file and hands back the open descriptor as
+   the module handle, which the user32 stand-in (LoadString) reads; FreeLibrary closes it. CreateProcess starts
+   the program file (its caller gives no command line, folder or environment). Windows paths ("\") are read
+   with "/". */
 #include <fcntl.h>
 #include <spawn.h>
 #include <stdlib.h>

@@ -61,6 +61,9 @@ namespace Scripting.Interop
     [ProgId("Scripting.FileSystemObject"), ClassInterface(ClassInterfaceType.None)]
     public class FileSystemObjectClass : FileSystemObject
     {
+        /// <summary>The system code page, without a byte order mark where that is UTF-8.</summary>
+        private static readonly Encoding Ansi = Encoding.Default is UTF8Encoding ? new UTF8Encoding(false) : Encoding.Default;
+
         public virtual bool FileExists(string FileSpec) { return System.IO.File.Exists(FileSpec); }
 
         public virtual bool FolderExists(string FolderSpec) { return Directory.Exists(FolderSpec); }
@@ -85,7 +88,7 @@ namespace Scripting.Interop
 
         public virtual TextStream OpenTextFile(string FileName, IOMode IOMode = IOMode.ForReading, bool Create = false, Tristate Format = Tristate.TristateFalse)
         {
-            Encoding encoding = Format == Tristate.TristateTrue ? Encoding.Unicode : Encoding.Default;
+            Encoding encoding = Format == Tristate.TristateTrue ? Encoding.Unicode : Ansi;
             if (IOMode == IOMode.ForReading)
                 return new TextStreamItem(new StreamReader(FileName, encoding, true));
             if (!Create && !System.IO.File.Exists(FileName)) throw new FileNotFoundException("File not found", FileName);
@@ -95,7 +98,7 @@ namespace Scripting.Interop
         public virtual TextStream CreateTextFile(string FileName, bool Overwrite = true, bool Unicode = false)
         {
             FileStream stream = new FileStream(FileName, Overwrite ? FileMode.Create : FileMode.CreateNew, FileAccess.Write);
-            return new TextStreamItem(new StreamWriter(stream, Unicode ? Encoding.Unicode : Encoding.Default));
+            return new TextStreamItem(new StreamWriter(stream, Unicode ? Encoding.Unicode : Ansi));
         }
 
         public virtual void DeleteFile(string FileSpec, bool Force = false)
@@ -130,6 +133,7 @@ namespace Scripting.Interop
         {
             this.writer = writer;
             writer.NewLine = "\r\n";
+            writer.AutoFlush = true;
         }
 
         public virtual bool AtEndOfStream { get { return Reader().EndOfStream; } }

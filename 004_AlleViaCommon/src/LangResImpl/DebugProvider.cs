@@ -161,7 +161,7 @@ namespace AlleVia.Common.LangResImpl
                         foreach (Language lang in Enum.GetValues(typeof(Language)))
                         {
                             string value = GetValueAt(lang, kv.Key, item.ID, null, items);
-                            if (lang == Language.UNCHANGED || string.IsNullOrEmpty(value))
+                            if (lang == Language.Empty || string.IsNullOrEmpty(value))
                                 continue;
 
                             writer.WriteElementString(LRS.LangToSymbol(lang), value);
@@ -181,7 +181,7 @@ namespace AlleVia.Common.LangResImpl
                             foreach (Language lang in Enum.GetValues(typeof(Language)))
                             {
                                 string value = GetValueAt(lang, kv.Key, item.ID, prop, items);
-                                if (lang == Language.UNCHANGED || string.IsNullOrEmpty(value))
+                                if (lang == Language.Empty || string.IsNullOrEmpty(value))
                                     continue;
 
                                 writer.WriteElementString(LRS.LangToSymbol(lang), value);
