@@ -779,7 +779,7 @@ namespace AlleVia.Common
                 case LRSOption.Yes_Break:
                     LRSItem li = lni.GetItem(path);
 
-                    ProcessExtenderProviders(ctrl, cmps, li);
+                    ProcessExtenderProviders(ctrl, cmps, li, lni.Namespace);
 
                     // The Text of TextBox and ComboBox is user content, so it is never replaced,
                     // and an empty text is never looked up.
@@ -828,19 +828,19 @@ namespace AlleVia.Common
                 act.ToolTipText = GetStrCoded(Namespace, where, TOOLTIP, act.ToolTipText, Language);
         }
 
-        private void ProcessExtenderProviders(Control c, IEnumerable<Component> cmp, LRSItem li)
+        private void ProcessExtenderProviders(Control c, IEnumerable<Component> cmp, LRSItem li, string ns)
         {
             foreach (Component o in cmp)
             {
-                if (o is ToolTip) LoadToolTip(c, o as ToolTip, li);
+                if (o is ToolTip) LoadToolTip(c, o as ToolTip, li, ns);
             }
         }
 
-        private void LoadToolTip(Control ctrl, ToolTip tt, LRSItem li)
+        private void LoadToolTip(Control ctrl, ToolTip tt, LRSItem li, string ns)
         {
             string oldVal = tt.GetToolTip(ctrl);
             if (oldVal != "")
-                tt.SetToolTip(ctrl, GetStrCoded(li, TOOLTIP, oldVal));
+                tt.SetToolTip(ctrl, GetStrCoded(li, TOOLTIP, oldVal, ns));
         }
 
         private void LoadHelp(HelpProvider hp, string controlname, string ns)

@@ -152,11 +152,12 @@ namespace AlleVia.Common {
         #endregion
         /// <summary>
         /// Yields only non-control components with an explicit value, such as menu items or tool
-        /// strip items; controls are left out.
+        /// strip items; controls are left out, except context menu strips, which are not in the
+        /// control tree.
         /// </summary>
         internal IEnumerable<Component> GetAllComponents() {
             foreach (object c in _vals.Keys) {
-                if (c is Component && !(c is Control)) yield return c as Component; 
+                if (c is Component && (!(c is Control) || c is ContextMenuStrip)) yield return c as Component; 
             }
         }
 

@@ -18,7 +18,7 @@ Public Class Form1
         Dim oFileLocation As Long
         Label1.Text = ""
         With OpenFileDialog1
-            .Filter = "Excel Files (*.xlsx;*.xlsm*.xls;) | *.xls;*.xlsm;*.xslx"
+            .Filter = "Excel Files (*.xlsx;*.xlsm*.xls;) | *.xls;*.xlsm;*.xlsx"
             .ShowDialog()
         End With
         If OpenFileDialog1.FileName.Length = 0 Then Exit Sub
@@ -26,7 +26,7 @@ Public Class Form1
 
         ' Keeps the folder with its trailing backslash. For example "C:\Data\map.xlsx" gives
         ' "C:\Data\", and the log is written there.
-        oFileLocation = InStrRev(OpenFileDialog1.FileName, "\", -1, CompareMethod.Text)
+        oFileLocation = InStrRev(OpenFileDialog1.FileName, IO.Path.DirectorySeparatorChar, -1, CompareMethod.Text)
         strPath = Mid(OpenFileDialog1.FileName, 1, oFileLocation)
         OpenFileDialog1.Dispose()
 
@@ -183,7 +183,7 @@ Public Class Form1
             Do While CStr(objExcel.ActiveSheet.Cells(intStartRow, 1).value) <> ""
                 ' Rows whose column 2 holds no backslash are skipped, but the row and file
                 ' counters still advance. Column 1 being empty ends the loop.
-                If InStr(CStr(objExcel.ActiveSheet.Cells(intStartRow, 2).value), "\", CompareMethod.Text) = 0 Then GoTo BN
+                If InStr(CStr(objExcel.ActiveSheet.Cells(intStartRow, 2).value), IO.Path.DirectorySeparatorChar, CompareMethod.Text) = 0 Then GoTo BN
 
                 Dim oldfilnameLocation As Long = intStartRow
                 ' Builds the full old path from the folder in column 2 and the file name in column
@@ -208,7 +208,7 @@ Public Class Form1
                     Try
                         If ObjRevMan IsNot Nothing Then
                             ObjRevMan.Quit()
-                            Marshal.ReleaseComObject(ObjRevMan)
+                            If Marshal.IsComObject(ObjRevMan) Then Marshal.ReleaseComObject(ObjRevMan)
                             ObjRevMan = Nothing
 
                             ClearOutGarbage()
@@ -241,12 +241,12 @@ BN:
             fTextStream.WriteLine("Finished processing " + DateTime.Now.ToString)
             fTextStream.Close()
             fTextStream = Nothing
-            Marshal.ReleaseComObject(FSO)
+            If Marshal.IsComObject(FSO) Then Marshal.ReleaseComObject(FSO)
             FSO = Nothing
 
             objExcel.Quit()
             If objExcel IsNot Nothing Then
-                Marshal.ReleaseComObject(objExcel)
+                If Marshal.IsComObject(objExcel) Then Marshal.ReleaseComObject(objExcel)
                 objExcel = Nothing
             End If
 
@@ -396,8 +396,8 @@ BN:
                         MsgBoxCustom("Could not create Excel")
                     End If
                     If blnNoRevManRunning = True Then
-                        RevManType = Type.GetTypeFromProgID("RevisionManager.Application")
-                        ExcelType = System.Type.GetTypeFromProgID("Excel.Application")
+                        RevManType = CreateObject("RevisionManager.Application").GetType()
+                        ExcelType = CreateObject("Excel.Application").GetType()
                         Try
                             ObjRevMan = CType(System.Activator.CreateInstance(RevManType), SolidEdge.RevisionManager.Interop.Application)
                             ObjRevMan.Visible = False
@@ -467,7 +467,7 @@ BN:
                                 Try
                                     If ObjRevMan IsNot Nothing Then
                                         ObjRevMan.Quit()
-                                        Marshal.ReleaseComObject(ObjRevMan)
+                                        If Marshal.IsComObject(ObjRevMan) Then Marshal.ReleaseComObject(ObjRevMan)
                                         ObjRevMan = Nothing
 
                                         ClearOutGarbage()
@@ -487,14 +487,14 @@ BN:
                         fTextStream.WriteLine("Finished processing " + DateTime.Now.ToString)
                         fTextStream.Close()
                         fTextStream = Nothing
-                        Marshal.ReleaseComObject(FSO)
+                        If Marshal.IsComObject(FSO) Then Marshal.ReleaseComObject(FSO)
                         FSO = Nothing
                         listofPossibleLogFiles.Clear()
                         objExcel.Quit()
                     End If
 lablifiles:
                     If objExcel IsNot Nothing Then
-                        Marshal.ReleaseComObject(objExcel)
+                        If Marshal.IsComObject(objExcel) Then Marshal.ReleaseComObject(objExcel)
                         objExcel = Nothing
                     End If
 
@@ -595,8 +595,8 @@ lablifiles:
                 ' Excel is started and the workbook opened only when blnNoRevManRunning is True;
                 ' otherwise the current objExcel is used as it is.
                 If blnNoRevManRunning = True Then
-                    RevManType = Type.GetTypeFromProgID("RevisionManager.Application")
-                    ExcelType = System.Type.GetTypeFromProgID("Excel.Application")
+                    RevManType = CreateObject("RevisionManager.Application").GetType()
+                    ExcelType = CreateObject("Excel.Application").GetType()
                     'get the local regional settings so that they can be reset after processing
                     Try
                         lc = System.Threading.Thread.CurrentThread.CurrentCulture.LCID
@@ -649,7 +649,7 @@ lablifiles:
                         Try
                             If ObjRevMan IsNot Nothing Then
                                 ObjRevMan.Quit()
-                                Marshal.ReleaseComObject(ObjRevMan)
+                                If Marshal.IsComObject(ObjRevMan) Then Marshal.ReleaseComObject(ObjRevMan)
                                 ObjRevMan = Nothing
 
                                 ClearOutGarbage()
@@ -668,11 +668,11 @@ lablifiles:
                 fTextStream.WriteLine("Finished processing " + DateTime.Now.ToString)
                 fTextStream.Close()
                 fTextStream = Nothing
-                Marshal.ReleaseComObject(FSO)
+                If Marshal.IsComObject(FSO) Then Marshal.ReleaseComObject(FSO)
                 FSO = Nothing
                 objExcel.Quit()
                 If objExcel IsNot Nothing Then
-                    Marshal.ReleaseComObject(objExcel)
+                    If Marshal.IsComObject(objExcel) Then Marshal.ReleaseComObject(objExcel)
                     objExcel = Nothing
                 End If
 
@@ -883,9 +883,9 @@ lablifiles:
 
             End If
         Next
-        Marshal.ReleaseComObject(links)
+        If Marshal.IsComObject(links) Then Marshal.ReleaseComObject(links)
         links = Nothing
-        Marshal.ReleaseComObject(objRevmgr)
+        If Marshal.IsComObject(objRevmgr) Then Marshal.ReleaseComObject(objRevmgr)
         objRevmgr = Nothing
         ClearOutGarbage()
 
@@ -974,13 +974,13 @@ lablifiles:
 
         Label3.Text = ""
         Label3.Refresh()
-        Marshal.ReleaseComObject(links)
+        If Marshal.IsComObject(links) Then Marshal.ReleaseComObject(links)
         links = Nothing
-        Marshal.ReleaseComObject(objRevmgr)
+        If Marshal.IsComObject(objRevmgr) Then Marshal.ReleaseComObject(objRevmgr)
         objRevmgr = Nothing
         ' The application reference is released at the end of each file, so the next call attaches
         ' or creates again.
-        Marshal.ReleaseComObject(ObjRevMan)
+        If Marshal.IsComObject(ObjRevMan) Then Marshal.ReleaseComObject(ObjRevMan)
         ObjRevMan = Nothing
 
         ClearOutGarbage()
@@ -1006,8 +1006,8 @@ lablifiles:
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         'Create Revision Manager object
 
-        RevManType = Type.GetTypeFromProgID("RevisionManager.Application")
-        ExcelType = System.Type.GetTypeFromProgID("Excel.Application")
+        RevManType = CreateObject("RevisionManager.Application").GetType()
+        ExcelType = CreateObject("Excel.Application").GetType()
         Label4.Text = ""
         Label4.Refresh()
         Label3.Text = ""
@@ -1061,7 +1061,7 @@ lablifiles:
 
             ReadRegistrySettings()
 
-            Marshal.ReleaseComObject(oSeInstallData)
+            If Marshal.IsComObject(oSeInstallData) Then Marshal.ReleaseComObject(oSeInstallData)
             oSeInstallData = Nothing
         Catch ex As Exception
             MsgBoxCustom("Can not determine what version of Solid Edge is loaded", , "Data Prep - Link Fix-Up")
@@ -1089,7 +1089,7 @@ lablifiles:
         Dim strWinDir As String
         Try
             strWinDir = oFSO.GetSpecialFolder(Scripting.Interop.SpecialFolderConst.WindowsFolder).Path + "\notepad.exe"
-            Marshal.ReleaseComObject(oFSO)
+            If Marshal.IsComObject(oFSO) Then Marshal.ReleaseComObject(oFSO)
             Shell(strWinDir & " " & strPath & "LinkFixupAfterRename-" & strDate & ".log", AppWinStyle.NormalFocus, False, -1)
         Catch ex As Exception
             MsgBoxCustom("Error displaying log file : " & ex.Message)
@@ -1260,7 +1260,7 @@ lablifiles:
         End With
         TxtBrokenLinkSimpleFile.Text = OpenFileDialog2.FileName
 
-        oFileLocation = InStrRev(OpenFileDialog2.FileName, "\", -1, CompareMethod.Text)
+        oFileLocation = InStrRev(OpenFileDialog2.FileName, IO.Path.DirectorySeparatorChar, -1, CompareMethod.Text)
         strPath = Mid(OpenFileDialog2.FileName, 1, oFileLocation)
         OpenFileDialog2.Dispose()
 
@@ -1333,7 +1333,7 @@ lablifiles:
         If OpenFileDialog3.FileName.Length = 0 Then Exit Sub
         blnC = False
         TxtAnalyzeXLS.Text = OpenFileDialog3.FileName
-        oFileLocation = InStrRev(OpenFileDialog3.FileName, "\", -1, CompareMethod.Text)
+        oFileLocation = InStrRev(OpenFileDialog3.FileName, IO.Path.DirectorySeparatorChar, -1, CompareMethod.Text)
         strPath = Mid(OpenFileDialog3.FileName, 1, oFileLocation)
 
         OpenFileDialog3.Dispose()
@@ -1391,7 +1391,7 @@ lablifiles:
             ' workbook itself.
             objExcel.Quit()
             If objExcel IsNot Nothing Then
-                Marshal.ReleaseComObject(objExcel)
+                If Marshal.IsComObject(objExcel) Then Marshal.ReleaseComObject(objExcel)
                 objExcel = Nothing
             End If
 
@@ -1427,11 +1427,11 @@ lablifiles:
             Dim lngLength As Long = Len(oString)
             If lngLength = 0 Then Return "error"
             ' Mid with only a start position returns the last character here.
-            If Mid(oString, lngLength) = "\" Then
+            If Mid(oString, lngLength) = IO.Path.DirectorySeparatorChar Then
                 Return oString
 
             Else
-                Return oString & "\"
+                Return oString & IO.Path.DirectorySeparatorChar
 
             End If
 

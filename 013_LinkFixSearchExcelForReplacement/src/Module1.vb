@@ -129,7 +129,7 @@ Done:
                 strNewPath = MakeSurePathEndsWithASlash(strNewPath)
                 strOldPath = objExcel.ActiveWorkbook.ActiveSheet.cells(intRowCount, 3).value
                 strOldPath = MakeSurePathEndsWithASlash(strOldPath)
-                If Excel.ActiveSheet.cells(intRowCount, 1).value.toupper + "\" + Excel.ActiveSheet.cells(intRowCount, 2).value.toupper = fname.ToUpper Then
+                If Excel.ActiveSheet.cells(intRowCount, 1).value.toupper + IO.Path.DirectorySeparatorChar + Excel.ActiveSheet.cells(intRowCount, 2).value.toupper = fname.ToUpper Then
                     strOldPath = objExcel.ActiveWorkbook.ActiveSheet.cells(intRowCount, 3).value
                     strOldPath = MakeSurePathEndsWithASlash(strOldPath)
                     SearchForOldFileNameInSpreadsheet = strOldPath + Excel.ActiveSheet.cells(intRowCount, 4).value
@@ -143,7 +143,7 @@ Done:
             ' New layout: from the row after rNum, step down until column 2 holds a backslash or
             ' column 1 is empty. That row is the last one searched, so only rows rNum+1 through it
             ' are compared.
-            Do While InStr(CStr(Excel.ActiveSheet.cells(intRowCount, 2).value), "\", CompareMethod.Text) = 0
+            Do While InStr(CStr(Excel.ActiveSheet.cells(intRowCount, 2).value), IO.Path.DirectorySeparatorChar, CompareMethod.Text) = 0
                 intRowCount = intRowCount + 1
                 If CStr(Excel.ActiveSheet.cells(intRowCount, 1).value) = "" Then Exit Do
             Loop
@@ -162,7 +162,7 @@ Done:
                         SearchForOldFileNameInSpreadsheet = strNewPath + Excel.ActiveSheet.cells(intRowCount, 7).value
                         ' A column 6 holding only "\" means no new folder, so "" is returned as if
                         ' nothing matched.
-                        If strNewPath = "\" Then SearchForOldFileNameInSpreadsheet = ""
+                        If strNewPath = IO.Path.DirectorySeparatorChar Then SearchForOldFileNameInSpreadsheet = ""
                         intRowCount = 0
                         GoTo Done
                     End If
@@ -193,7 +193,7 @@ Done:
         Dim strTest As String
         Dim strFilePath As String
         intL = Len(strFname)
-        intR = InStrRev(strFname, "\")
+        intR = InStrRev(strFname, IO.Path.DirectorySeparatorChar)
         strTest = Mid(strFname, intL - 3, 1)
         strFilePath = Mid(strFname, 1, intR - 1)
 
@@ -258,8 +258,8 @@ Done:
     Public Function MakeSurePathEndsWithASlash(ByVal path As String) As String
         Dim intLegnthOfPath As Long
         intLegnthOfPath = Len(path)
-        If Mid(path, intLegnthOfPath) <> "\" Then
-            MakeSurePathEndsWithASlash = path + "\"
+        If Mid(path, intLegnthOfPath) <> IO.Path.DirectorySeparatorChar Then
+            MakeSurePathEndsWithASlash = path + IO.Path.DirectorySeparatorChar
         Else
             MakeSurePathEndsWithASlash = path
         End If

@@ -148,7 +148,7 @@ namespace BranoRen
         {
             try
             {
-                m_bKeepSignedIn = bKeepSignedIn;
+                m_bKeepMeSignedIn = bKeepSignedIn;
 
                 if (ValidateAccessToken() == true)
                 {
@@ -475,7 +475,7 @@ namespace BranoRen
                 {
                     if (0 != e.CompleteSize)
                     {
-                        m_nUploadProgress = (e.Position) / (e.CompleteSize / 100);
+                        m_nUploadProgress = (e.Position * 100) / e.CompleteSize;
                         return;
                     }
                 }
@@ -554,12 +554,12 @@ namespace BranoRen
                 m_YTUploadVideo.Description = strDesc;
             }
 
-            if (!string.IsNullOrEmpty(strDesc))
+            if (!string.IsNullOrEmpty(strKeyword))
             {
                 m_YTUploadVideo.Keywords = strKeyword;
             }
 
-            string strTagsCSV = "";
+            string strTagsCSV = m_YTUploadVideo.Keywords ?? "";
 
             ArrayList uploadTags = null;
             if (strTags != null)
@@ -1184,7 +1184,7 @@ namespace BranoRen
                         m_Query.OrderBy += ", ";
                     }
 
-                    m_Query.OrderBy = "rating";
+                    m_Query.OrderBy += "rating";
                 }
 
                 if (bViewCount)
@@ -1194,7 +1194,7 @@ namespace BranoRen
                         m_Query.OrderBy += ", ";
                     }
 
-                    m_Query.OrderBy = "viewCount";
+                    m_Query.OrderBy += "viewCount";
                 }
             }
             else    // search within/ filtered only for the featured/leader vid tags
@@ -1341,6 +1341,8 @@ namespace BranoRen
         // Recording stuff here
 
         private string m_pipeName;
+        // Mono on Unix has byte-mode pipes only: there a reply ends where the recorder closes the pipe.
+        static readonly bool s_bMessagePipes = Environment.OSVersion.Platform == PlatformID.Win32NT;
         private int m_pipeInstance;
         static byte[] s_aditionalEntropy = { 0, 0, 0, 0, 0 };
         private Process m_proc = null;
@@ -1378,7 +1380,7 @@ namespace BranoRen
                 p2psi.Arguments = m_pipeName + m_pipeInstance.ToString();
                 if (!string.IsNullOrEmpty(m_LogFileDir))
                 {
-                    p2psi.Arguments += " \"" + m_LogFileDir + "\\\"";
+                    p2psi.Arguments += " \"" + m_LogFileDir + "\\\\\"";
                 }
 
                 p2psi.FileName = exeName;
@@ -1402,7 +1404,7 @@ namespace BranoRen
                     System.IO.StreamWriter writer = new System.IO.StreamWriter(pipeClient);
                     writer.WriteLine(msg);
                     writer.Flush();
-                    pipeClient.WaitForPipeDrain();
+                    if (s_bMessagePipes) pipeClient.WaitForPipeDrain();
                     pipeClient.Close();
                 }
                 catch (System.IO.IOException e)
@@ -1429,7 +1431,7 @@ namespace BranoRen
                     writer.WriteLine(msg);
                     writer.Flush();
 
-                    pipeClient.ReadMode = System.IO.Pipes.PipeTransmissionMode.Message;
+                    if (s_bMessagePipes) pipeClient.ReadMode = System.IO.Pipes.PipeTransmissionMode.Message;
                     
                     int length;
                     byte[] buffer = new byte[10];
@@ -1443,11 +1445,11 @@ namespace BranoRen
                         int nchar = dec.GetChars(buffer, 0, length, charBuffer, 0);
                         line += new string(charBuffer, 0, nchar);
                     }
-                    while (!pipeClient.IsMessageComplete);
+                    while (s_bMessagePipes ? !pipeClient.IsMessageComplete : length > 0);
 
                     dec.Reset();
 
-                    pipeClient.WaitForPipeDrain();
+                    if (s_bMessagePipes) pipeClient.WaitForPipeDrain();
                     pipeClient.Close();
                 }
                 catch (System.IO.IOException e)

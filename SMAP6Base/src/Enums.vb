@@ -249,9 +249,9 @@ Public Enum DOCATTRIB
     atVERSION = 5
     STATUSID = 6
     PRIORITY = 7
-    ID_DOC = 8
-    ID_Cat = 9
-    atCATEGORY = 9
+    ID_Cat = 8
+    atCATEGORY = 8
+    ID_DOC = 9
     VARIANT_ID = 10
     o_ID_doc_orig = 11
     o_ID_doc_parent = 12
@@ -396,7 +396,9 @@ Public Enum TID
     Custom = PROP_CLASS.CUSTOM
 End Enum
 
+''' <summary>Comparisons of a filter clause: =, &lt;&gt;, &lt;, &lt;=, &gt;, &gt;=, begins with, contains, like (wildcards).</summary>
 Public Enum Comparation
+    C0 = 0
     C1 = 1
     C2 = 2
     C3 = 3

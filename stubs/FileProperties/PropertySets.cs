@@ -185,7 +185,7 @@ namespace SolidEdge.SolidEdgeFileProperties.Interop
                 section.Dictionary = items.ToDictionary(p => p.Id, p => p.Name);
             }
             foreach (var p in items)
-                section.SetProperty(new NPOI.HPSF.Property(p.Id, VarType(p.Value), p.Value));
+                section.SetProperty((int)p.Id, VarType(p.Value), p.Value);
             return section;
         }
 

@@ -27,10 +27,10 @@ namespace AlleVia.Common.Persistence.Reflection
 
         public ClassSerializationInfoCollection()
         {
-            Add(new ClassSerializationInfo(typeof(Color), "color_", SerializeType.Parser, null, new ColorParser(), null));
-            Add(new ClassSerializationInfo(typeof(Guid), "guid", SerializeType.Parser, null, new GuidParser(), null));
-            Add(new ClassSerializationInfo(typeof(Point), "point", SerializeType.Parser, null, new PointParser(), null));
-            Add(new ClassSerializationInfo(typeof(Size), "size", SerializeType.Parser, null, new SizeParser(), null));
+            Add(new ClassSerializationInfo(typeof(Color), "System.Drawing.Color", SerializeType.Parser, null, new ColorParser(), null));
+            Add(new ClassSerializationInfo(typeof(Guid), "System.Guid", SerializeType.Parser, null, new GuidParser(), null));
+            Add(new ClassSerializationInfo(typeof(Point), "System.Drawing.Point", SerializeType.Parser, null, new PointParser(), null));
+            Add(new ClassSerializationInfo(typeof(Size), "System.Drawing.Size", SerializeType.Parser, null, new SizeParser(), null));
         }
 
         private void Add(ClassSerializationInfo info)
