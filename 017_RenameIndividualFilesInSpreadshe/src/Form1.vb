@@ -56,7 +56,7 @@ Public Class Form1
 
         ' set the current directory to the file selected
         ' in order to make file copies easier
-        Index = InStrRev(TxtExcelSheetName.Text, "\", , CompareMethod.Text)
+        Index = InStrRev(TxtExcelSheetName.Text, IO.Path.DirectorySeparatorChar, , CompareMethod.Text)
         ' strpath keeps everything up to and including the last backslash, so "C:\data\list.xlsx"
         ' gives "C:\data\". With no backslash it is "".
         strpath = Mid(TxtExcelSheetName.Text, 1, Index)
@@ -178,7 +178,7 @@ Public Class Form1
 
         ' set the current directory to the file selected
         ' in order to copy the files to the appropriate location
-        Index = InStrRev(TxtExcelSheetName.Text, "\", , CompareMethod.Text)
+        Index = InStrRev(TxtExcelSheetName.Text, IO.Path.DirectorySeparatorChar, , CompareMethod.Text)
         strpath = Mid(TxtExcelSheetName.Text, 1, Index)
 
         ' Create the logfile to track all actions
@@ -207,7 +207,7 @@ Public Class Form1
             Exit Sub
         End Try
 
-        ExcelType = Type.GetTypeFromProgID("Excel.Application")
+        ExcelType = CreateObject("Excel.Application").GetType()
 
         If StartExcel(False) = False Then MsgBoxCustom("Could not create Excel") : End
         ' Open the specified excel file
@@ -481,7 +481,7 @@ Public Class Form1
 
                         ' Tried to implement storage wizard but it every time I add DWG or DXF nothing gets added???
                     ElseIf UCase(Mid(strOldFileName, Len(strOldFileName) - 3, Len(strOldFileName))) = ".DWG" Or UCase(Mid(strOldFileName, Len(strOldFileName) - 3, Len(strOldFileName))) = ".DXF" Then
-                        blnPropertiesApplied = AddNonStructuredStorageProperty(arrayPropertyNames, PropertyValuesInOrder, strOldFileNameWithPath)
+                        blnPropertiesApplied = AddNonStructuredStorageProperty(arrayPropertyNames, PropertyValuesInOrder, strNewFileNameWithPath)
 
                     Else
                         blnPropertiesApplied = AddNonSEProperty(arrayPropertyNames, PropertyValuesInOrder, strNewFileNameWithPath)
@@ -1279,13 +1279,13 @@ exitobjroutine:
             objFilePropertySets.Close()
 
             If SEProperties Is Nothing = False Then
-                Marshal.ReleaseComObject(SEProperties)
+                If Marshal.IsComObject(SEProperties) Then Marshal.ReleaseComObject(SEProperties)
             End If
             If SEProperties2 Is Nothing = False Then
-                Marshal.ReleaseComObject(SEProperties2)
+                If Marshal.IsComObject(SEProperties2) Then Marshal.ReleaseComObject(SEProperties2)
             End If
             If objFilePropertySets Is Nothing = False Then
-                Marshal.ReleaseComObject(objFilePropertySets)
+                If Marshal.IsComObject(objFilePropertySets) Then Marshal.ReleaseComObject(objFilePropertySets)
             End If
 
             ClearOutGarbage()
@@ -1346,7 +1346,7 @@ exitobjroutine:
     Public Function StartExcel(ByVal bln2007 As Boolean) As Boolean
 
         StartExcel = False
-        ExcelType = Type.GetTypeFromProgID("Excel.Application")
+        ExcelType = CreateObject("Excel.Application").GetType()
         Try
             ' An existing Excel instance is reused and never re-created. A new instance is created
             ' hidden.
@@ -1475,6 +1475,8 @@ exitobjroutine:
             ' The code below shows how more than one namespace may appear in the properties item.
 
             If propertyName.ToLower = "title" Then
+                ' Mono's package rewrites the core part from PackageProperties when it closes, so they are set too.
+                objPackage.PackageProperties.Title = propertyValue
                 '  handles WordTitleProperty, SETitleProperty
                 Try
 
@@ -1507,6 +1509,7 @@ exitobjroutine:
 
 
             If propertyName.ToLower = "subject" Then
+                objPackage.PackageProperties.Subject = propertyValue
                 ' handles WordSubjectProperty
                 Try
 
@@ -1536,6 +1539,7 @@ exitobjroutine:
             End If
 
             If propertyName.ToLower = "author" Then
+                objPackage.PackageProperties.Creator = propertyValue
                 ' handles WordAuthorProperty
                 Try
 
@@ -1569,6 +1573,7 @@ exitobjroutine:
             ' Category and keywords live in the cp namespace. Title, subject, creator and
             ' description live in dc.
             If propertyName.ToLower = "category" Then
+                objPackage.PackageProperties.Category = propertyValue
                 Try
 
                     ' handles WordCategoryProperty, SECategoryProperty
@@ -1598,6 +1603,7 @@ exitobjroutine:
             Else
             End If
             If propertyName.ToLower = "keywords" Then
+                objPackage.PackageProperties.Keywords = propertyValue
                 Try
 
                     ' handles WordKeywordsProperty, SEKeywordsProperty
@@ -1627,6 +1633,7 @@ exitobjroutine:
             End If
             ' Comments are stored as dc:description.
             If propertyName.ToLower = "comments" Then
+                objPackage.PackageProperties.Description = propertyValue
                 Try
 
                     ' handles WordCommentsProperty

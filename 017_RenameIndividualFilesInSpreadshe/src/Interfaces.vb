@@ -175,7 +175,7 @@ Friend Structure PropVariant
                 ' a Date or a String.
                 If Me.longValue > 0 Then Return DateTime.FromFileTime(Me.longValue) Else Return String.Empty
             Case VarEnum.VT_DATE
-                If Me.longValue > 0 Then Return DateTime.FromOADate(Me.longValue) Else Return String.Empty
+                If Me.doubleValue > 0 Then Return DateTime.FromOADate(Me.doubleValue) Else Return String.Empty
             Case VarEnum.VT_BOOL
                 ' Any nonzero low byte gives True. VARIANT_TRUE is -1, whose low byte is 255.
                 If Me.byteValue Then Return True Else Return False

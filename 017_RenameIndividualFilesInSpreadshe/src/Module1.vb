@@ -146,8 +146,8 @@ Module Module1
             MakeSurePathEndsWithASlash = ""
         Else
             lngPathLength = Len(path)
-            If Mid(path, lngPathLength) <> "\" Then
-                MakeSurePathEndsWithASlash = path & "\"
+            If Mid(path, lngPathLength) <> IO.Path.DirectorySeparatorChar Then
+                MakeSurePathEndsWithASlash = path & IO.Path.DirectorySeparatorChar
             Else
                 MakeSurePathEndsWithASlash = path
             End If
@@ -157,7 +157,7 @@ Module Module1
     ''' <summary>
     ''' Creates every missing folder on the path of the given file name, one level at a time from
     ''' the drive root. Returns True when the folder already existed or once the loop finishes. The
-    ''' first three characters are taken as the root, so the path must begin in the form "X:\".
+    ''' path root ("X:\" or "/") is taken as the starting point.
     ''' </summary>
     Public Function CreateDirectoryStructure(ByVal filename As String) As Boolean
         Dim intIndent As Integer
@@ -197,17 +197,17 @@ Module Module1
                 ' ends in a separator for the split below. Example: "C:\A\B" becomes "C:\A\B\",
                 ' the root is "C:\" and the remainder is "A\B\". The loop then creates "C:\A" and
                 ' "C:\A\B" and stops when no backslash is left.
-                strTemp = strTemp & "\"
+                strTemp = strTemp & IO.Path.DirectorySeparatorChar
                 strTempString = strTemp
                 ' This is seeded from the string that now ends in a backslash, so it is never zero
                 ' and the loop runs at least once.
-                lngStartPos = InStr(1, strTempString, "\", CompareMethod.Text)
+                lngStartPos = InStr(1, strTempString, IO.Path.DirectorySeparatorChar, CompareMethod.Text)
                 strTempString = strTemp
-                strTempString = Mid(strTempString, 4, Len(strTempString))
-                strPath = Mid(strTemp, 1, 3)
+                strTempString = Mid(strTempString, Len(IO.Path.GetPathRoot(strTemp)) + 1, Len(strTempString))
+                strPath = Mid(strTemp, 1, Len(IO.Path.GetPathRoot(strTemp)))
                 If Not (FSO.FolderExists(Mid(strTemp, 1, Len(strTemp) - 1))) Then
                     While Not lngStartPos = 0
-                        lngStartPos = InStr(1, strTempString, "\", CompareMethod.Text)
+                        lngStartPos = InStr(1, strTempString, IO.Path.DirectorySeparatorChar, CompareMethod.Text)
                         If lngStartPos = 0 Then
                             strFolderName = strTempString
 
@@ -227,12 +227,12 @@ Module Module1
                             MsgBoxCustom("could not create folder " & strTemp)
                         End If
                         If Not FSO.FolderExists(strPath & strFolderName) Then
-                            strPath = strPath & strFolderName & "\"
+                            strPath = strPath & strFolderName & IO.Path.DirectorySeparatorChar
 
                         Else
-                            strPath = strPath & strFolderName & "\"
+                            strPath = strPath & strFolderName & IO.Path.DirectorySeparatorChar
                         End If
-                        lngStartPos = InStr(1, strTempString, "\", CompareMethod.Text)
+                        lngStartPos = InStr(1, strTempString, IO.Path.DirectorySeparatorChar, CompareMethod.Text)
                         strFolderName = ""
                     End While
                 End If
@@ -277,7 +277,7 @@ Module Module1
         Dim strPeriod As String
 
         lngLength = Len(strFname)
-        lngEndPosition = InStrRev(strFname, "\")
+        lngEndPosition = InStrRev(strFname, IO.Path.DirectorySeparatorChar)
         strTempString = Mid(strFname, 1, lngEndPosition - 1)
         DetermineFilePath = Mid(strFname, 1, lngEndPosition - 1)
         Err.Clear()
@@ -310,7 +310,7 @@ Module Module1
         Dim strPeriod As String
 
         lngLength = Len(strFname)
-        lngEndPosition = InStrRev(strFname, "\")
+        lngEndPosition = InStrRev(strFname, IO.Path.DirectorySeparatorChar)
         strPeriod = Mid(strFname, lngLength - 3, 1)
         strTempString = Mid(strFname, 1, lngEndPosition - 1)
         RemoveFilePath = Mid(strFname, lngEndPosition + 1, Len(strFname))

@@ -205,7 +205,7 @@ Partial Public Class PropertySet
     ''' Adds a new Property to the PropertySet.
     ''' </summary>
     ''' <returns>The newly-added Property.</returns>
-    Public Function Add(ByVal name As String, ByVal value As Object) As [Property]
+    Public Overloads Function Add(ByVal name As String, ByVal value As Object) As [Property]
         'If the collection of properties has not been initialised
         'yet, then call the method to enumerate the properties.
         If Not m_initialised Then EnumerateProperties()

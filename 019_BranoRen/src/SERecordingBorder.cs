@@ -85,14 +85,16 @@ namespace BranoRen
 				IntPtr hwnd, hdc;
   				hwnd = this.Handle;
      			// DCX_WINDOW gives a DC for the whole window, frame included, so (0, 0) is the
-     			// outer window corner.
-     			hdc = GetDCEx(hwnd, System.IntPtr.Zero, DCX_CACHE | DCX_LOCKWINDOWUPDATE | DCX_WINDOW);
+     			// outer window corner. Mono has no user32, and there the X window is the client area alone.
+     			bool bUser32 = Environment.OSVersion.Platform == PlatformID.Win32NT;
+     			hdc = bUser32 ? GetDCEx(hwnd, System.IntPtr.Zero, DCX_CACHE | DCX_LOCKWINDOWUPDATE | DCX_WINDOW) : IntPtr.Zero;
      			
-     			using (Graphics g = Graphics.FromHdc(hdc))
+     			using (Graphics g = bUser32 ? Graphics.FromHdc(hdc) : Graphics.FromHwnd(hwnd))
      			{
      				// One less than the size, because DrawRectangle includes the right and bottom
      				// edges.
-     				System.Drawing.Rectangle rect = new Rectangle(0, 0, Width - 1, Height - 1);
+     				Size size = bUser32 ? Size : ClientSize;
+     				System.Drawing.Rectangle rect = new Rectangle(0, 0, size.Width - 1, size.Height - 1);
 	     			g.DrawRectangle(pen, rect);
      			}
 			}

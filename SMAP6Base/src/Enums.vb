@@ -276,35 +276,34 @@ Public Enum FILE_ID
     CAD_ID = 10
 End Enum
 
-''' <summary>CAD properties; 1 to 4 are the ones every document has.</summary>
+''' <summary>CAD properties; every document has 1 to 4 (item id, revision, name, section).</summary>
 Public Enum CAD_ID
     NO_CAD_ID = 0
     ITEM = 1
-    Cad_1 = 1
+    Cad_2 = 1
     ITEMREV = 2
-    Cad_2 = 2
+    Cad_3 = 2
     ITEMTITLE = 3
-    Cad_3 = 3
+    Cad_4 = 3
     ITEMSECTION = 4
-    Cad_4 = 4
     Herst_krz = 5
     Part_Number = 6
     Part_Type = 7
     CadParamText = 8
 End Enum
 
-''' <summary>Virtual properties (taken from the file system or the DB); 1 to 6 every document has.</summary>
+''' <summary>Virtual properties (file name, extension, user, file dates); every document has 1 to 6.</summary>
 Public Enum VIRTUAL_ID
     vcFILE_NAME = 1
     vcFILE_EXT = 2
-    vcFILE_CREATEDATE = 3
-    Date_создания = 3
-    vcFILE_ACCESSDATE = 4
-    Date_Приведения = 4
+    vID_OriginalDoc = 3
+    PID_FAI = 3
+    vcFILE_CREATEDATE = 4
+    Date_создания = 4
     vcFILE_CHANGEDATE = 5
     Date_Mod = 5
-    vID_OriginalDoc = 6
-    PID_FAI = 7
+    vcFILE_ACCESSDATE = 6
+    Date_Приведения = 6
 End Enum
 
 Public Enum CAD_TYPE

@@ -321,15 +321,3 @@ Public Interface I_Pager
 End Interface
 
 #End Region
-
-#Region " Streams "
-
-Public Interface I_LangStream
-    ReadOnly Property nLangID() As Language
-End Interface
-
-Public Interface I_PartStream
-    ReadOnly Property iPart() As Integer
-End Interface
-
-#End Region

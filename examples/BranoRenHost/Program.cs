@@ -53,9 +53,11 @@ static class Program
         record.Resume();
         Pump(1500);
         record.StopRecording();
+        Pump(1000);
         record.StartRecordingRegion(clips[1], 0, 0, 160, 120, 0, 0, (string)codec, (string)audioIn);
         Pump(1000);
         record.StopRecording();
+        Pump(1000);
         foreach (string clip in clips)
         {
             object[] size = null;

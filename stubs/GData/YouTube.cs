@@ -218,12 +218,11 @@ namespace Google.YouTube
             string id = Store.IdFromUri(feedUri);
             if (entry is Video video)
             {
-                Store.Update(id, v =>
+                return (T)(object)Video.FromStore(Store.Update(id, v =>
                 {
                     v.Elements("rating").Where(r => (string)r.Attribute("account") == account).Remove();
                     v.Add(new XElement("rating", new XAttribute("account", account), new XAttribute("value", video.YouTubeEntry.YtRating.Value)));
-                });
-                return (T)(object)Retrieve<Video>(feedUri);
+                }));
             }
             if (entry is Complaint complaint)
             {

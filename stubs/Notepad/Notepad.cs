@@ -17,11 +17,18 @@ namespace Notepad
             var text = new TextBox
             {
                 Multiline = true, ReadOnly = true, ScrollBars = ScrollBars.Both, WordWrap = false, Dock = DockStyle.Fill,
-                Font = new Font(FontFamily.GenericMonospace, 10), Text = File.Exists(file) ? File.ReadAllText(file) : ""
+                Font = new Font(FontFamily.GenericMonospace, 10), Text = File.Exists(file) ? Read(file) : ""
             };
             var form = new Form { Text = Path.GetFileName(file) + " - Notepad", Size = new Size(800, 600) };
             form.Controls.Add(text);
             Application.Run(form);
+        }
+
+        // The programs keep their logs open while they run, so the file is read shared.
+        static string Read(string file)
+        {
+            using (var reader = new StreamReader(new FileStream(file, FileMode.Open, FileAccess.Read, FileShare.ReadWrite | FileShare.Delete)))
+                return reader.ReadToEnd();
         }
     }
 }

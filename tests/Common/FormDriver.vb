@@ -34,6 +34,13 @@ Public Module FormDriver
         Return m.Invoke(form, args)
     End Function
 
+    ''' <summary>Puts every static field of a program module back to its default, as at a fresh start.</summary>
+    Public Sub ResetStatics(moduleType As Type)
+        For Each f In moduleType.GetFields(BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Static).Where(Function(x) Not x.IsLiteral AndAlso Not x.IsInitOnly)
+            f.SetValue(Nothing, If(f.FieldType.IsValueType, Activator.CreateInstance(f.FieldType), If(f.FieldType Is GetType(String), "", Nothing)))
+        Next
+    End Sub
+
     Public Function NewFolder() As String
         Dim d = Path.Combine(Path.GetTempPath(), "dataprep-" & Guid.NewGuid().ToString("N").Substring(0, 8))
         Directory.CreateDirectory(d)

@@ -15,7 +15,9 @@ Public Class LinkFixTests
     End Sub
 
     Private Sub Start(version As String)
+        ResetStatics(GetType(Form1).Assembly.GetType("LinkFixSearchExcelForReplacement.Module1"))
         d = NewFolder()
+        Environment.SetEnvironmentVariable("windir", AppDomain.CurrentDomain.BaseDirectory)
         Environment.SetEnvironmentVariable("SEINSTALL_VERSION", version & ".0.2.1")
         Environment.SetEnvironmentVariable("SEINSTALL_PATH", d)
         Environment.SetEnvironmentVariable("SEINSTALL_PARASOLID_MINOR", "1")
@@ -31,7 +33,6 @@ Public Class LinkFixTests
     Public Sub Finish()
         dialogs.Dispose()
         form.Dispose()
-        SetMember(GetType(Form1).Assembly.GetType("LinkFixSearchExcelForReplacement.Module1"), "fTextStream", Nothing)
     End Sub
 
     Private Sub Pick(dialog As String, handler As String, file As String)
@@ -56,4 +57,64 @@ Public Class LinkFixTests
         Assert.That(LinksOf(Path.Combine(d, "asm", "top.asm")), [Is].EqualTo(Expected()))
         Assert.That(dialogs.Messages, [Is].Empty)
     End Sub
+
+    Private Sub RenameSheet(ParamArray header As Object())
+        MakeBook(Path.Combine(d, "rename.xlsx"), "Unmanaged|Insight", New Object()() {header,
+            New Object() {Path.Combine(d, "parts", "old"), "bracket.par", Path.Combine(d, "parts", "new"), "bracket2.par"}})
+        Pick("OpenFileDialog1", "Button1_Click", Path.Combine(d, "rename.xlsx"))
+    End Sub
+
+    <Test>
+    Public Sub PreST_SummaryReportFile_RepointsListedFiles()
+        Start("20")
+        RenameSheet("Path", "Filename")
+        File.WriteAllText(Path.Combine(d, "BrokenLinkFiles_1.txt"), Path.Combine(d, "asm", "top.asm") & vbCrLf)
+        Pick("OpenFileDialog2", "Button6_Click", Path.Combine(d, "BrokenLinkFiles_1.txt"))
+        FormDriver.Handler(form, "Button2_Click")
+        Assert.That(LinksOf(Path.Combine(d, "asm", "top.asm")), [Is].EqualTo(Expected()))
+    End Sub
+
+    <Test>
+    Public Sub ST_BrokenLinksSheet_RepointsToAlternates()
+        Start("110")
+        MakeBook(Path.Combine(d, "analyze.xlsx"), "Teamcenter", New Object()() {New Object() {"Path"}}, "BrokenLinks", New Object()() {
+            New Object() {"#", "PARENT FILE PATH", "PARENT FILE NAME", "MISSING FILE PATH", "MISSING FILE NAME", "ALTERNATE FILE PATH", "ALTERNATE FILE NAME"},
+            New Object() {"1", Path.Combine(d, "asm"), "top.asm"},
+            New Object() {"2", "Missing File", Nothing, Path.Combine(d, "parts", "old"), "bracket.par", Path.Combine(d, "parts", "new"), "bracket2.par"}})
+        Pick("OpenFileDialog3", "Button7_Click", Path.Combine(d, "analyze.xlsx"))
+        Assert.That(DirectCast(Member(form, "CBXLSSheet"), ComboBox).Text, [Is].EqualTo("BrokenLinks"))
+        FormDriver.Handler(form, "Button2_Click")
+        Assert.That(LinksOf(Path.Combine(d, "asm", "top.asm")), [Is].EqualTo(Expected()))
+    End Sub
+
+    <Test>
+    Public Sub SheetWithoutFilenameHeader_GivesMessage()
+        Start("20")
+        RenameSheet("Path", "Name")
+        Pick("FolderBrowserDialog1", "Button3_Click", Path.Combine(d, "asm"))
+        FormDriver.Handler(form, "Button2_Click")
+        Assert.That(dialogs.Messages, Has.Some.StartsWith("Can not determine start location for old file names"))
+    End Sub
+
+    <Test>
+    Public Sub ViewLog_OpensTheLogInNotepad()
+        Start("20")
+        RenameSheet("Path", "Filename")
+        FormDriver.Handler(form, "Button5_Click")
+        Dim log = Directory.GetFiles(d, "LinkFixupAfterRename-*.log").Single()
+        Dim viewer = Process.GetProcesses().FirstOrDefault(Function(p) CommandLine(p).Contains("notepad.exe"))
+        Assert.That(viewer, [Is].Not.Null)
+        Assert.That(CommandLine(viewer), Does.Contain(Path.GetFileName(log).Split(" "c)(1)))
+        viewer.Kill()
+        Member(GetType(Form1).Assembly.GetType("LinkFixSearchExcelForReplacement.Module1"), "fTextStream").Close()
+        Assert.That(File.ReadAllText(log), Does.StartWith("Log created"))
+    End Sub
+
+    Private Shared Function CommandLine(p As Process) As String
+        Try
+            Return File.ReadAllText("/proc/" & p.Id & "/cmdline").Replace(ChrW(0), " ")
+        Catch
+            Return ""
+        End Try
+    End Function
 End Class
