@@ -57,14 +57,14 @@ Partial Public Class Form1
                 MsgBoxCustom("Errored out with following message " & ex.Message, MsgBoxStyle.OkOnly, "SE file open dialog")
                 ' Release before End so the COM reference is dropped; End stops the whole
                 ' application at once.
-                Marshal.ReleaseComObject(Me.ObjSEApp)
+                If Marshal.IsComObject(Me.ObjSEApp) Then Marshal.ReleaseComObject(Me.ObjSEApp)
                 Me.ObjSEApp = Nothing
                 End
             End Try
 
             ' Released right after the folder is read, so this form holds no reference to Solid
             ' Edge.
-            Marshal.ReleaseComObject(Me.ObjSEApp)
+            If Marshal.IsComObject(Me.ObjSEApp) Then Marshal.ReleaseComObject(Me.ObjSEApp)
             Me.ObjSEApp = Nothing
 
             Me.TxtFolder.Text = strFolder
@@ -86,8 +86,8 @@ Partial Public Class Form1
     End Sub
 
     Private Sub Form1_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
-        SEType = System.Type.GetTypeFromProgID("SolidEdge.Application")
-        RevMgrType = System.Type.GetTypeFromProgID("RevisionManager.Application")
+        SEType = CreateObject("SolidEdge.Application").GetType()
+        RevMgrType = CreateObject("RevisionManager.Application").GetType()
 
         ObjectCompare = New CaseInsensitiveComparer
 
@@ -131,7 +131,7 @@ Partial Public Class Form1
 
 
             ' Release the install data object as soon as the version numbers are read.
-            Marshal.ReleaseComObject(oSEInstallData)
+            If Marshal.IsComObject(oSEInstallData) Then Marshal.ReleaseComObject(oSEInstallData)
             oSEInstallData = Nothing
 
         Catch ex As Exception
@@ -307,7 +307,7 @@ Partial Public Class Form1
                 MsgBoxCustom("SolidEdge V18 or later must be installed.", MsgBoxStyle.Critical, Nothing)
                 Exit Function
             Else
-                Marshal.ReleaseComObject(oSEInstallData)
+                If Marshal.IsComObject(oSEInstallData) Then Marshal.ReleaseComObject(oSEInstallData)
             End If
 
         Catch ex As Exception
@@ -343,8 +343,8 @@ Partial Public Class Form1
 
             dwTempFolder = CInt(RegValue(RegistryHive.CurrentUser, "Software\Unigraphics Solutions\Solid Edge\Version " & strMajorVersion & "\DataPrep", "OptionForInput", True, dwFolderInput, False))
 
-            ' The read side maps dwATTInput to RBDryRunNewAtT, while WriteRegistrySettings writes
-            ' dwATTInput for RBSpecifyFolder. Any other stored value leaves both buttons as they
+            ' dwATTInput selects RBDryRunNewAtT and dwFolderInput RBSpecifyFolderNewAtT, as
+            ' WriteRegistrySettings stores them. Any other stored value leaves both buttons as they
             ' are.
             If dwTempFolder = dwATTInput Then
                 Me.RBDryRunNewAtT.Checked = True
@@ -404,7 +404,7 @@ Partial Public Class Form1
         If Me.RBSpecifyFolderNewAtT.Checked = True Then
             RegValue(RegistryHive.CurrentUser, "Software\Unigraphics Solutions\Solid Edge\Version " & strMajorVersion & "\DataPrep", "OptionForInput", True, dwFolderInput, True)
 
-        ElseIf Me.RBSpecifyFolder.Checked = True Then
+        ElseIf Me.RBDryRunNewAtT.Checked = True Then
             RegValue(RegistryHive.CurrentUser, "Software\Unigraphics Solutions\Solid Edge\Version " & strMajorVersion & "\DataPrep", "OptionForInput", True, dwATTInput, True)
 
         End If

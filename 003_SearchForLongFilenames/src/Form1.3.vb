@@ -838,37 +838,37 @@ Partial Public Class Form1
                         "AC" & CStr(intFileNameCount + 2)).Select()
                 ElseIf intNumberOfColumnsUsedInSpreadsheet = 29 Then
                     objExcel.Range("A" & CStr(intHeaderRow + 1) & ":" &
-                        "AD" & CStr(intFileNameCount + 2)).Select()
+                        "AC" & CStr(intFileNameCount + 2)).Select()
                 ElseIf intNumberOfColumnsUsedInSpreadsheet = 30 Then
                     objExcel.Range("A" & CStr(intHeaderRow + 1) & ":" &
-                        "AE" & CStr(intFileNameCount + 2)).Select()
+                        "AD" & CStr(intFileNameCount + 2)).Select()
                 ElseIf intNumberOfColumnsUsedInSpreadsheet = 31 Then
                     objExcel.Range("A" & CStr(intHeaderRow + 1) & ":" &
-                        "AF" & CStr(intFileNameCount + 2)).Select()
+                        "AE" & CStr(intFileNameCount + 2)).Select()
                 ElseIf intNumberOfColumnsUsedInSpreadsheet = 32 Then
                     objExcel.Range("A" & CStr(intHeaderRow + 1) & ":" &
-                        "AG" & CStr(intFileNameCount + 2)).Select()
+                        "AF" & CStr(intFileNameCount + 2)).Select()
                 ElseIf intNumberOfColumnsUsedInSpreadsheet = 33 Then
                     objExcel.Range("A" & CStr(intHeaderRow + 1) & ":" &
-                        "AH" & CStr(intFileNameCount + 2)).Select()
+                        "AG" & CStr(intFileNameCount + 2)).Select()
                 ElseIf intNumberOfColumnsUsedInSpreadsheet = 34 Then
                     objExcel.Range("A" & CStr(intHeaderRow + 1) & ":" &
-                        "AI" & CStr(intFileNameCount + 2)).Select()
+                        "AH" & CStr(intFileNameCount + 2)).Select()
                 ElseIf intNumberOfColumnsUsedInSpreadsheet = 35 Then
                     objExcel.Range("A" & CStr(intHeaderRow + 1) & ":" &
-                        "AJ" & CStr(intFileNameCount + 2)).Select()
+                        "AI" & CStr(intFileNameCount + 2)).Select()
                 ElseIf intNumberOfColumnsUsedInSpreadsheet = 36 Then
                     objExcel.Range("A" & CStr(intHeaderRow + 1) & ":" &
-                        "AK" & CStr(intFileNameCount + 2)).Select()
+                        "AJ" & CStr(intFileNameCount + 2)).Select()
                 ElseIf intNumberOfColumnsUsedInSpreadsheet = 37 Then
                     objExcel.Range("A" & CStr(intHeaderRow + 1) & ":" &
-                        "AL" & CStr(intFileNameCount + 2)).Select()
+                        "AK" & CStr(intFileNameCount + 2)).Select()
                 ElseIf intNumberOfColumnsUsedInSpreadsheet = 38 Then
                     objExcel.Range("A" & CStr(intHeaderRow + 1) & ":" &
-                        "AM" & CStr(intFileNameCount + 2)).Select()
+                        "AL" & CStr(intFileNameCount + 2)).Select()
                 ElseIf intNumberOfColumnsUsedInSpreadsheet = 39 Then
                     objExcel.Range("A" & CStr(intHeaderRow + 1) & ":" &
-                        "AN" & CStr(intFileNameCount + 2)).Select()
+                        "AM" & CStr(intFileNameCount + 2)).Select()
 
                 ElseIf intNumberOfColumnsUsedInSpreadsheet = 40 Then
                     objExcel.Range("A" & CStr(intHeaderRow + 1) & ":" &
@@ -982,11 +982,11 @@ Partial Public Class Form1
 
         ' Drops this program's COM references to the workbook and Excel before memory cleanup.
         If Not objActiveExcelSheet Is Nothing Then
-            Marshal.ReleaseComObject(objActiveExcelSheet)
+            If Marshal.IsComObject(objActiveExcelSheet) Then Marshal.ReleaseComObject(objActiveExcelSheet)
             objActiveExcelSheet = Nothing
         End If
         If Not objExcel Is Nothing Then
-            Marshal.ReleaseComObject(objExcel)
+            If Marshal.IsComObject(objExcel) Then Marshal.ReleaseComObject(objExcel)
             objExcel = Nothing
         End If
         CleanUpMemory()

@@ -30,7 +30,7 @@ Partial Public Class Form1
         End If
 
         If RBNonManaged.Checked = True Then
-            intstartposit = InStrRev(fname, "\", , CompareMethod.Text)
+            intstartposit = InStrRev(fname, IO.Path.DirectorySeparatorChar, , CompareMethod.Text)
 
             If intstartposit <> 0 Then
                 ParseFileName = Mid(fname, intstartposit + 1, Len(fname))
@@ -288,39 +288,39 @@ Partial Public Class Form1
                                         ' Release each COM wrapper until its count reaches zero,
                                         ' so the file's property stream is closed before the next
                                         ' file is opened.
-                                        While System.Runtime.InteropServices.Marshal.ReleaseComObject( _
+                                        While Marshal.IsComObject(oProperty) AndAlso System.Runtime.InteropServices.Marshal.ReleaseComObject( _
                                             oProperty) > 0
                                         End While
                                         oProperty = Nothing
                                     End If
 
                                     If Not oPropSet Is Nothing Then
-                                        While System.Runtime.InteropServices.Marshal.ReleaseComObject( _
+                                        While Marshal.IsComObject(oPropSet) AndAlso System.Runtime.InteropServices.Marshal.ReleaseComObject( _
                                             oPropSet) > 0
                                         End While
                                         oPropSet = Nothing
                                     End If
 
                                     If Not propertySets Is Nothing Then
-                                        While System.Runtime.InteropServices.Marshal.ReleaseComObject( _
+                                        While Marshal.IsComObject(propertySets) AndAlso System.Runtime.InteropServices.Marshal.ReleaseComObject( _
                                             propertySets) > 0
                                         End While
                                         propertySets = Nothing
                                     End If
 
                                     If Not oProperty Is Nothing Then
-                                        Marshal.ReleaseComObject(oProperty)
+                                        If Marshal.IsComObject(oProperty) Then Marshal.ReleaseComObject(oProperty)
                                         oProperty = Nothing
                                     End If
 
 
                                     If Not oPropSet Is Nothing Then
-                                        Marshal.ReleaseComObject(oPropSet)
+                                        If Marshal.IsComObject(oPropSet) Then Marshal.ReleaseComObject(oPropSet)
                                         oPropSet = Nothing
                                     End If
 
                                     If Not propertySets Is Nothing Then
-                                        Marshal.ReleaseComObject(propertySets)
+                                        If Marshal.IsComObject(propertySets) Then Marshal.ReleaseComObject(propertySets)
                                         propertySets = Nothing
                                     End If
 
@@ -342,7 +342,7 @@ Partial Public Class Form1
                             End If
                         Finally
                             If Not oProperty Is Nothing Then
-                                While System.Runtime.InteropServices.Marshal.ReleaseComObject( _
+                                While Marshal.IsComObject(oProperty) AndAlso System.Runtime.InteropServices.Marshal.ReleaseComObject( _
                                     oProperty) > 0
                                 End While
                                 oProperty = Nothing
@@ -355,38 +355,38 @@ Partial Public Class Form1
             PullSEPropertyFromFile = ("ERROR")
         Finally
             If Not oProperty Is Nothing Then
-                While System.Runtime.InteropServices.Marshal.ReleaseComObject( _
+                While Marshal.IsComObject(oProperty) AndAlso System.Runtime.InteropServices.Marshal.ReleaseComObject( _
                     oProperty) > 0
                 End While
                 oProperty = Nothing
             End If
             If Not oPropSet Is Nothing Then
-                While System.Runtime.InteropServices.Marshal.ReleaseComObject( _
+                While Marshal.IsComObject(oPropSet) AndAlso System.Runtime.InteropServices.Marshal.ReleaseComObject( _
                     oPropSet) > 0
                 End While
                 oPropSet = Nothing
             End If
 
             If Not propertySets Is Nothing Then
-                While System.Runtime.InteropServices.Marshal.ReleaseComObject( _
+                While Marshal.IsComObject(propertySets) AndAlso System.Runtime.InteropServices.Marshal.ReleaseComObject( _
                     propertySets) > 0
                 End While
                 propertySets = Nothing
             End If
 
             If Not oProperty Is Nothing Then
-                Marshal.ReleaseComObject(oProperty)
+                If Marshal.IsComObject(oProperty) Then Marshal.ReleaseComObject(oProperty)
                 oProperty = Nothing
             End If
 
 
             If Not oPropSet Is Nothing Then
-                Marshal.ReleaseComObject(oPropSet)
+                If Marshal.IsComObject(oPropSet) Then Marshal.ReleaseComObject(oPropSet)
                 oPropSet = Nothing
             End If
 
             If Not propertySets Is Nothing Then
-                Marshal.ReleaseComObject(propertySets)
+                If Marshal.IsComObject(propertySets) Then Marshal.ReleaseComObject(propertySets)
                 propertySets = Nothing
             End If
         End Try
@@ -408,7 +408,7 @@ Partial Public Class Form1
         'This function creates an instance of excel
 
         'make early binding a little cleaner
-        ExcelType = Type.GetTypeFromProgID("Excel.Application")
+        ExcelType = CreateObject("Excel.Application").GetType()
 
         Try
             ' An existing instance is reused. Excel is created from its ProgID, so whichever
@@ -467,7 +467,7 @@ Partial Public Class Form1
 
         If RBNonManaged.Checked = True Then
 
-            intstartposit = InStrRev(fname, "\", , CompareMethod.Text)
+            intstartposit = InStrRev(fname, IO.Path.DirectorySeparatorChar, , CompareMethod.Text)
 
             If intstartposit <> 0 Then
                 ParsePath = Mid(fname, 1, intstartposit - 1)
@@ -560,7 +560,7 @@ Partial Public Class Form1
         Dim sPath As String = Application.ExecutablePath
         Dim i As Integer = 0
         ' The trailing backslash is kept. For example, "C:\Tools\x.exe" gives "C:\Tools\".
-        i = InStrRev(sPath, "\", , CompareMethod.Text)
+        i = InStrRev(sPath, IO.Path.DirectorySeparatorChar, , CompareMethod.Text)
         If i <> 0 Then
             sPath = Mid(sPath, 1, i)
         End If

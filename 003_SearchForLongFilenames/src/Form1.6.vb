@@ -70,7 +70,7 @@ Partial Public Class Form1
                         If Not my_properties Is Nothing Then
                             ' ReleaseComObject returns the remaining reference count, so the loop
                             ' runs until it reaches zero.
-                            While System.Runtime.InteropServices.Marshal.ReleaseComObject(my_properties) > 0
+                            While System.Runtime.InteropServices.Marshal.IsComObject(my_properties) AndAlso System.Runtime.InteropServices.Marshal.ReleaseComObject(my_properties) > 0
                             End While
 
                             my_properties = Nothing
@@ -273,7 +273,7 @@ Partial Public Class Form1
     End Function
 
 
-    Private Sub CBCrawlLinks_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub CBCrawlLinks_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CBCrawlLinks.CheckedChanged
 
         ' The same-name draft option can only be used while link crawling is on.
         If CBCrawlLinks.Checked Then

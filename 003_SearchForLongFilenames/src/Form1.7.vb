@@ -33,7 +33,7 @@ Partial Public Class Form1
 
             Try
                 FileOpenBox = ObjSEApp.GetSaveAsFileName(0, 0, theFilter, strInitDirectory)
-                FileOpenBox = ObjSEApp.GetOpenFileName(SolidEdge.Framework.Interop.LinksUpdateOption.seSkipLinks, strDummyString, SolidEdge.Framework.Interop.DocumentAccess.seDocumentReadOnly, SolidEdge.Framework.Interop.NotifyOption.seAlertCritical, strNothing)
+                FileOpenBox = ObjSEApp.GetOpenFileName(0, strDummyString, 0, 3, strNothing)
                 ' Only this last result is kept and shown in TxtFolder.
                 FileOpenBox = ObjSEApp.GetDirectoryName
             Catch ex As Exception
@@ -41,11 +41,11 @@ Partial Public Class Form1
                 ErrorException = ex
                 ' On failure the COM object is released and the whole application ends.
                 Call MsgBoxCustom("Errored out with following message " & ErrorException.Message, MsgBoxStyle.OkOnly, "SE file open dialog")
-                Marshal.ReleaseComObject(ObjSEApp)
+                If Marshal.IsComObject(ObjSEApp) Then Marshal.ReleaseComObject(ObjSEApp)
                 ObjSEApp = Nothing
                 End
             End Try
-            Marshal.ReleaseComObject(ObjSEApp)
+            If Marshal.IsComObject(ObjSEApp) Then Marshal.ReleaseComObject(ObjSEApp)
             ObjSEApp = Nothing
             TxtFolder.Text = FileOpenBox
         End If
@@ -111,7 +111,7 @@ Partial Public Class Form1
                     Call MsgBoxCustom("SolidEdge V18 or later must be installed.", MsgBoxStyle.Critical)
                     Return
                 End If
-                Marshal.ReleaseComObject(obj)
+                If Marshal.IsComObject(obj) Then Marshal.ReleaseComObject(obj)
 
             Catch ex As Exception
                 Call MsgBoxCustom("Error creating Solid Edge info object.", MsgBoxStyle.Critical)

@@ -67,7 +67,7 @@ Module Module1
             End If
             ' Reached only after the window has closed, so the install object is held for the
             ' whole session.
-            System.Runtime.InteropServices.Marshal.ReleaseComObject(seInstallObject)
+            If System.Runtime.InteropServices.Marshal.IsComObject(seInstallObject) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(seInstallObject)
             seInstallObject = Nothing
         Catch ex As Exception
             'shouldn't run into this error, but just in case

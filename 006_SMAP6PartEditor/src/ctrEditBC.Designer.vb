@@ -49,7 +49,7 @@ Partial Class ctrEditBC
         Me.chkBC.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.chkBC.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
         Me.chkBC.Location = New System.Drawing.Point(8, 8)
-        Me.lrEditBC.SetLRSable(Me.chkBC, AlleVia.Common.LRSOption.Font)
+        Me.lrEditBC.SetLRSable(Me.chkBC, AlleVia.Common.LRSOption.Yes)
         Me.chkBC.Name = "chkBC"
         Me.chkBC.Size = New System.Drawing.Size(388, 20)
         Me.chkBC.TabIndex = 16
@@ -59,7 +59,7 @@ Partial Class ctrEditBC
         '
         Me.lblBCType.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
         Me.lblBCType.Location = New System.Drawing.Point(8, 32)
-        Me.lrEditBC.SetLRSable(Me.lblBCType, AlleVia.Common.LRSOption.Font)
+        Me.lrEditBC.SetLRSable(Me.lblBCType, AlleVia.Common.LRSOption.Yes)
         Me.lblBCType.Name = "lblBCType"
         Me.lblBCType.Size = New System.Drawing.Size(132, 16)
         Me.lblBCType.TabIndex = 15
@@ -72,7 +72,7 @@ Partial Class ctrEditBC
         Me.cmbBCType.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
         Me.cmbBCType.ItemHeight = 13
         Me.cmbBCType.Location = New System.Drawing.Point(144, 28)
-        Me.lrEditBC.SetLRSable(Me.cmbBCType, AlleVia.Common.LRSOption.Items)
+        Me.lrEditBC.SetLRSable(Me.cmbBCType, AlleVia.Common.LRSOption.Break)
         Me.cmbBCType.Name = "cmbBCType"
         Me.cmbBCType.Size = New System.Drawing.Size(164, 21)
         Me.cmbBCType.TabIndex = 14
@@ -88,7 +88,7 @@ Partial Class ctrEditBC
         '
         Me.lblPartType.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
         Me.lblPartType.Location = New System.Drawing.Point(8, 60)
-        Me.lrEditBC.SetLRSable(Me.lblPartType, AlleVia.Common.LRSOption.Font)
+        Me.lrEditBC.SetLRSable(Me.lblPartType, AlleVia.Common.LRSOption.Yes)
         Me.lblPartType.Name = "lblPartType"
         Me.lblPartType.Size = New System.Drawing.Size(132, 16)
         Me.lblPartType.TabIndex = 20
@@ -101,7 +101,7 @@ Partial Class ctrEditBC
         Me.cmbPartType.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
         Me.cmbPartType.ItemHeight = 13
         Me.cmbPartType.Location = New System.Drawing.Point(144, 56)
-        Me.lrEditBC.SetLRSable(Me.cmbPartType, AlleVia.Common.LRSOption.Items)
+        Me.lrEditBC.SetLRSable(Me.cmbPartType, AlleVia.Common.LRSOption.Break)
         Me.cmbPartType.Name = "cmbPartType"
         Me.cmbPartType.Size = New System.Drawing.Size(164, 21)
         Me.cmbPartType.TabIndex = 19
@@ -123,7 +123,7 @@ Partial Class ctrEditBC
         Me.tlpPartType.Controls.Add(Me.lblDot2, 3, 0)
         Me.tlpPartType.Enabled = False
         Me.tlpPartType.Location = New System.Drawing.Point(142, 53)
-        Me.lrEditBC.SetLRSable(Me.tlpPartType, AlleVia.Common.LRSOption.Font)
+        Me.lrEditBC.SetLRSable(Me.tlpPartType, AlleVia.Common.LRSOption.Yes)
         Me.tlpPartType.Name = "tlpPartType"
         Me.tlpPartType.RowCount = 1
         Me.tlpPartType.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
@@ -138,7 +138,7 @@ Partial Class ctrEditBC
         Me.cmbPT2.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
         Me.cmbPT2.ItemHeight = 13
         Me.cmbPT2.Location = New System.Drawing.Point(131, 3)
-        Me.lrEditBC.SetLRSable(Me.cmbPT2, AlleVia.Common.LRSOption.None)
+        Me.lrEditBC.SetLRSable(Me.cmbPT2, AlleVia.Common.LRSOption.No)
         Me.cmbPT2.Name = "cmbPT2"
         Me.cmbPT2.Size = New System.Drawing.Size(107, 21)
         Me.cmbPT2.TabIndex = 24
@@ -150,7 +150,7 @@ Partial Class ctrEditBC
         Me.cmbPT1.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
         Me.cmbPT1.ItemHeight = 13
         Me.cmbPT1.Location = New System.Drawing.Point(3, 3)
-        Me.lrEditBC.SetLRSable(Me.cmbPT1, AlleVia.Common.LRSOption.None)
+        Me.lrEditBC.SetLRSable(Me.cmbPT1, AlleVia.Common.LRSOption.No)
         Me.cmbPT1.Name = "cmbPT1"
         Me.cmbPT1.Size = New System.Drawing.Size(107, 21)
         Me.cmbPT1.TabIndex = 15
@@ -161,7 +161,7 @@ Partial Class ctrEditBC
         Me.lblDot1.Dock = System.Windows.Forms.DockStyle.Fill
         Me.lblDot1.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.lblDot1.Location = New System.Drawing.Point(116, 0)
-        Me.lrEditBC.SetLRSable(Me.lblDot1, AlleVia.Common.LRSOption.None)
+        Me.lrEditBC.SetLRSable(Me.lblDot1, AlleVia.Common.LRSOption.No)
         Me.lblDot1.Name = "lblDot1"
         Me.lblDot1.Size = New System.Drawing.Size(9, 27)
         Me.lblDot1.TabIndex = 22
@@ -175,7 +175,7 @@ Partial Class ctrEditBC
         Me.cmbPT3.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
         Me.cmbPT3.ItemHeight = 13
         Me.cmbPT3.Location = New System.Drawing.Point(259, 3)
-        Me.lrEditBC.SetLRSable(Me.cmbPT3, AlleVia.Common.LRSOption.None)
+        Me.lrEditBC.SetLRSable(Me.cmbPT3, AlleVia.Common.LRSOption.No)
         Me.cmbPT3.Name = "cmbPT3"
         Me.cmbPT3.Size = New System.Drawing.Size(108, 21)
         Me.cmbPT3.TabIndex = 25
@@ -186,7 +186,7 @@ Partial Class ctrEditBC
         Me.lblDot2.Dock = System.Windows.Forms.DockStyle.Fill
         Me.lblDot2.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.lblDot2.Location = New System.Drawing.Point(244, 0)
-        Me.lrEditBC.SetLRSable(Me.lblDot2, AlleVia.Common.LRSOption.None)
+        Me.lrEditBC.SetLRSable(Me.lblDot2, AlleVia.Common.LRSOption.No)
         Me.lblDot2.Name = "lblDot2"
         Me.lblDot2.Size = New System.Drawing.Size(9, 27)
         Me.lblDot2.TabIndex = 23
@@ -197,7 +197,7 @@ Partial Class ctrEditBC
         '
         Me.btnShowHelp.Image = Global.SMAP6.PartEditor.My.Resources.Resources.Info_16
         Me.btnShowHelp.Location = New System.Drawing.Point(419, 2)
-        Me.lrEditBC.SetLRSable(Me.btnShowHelp, AlleVia.Common.LRSOption.None)
+        Me.lrEditBC.SetLRSable(Me.btnShowHelp, AlleVia.Common.LRSOption.No)
         Me.btnShowHelp.Name = "btnShowHelp"
         Me.btnShowHelp.Size = New System.Drawing.Size(24, 24)
         Me.btnShowHelp.TabIndex = 18
@@ -214,7 +214,7 @@ Partial Class ctrEditBC
         Me.fxgBC.ColumnInfo = "2,0,0,0,0,90,Columns:0{Width:122;}" & Global.Microsoft.VisualBasic.ChrW(9) & "1{Width:124;}" & Global.Microsoft.VisualBasic.ChrW(9)
         Me.fxgBC.ExtendLastCol = True
         Me.fxgBC.Location = New System.Drawing.Point(0, 85)
-        Me.lrEditBC.SetLRSable(Me.fxgBC, AlleVia.Common.LRSOption.Font)
+        Me.lrEditBC.SetLRSable(Me.fxgBC, AlleVia.Common.LRSOption.Yes)
         Me.fxgBC.Name = "fxgBC"
         Me.fxgBC.Rows.Count = 1
         Me.fxgBC.Rows.DefaultSize = 17
@@ -233,7 +233,7 @@ Partial Class ctrEditBC
         Me.Controls.Add(Me.lblBCType)
         Me.Controls.Add(Me.cmbBCType)
         Me.Controls.Add(Me.tlpPartType)
-        Me.lrEditBC.SetLRSable(Me, AlleVia.Common.LRSOption.Font)
+        Me.lrEditBC.SetLRSable(Me, AlleVia.Common.LRSOption.Yes)
         Me.Name = "ctrEditBC"
         Me.Size = New System.Drawing.Size(517, 286)
         CType(Me.lrEditBC, System.ComponentModel.ISupportInitialize).EndInit()

@@ -48,7 +48,7 @@ Partial Class ctrEditPiping
         '
         Me.chkPiping.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.chkPiping.Location = New System.Drawing.Point(8, 7)
-        Me.lrEditPiping.SetLRSable(Me.chkPiping, AlleVia.Common.LRSOption.lrsUseUseParentFont)
+        Me.lrEditPiping.SetLRSable(Me.chkPiping, AlleVia.Common.LRSOption.Yes)
         Me.chkPiping.Name = "chkPiping"
         Me.chkPiping.Size = New System.Drawing.Size(376, 21)
         Me.chkPiping.TabIndex = 17
@@ -58,7 +58,7 @@ Partial Class ctrEditPiping
         '
         Me.nudCSCount.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.nudCSCount.Location = New System.Drawing.Point(389, 29)
-        Me.lrEditPiping.SetLRSable(Me.nudCSCount, AlleVia.Common.LRSOption.lrsUseUseParentFont)
+        Me.lrEditPiping.SetLRSable(Me.nudCSCount, AlleVia.Common.LRSOption.Yes)
         Me.nudCSCount.Name = "nudCSCount"
         Me.nudCSCount.ReadOnly = True
         Me.nudCSCount.Size = New System.Drawing.Size(52, 20)
@@ -68,7 +68,7 @@ Partial Class ctrEditPiping
         'lblCSCount
         '
         Me.lblCSCount.Location = New System.Drawing.Point(304, 32)
-        Me.lrEditPiping.SetLRSable(Me.lblCSCount, AlleVia.Common.LRSOption.lrsUseUseParentFont)
+        Me.lrEditPiping.SetLRSable(Me.lblCSCount, AlleVia.Common.LRSOption.Yes)
         Me.lblCSCount.Name = "lblCSCount"
         Me.lblCSCount.Size = New System.Drawing.Size(80, 16)
         Me.lblCSCount.TabIndex = 15
@@ -77,7 +77,7 @@ Partial Class ctrEditPiping
         'lblCoordSystem
         '
         Me.lblCoordSystem.Location = New System.Drawing.Point(8, 32)
-        Me.lrEditPiping.SetLRSable(Me.lblCoordSystem, AlleVia.Common.LRSOption.lrsUseUseParentFont)
+        Me.lrEditPiping.SetLRSable(Me.lblCoordSystem, AlleVia.Common.LRSOption.Yes)
         Me.lblCoordSystem.Name = "lblCoordSystem"
         Me.lblCoordSystem.Size = New System.Drawing.Size(132, 16)
         Me.lblCoordSystem.TabIndex = 14
@@ -88,7 +88,7 @@ Partial Class ctrEditPiping
         Me.cmbCS.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cmbCS.Enabled = False
         Me.cmbCS.Location = New System.Drawing.Point(144, 28)
-        Me.lrEditPiping.SetLRSable(Me.cmbCS, AlleVia.Common.LRSOption.lrsUseMaskedParentLocation)
+        Me.lrEditPiping.SetLRSable(Me.cmbCS, AlleVia.Common.LRSOption.Break)
         Me.cmbCS.Name = "cmbCS"
         Me.cmbCS.Size = New System.Drawing.Size(152, 21)
         Me.cmbCS.TabIndex = 13
@@ -104,7 +104,7 @@ Partial Class ctrEditPiping
         '
         Me.btnShowHelp.Image = Global.SMAP6.PartEditor.My.Resources.Resources.Info_16
         Me.btnShowHelp.Location = New System.Drawing.Point(419, 2)
-        Me.lrEditPiping.SetLRSable(Me.btnShowHelp, AlleVia.Common.LRSOption.lrsIgnore)
+        Me.lrEditPiping.SetLRSable(Me.btnShowHelp, AlleVia.Common.LRSOption.No)
         Me.btnShowHelp.Name = "btnShowHelp"
         Me.btnShowHelp.Size = New System.Drawing.Size(24, 24)
         Me.btnShowHelp.TabIndex = 19
@@ -121,7 +121,7 @@ Partial Class ctrEditPiping
         Me.fxgPiping.ColumnInfo = "2,0,0,0,0,90,Columns:0{Width:122;}" & Global.Microsoft.VisualBasic.ChrW(9) & "1{Width:124;}" & Global.Microsoft.VisualBasic.ChrW(9)
         Me.fxgPiping.ExtendLastCol = True
         Me.fxgPiping.Location = New System.Drawing.Point(0, 85)
-        Me.lrEditPiping.SetLRSable(Me.fxgPiping, AlleVia.Common.LRSOption.lrsUseUseParentFont)
+        Me.lrEditPiping.SetLRSable(Me.fxgPiping, AlleVia.Common.LRSOption.Yes)
         Me.fxgPiping.Name = "fxgPiping"
         Me.fxgPiping.Rows.Count = 1
         Me.fxgPiping.Rows.DefaultSize = 17
@@ -134,7 +134,7 @@ Partial Class ctrEditPiping
         '
         Me.lblPartType.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
         Me.lblPartType.Location = New System.Drawing.Point(8, 60)
-        Me.lrEditPiping.SetLRSable(Me.lblPartType, AlleVia.Common.LRSOption.lrsUseUseParentFont)
+        Me.lrEditPiping.SetLRSable(Me.lblPartType, AlleVia.Common.LRSOption.Yes)
         Me.lblPartType.Name = "lblPartType"
         Me.lblPartType.Size = New System.Drawing.Size(132, 16)
         Me.lblPartType.TabIndex = 22
@@ -147,7 +147,7 @@ Partial Class ctrEditPiping
         Me.cmbPartType.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
         Me.cmbPartType.ItemHeight = 13
         Me.cmbPartType.Location = New System.Drawing.Point(144, 56)
-        Me.lrEditPiping.SetLRSable(Me.cmbPartType, AlleVia.Common.LRSOption.lrsUseMaskedParentLocation)
+        Me.lrEditPiping.SetLRSable(Me.cmbPartType, AlleVia.Common.LRSOption.Break)
         Me.cmbPartType.Name = "cmbPartType"
         Me.cmbPartType.Size = New System.Drawing.Size(152, 21)
         Me.cmbPartType.TabIndex = 21
@@ -163,7 +163,7 @@ Partial Class ctrEditPiping
         Me.Controls.Add(Me.lblCSCount)
         Me.Controls.Add(Me.lblCoordSystem)
         Me.Controls.Add(Me.cmbCS)
-        Me.lrEditPiping.SetLRSable(Me, AlleVia.Common.LRSOption.lrsUseUseParentFont)
+        Me.lrEditPiping.SetLRSable(Me, AlleVia.Common.LRSOption.Yes)
         Me.Name = "ctrEditPiping"
         Me.Size = New System.Drawing.Size(448, 268)
         CType(Me.nudCSCount, System.ComponentModel.ISupportInitialize).EndInit()

@@ -74,7 +74,7 @@ Partial Class ctrEditStreamHeader
         '
         Me.dtpDate.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.dtpDate.Location = New System.Drawing.Point(284, 200)
-        Me.lrEditStreamHeader.SetLRSable(Me.dtpDate, AlleVia.Common.LRSOption.LocationOption)
+        Me.lrEditStreamHeader.SetLRSable(Me.dtpDate, AlleVia.Common.LRSOption.Yes)
         Me.dtpDate.Name = "dtpDate"
         Me.dtpDate.Size = New System.Drawing.Size(136, 21)
         Me.dtpDate.TabIndex = 15
@@ -85,7 +85,7 @@ Partial Class ctrEditStreamHeader
         Me.lblDate.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.lblDate.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
         Me.lblDate.Location = New System.Drawing.Point(284, 184)
-        Me.lrEditStreamHeader.SetLRSable(Me.lblDate, AlleVia.Common.LRSOption.LocationOption)
+        Me.lrEditStreamHeader.SetLRSable(Me.lblDate, AlleVia.Common.LRSOption.Yes)
         Me.lblDate.Name = "lblDate"
         Me.lblDate.Size = New System.Drawing.Size(136, 16)
         Me.lblDate.TabIndex = 14
@@ -97,7 +97,7 @@ Partial Class ctrEditStreamHeader
         Me.cmbPriority.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
         Me.cmbPriority.ItemHeight = 13
         Me.cmbPriority.Location = New System.Drawing.Point(136, 200)
-        Me.lrEditStreamHeader.SetLRSable(Me.cmbPriority, AlleVia.Common.LRSOption.SizeOption)
+        Me.lrEditStreamHeader.SetLRSable(Me.cmbPriority, AlleVia.Common.LRSOption.Break)
         Me.cmbPriority.MaxDropDownItems = 10
         Me.cmbPriority.Name = "cmbPriority"
         Me.cmbPriority.Size = New System.Drawing.Size(142, 21)
@@ -108,7 +108,7 @@ Partial Class ctrEditStreamHeader
         Me.lblPriority.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.lblPriority.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
         Me.lblPriority.Location = New System.Drawing.Point(140, 184)
-        Me.lrEditStreamHeader.SetLRSable(Me.lblPriority, AlleVia.Common.LRSOption.LocationOption)
+        Me.lrEditStreamHeader.SetLRSable(Me.lblPriority, AlleVia.Common.LRSOption.Yes)
         Me.lblPriority.Name = "lblPriority"
         Me.lblPriority.Size = New System.Drawing.Size(132, 16)
         Me.lblPriority.TabIndex = 12
@@ -119,7 +119,7 @@ Partial Class ctrEditStreamHeader
         Me.txtVersion.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.txtVersion.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
         Me.txtVersion.Location = New System.Drawing.Point(4, 200)
-        Me.lrEditStreamHeader.SetLRSable(Me.txtVersion, AlleVia.Common.LRSOption.SizeOption)
+        Me.lrEditStreamHeader.SetLRSable(Me.txtVersion, AlleVia.Common.LRSOption.Break)
         Me.txtVersion.Name = "txtVersion"
         Me.txtVersion.Size = New System.Drawing.Size(124, 21)
         Me.txtVersion.TabIndex = 11
@@ -129,7 +129,7 @@ Partial Class ctrEditStreamHeader
         Me.lblVersion.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.lblVersion.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
         Me.lblVersion.Location = New System.Drawing.Point(8, 184)
-        Me.lrEditStreamHeader.SetLRSable(Me.lblVersion, AlleVia.Common.LRSOption.LocationOption)
+        Me.lrEditStreamHeader.SetLRSable(Me.lblVersion, AlleVia.Common.LRSOption.Yes)
         Me.lblVersion.Name = "lblVersion"
         Me.lblVersion.Size = New System.Drawing.Size(120, 16)
         Me.lblVersion.TabIndex = 10
@@ -142,7 +142,7 @@ Partial Class ctrEditStreamHeader
         Me.lblFile.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.lblFile.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
         Me.lblFile.Location = New System.Drawing.Point(8, 140)
-        Me.lrEditStreamHeader.SetLRSable(Me.lblFile, AlleVia.Common.LRSOption.LocationOption)
+        Me.lrEditStreamHeader.SetLRSable(Me.lblFile, AlleVia.Common.LRSOption.Yes)
         Me.lblFile.Name = "lblFile"
         Me.lblFile.Size = New System.Drawing.Size(412, 16)
         Me.lblFile.TabIndex = 7
@@ -155,7 +155,7 @@ Partial Class ctrEditStreamHeader
         Me.txtFileName.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.txtFileName.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
         Me.txtFileName.Location = New System.Drawing.Point(4, 156)
-        Me.lrEditStreamHeader.SetLRSable(Me.txtFileName, AlleVia.Common.LRSOption.SizeOption)
+        Me.lrEditStreamHeader.SetLRSable(Me.txtFileName, AlleVia.Common.LRSOption.Break)
         Me.txtFileName.Name = "txtFileName"
         Me.txtFileName.ReadOnly = True
         Me.txtFileName.Size = New System.Drawing.Size(416, 21)
@@ -168,7 +168,7 @@ Partial Class ctrEditStreamHeader
         Me.lblName.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.lblName.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
         Me.lblName.Location = New System.Drawing.Point(8, 96)
-        Me.lrEditStreamHeader.SetLRSable(Me.lblName, AlleVia.Common.LRSOption.LocationOption)
+        Me.lrEditStreamHeader.SetLRSable(Me.lblName, AlleVia.Common.LRSOption.Yes)
         Me.lblName.Name = "lblName"
         Me.lblName.Size = New System.Drawing.Size(412, 16)
         Me.lblName.TabIndex = 5
@@ -181,7 +181,7 @@ Partial Class ctrEditStreamHeader
         Me.txtPartName.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.txtPartName.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
         Me.txtPartName.Location = New System.Drawing.Point(4, 112)
-        Me.lrEditStreamHeader.SetLRSable(Me.txtPartName, AlleVia.Common.LRSOption.SizeOption)
+        Me.lrEditStreamHeader.SetLRSable(Me.txtPartName, AlleVia.Common.LRSOption.Break)
         Me.txtPartName.Name = "txtPartName"
         Me.txtPartName.Size = New System.Drawing.Size(416, 21)
         Me.txtPartName.TabIndex = 4
@@ -193,7 +193,7 @@ Partial Class ctrEditStreamHeader
         Me.lblCategory.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.lblCategory.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
         Me.lblCategory.Location = New System.Drawing.Point(8, 8)
-        Me.lrEditStreamHeader.SetLRSable(Me.lblCategory, AlleVia.Common.LRSOption.LocationOption)
+        Me.lrEditStreamHeader.SetLRSable(Me.lblCategory, AlleVia.Common.LRSOption.Yes)
         Me.lblCategory.Name = "lblCategory"
         Me.lblCategory.Size = New System.Drawing.Size(412, 16)
         Me.lblCategory.TabIndex = 17
@@ -206,7 +206,7 @@ Partial Class ctrEditStreamHeader
         Me.txtCategory.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.txtCategory.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
         Me.txtCategory.Location = New System.Drawing.Point(4, 24)
-        Me.lrEditStreamHeader.SetLRSable(Me.txtCategory, AlleVia.Common.LRSOption.SizeOption)
+        Me.lrEditStreamHeader.SetLRSable(Me.txtCategory, AlleVia.Common.LRSOption.Break)
         Me.txtCategory.Name = "txtCategory"
         Me.txtCategory.ReadOnly = True
         Me.txtCategory.Size = New System.Drawing.Size(394, 21)
@@ -218,7 +218,7 @@ Partial Class ctrEditStreamHeader
         Me.btnSelectCat.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.btnSelectCat.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
         Me.btnSelectCat.Location = New System.Drawing.Point(396, 24)
-        Me.lrEditStreamHeader.SetLRSable(Me.btnSelectCat, AlleVia.Common.LRSOption.LocationOption)
+        Me.lrEditStreamHeader.SetLRSable(Me.btnSelectCat, AlleVia.Common.LRSOption.Yes)
         Me.btnSelectCat.Name = "btnSelectCat"
         Me.btnSelectCat.Size = New System.Drawing.Size(24, 21)
         Me.btnSelectCat.TabIndex = 18
@@ -227,14 +227,14 @@ Partial Class ctrEditStreamHeader
         '
         'ttpEdit
         '
-        Me.lrEditStreamHeader.SetLRSable(Me.ttpEdit, LRSOption.LocationOption)
+        Me.lrEditStreamHeader.SetLRSable(Me.ttpEdit, LRSOption.Yes)
         '
         'btnVisNav
         '
         Me.btnVisNav.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.btnVisNav.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
         Me.btnVisNav.Location = New System.Drawing.Point(254, 68)
-        Me.lrEditStreamHeader.SetLRSable(Me.btnVisNav, AlleVia.Common.LRSOption.LocationOption)
+        Me.lrEditStreamHeader.SetLRSable(Me.btnVisNav, AlleVia.Common.LRSOption.Yes)
         Me.btnVisNav.Name = "btnVisNav"
         Me.btnVisNav.Size = New System.Drawing.Size(24, 21)
         Me.btnVisNav.TabIndex = 21
@@ -246,7 +246,7 @@ Partial Class ctrEditStreamHeader
         Me.lblVisNav.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.lblVisNav.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
         Me.lblVisNav.Location = New System.Drawing.Point(8, 52)
-        Me.lrEditStreamHeader.SetLRSable(Me.lblVisNav, AlleVia.Common.LRSOption.LocationOption)
+        Me.lrEditStreamHeader.SetLRSable(Me.lblVisNav, AlleVia.Common.LRSOption.Yes)
         Me.lblVisNav.Name = "lblVisNav"
         Me.lblVisNav.Size = New System.Drawing.Size(270, 16)
         Me.lblVisNav.TabIndex = 20
@@ -257,7 +257,7 @@ Partial Class ctrEditStreamHeader
         Me.txtVisNav.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.txtVisNav.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
         Me.txtVisNav.Location = New System.Drawing.Point(4, 68)
-        Me.lrEditStreamHeader.SetLRSable(Me.txtVisNav, AlleVia.Common.LRSOption.SizeOption)
+        Me.lrEditStreamHeader.SetLRSable(Me.txtVisNav, AlleVia.Common.LRSOption.Break)
         Me.txtVisNav.Name = "txtVisNav"
         Me.txtVisNav.ReadOnly = True
         Me.txtVisNav.Size = New System.Drawing.Size(254, 21)
@@ -269,7 +269,7 @@ Partial Class ctrEditStreamHeader
         Me.btnPreviewCode.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.btnPreviewCode.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
         Me.btnPreviewCode.Location = New System.Drawing.Point(396, 68)
-        Me.lrEditStreamHeader.SetLRSable(Me.btnPreviewCode, AlleVia.Common.LRSOption.LocationOption)
+        Me.lrEditStreamHeader.SetLRSable(Me.btnPreviewCode, AlleVia.Common.LRSOption.Yes)
         Me.btnPreviewCode.Name = "btnPreviewCode"
         Me.btnPreviewCode.Size = New System.Drawing.Size(24, 21)
         Me.btnPreviewCode.TabIndex = 24
@@ -283,7 +283,7 @@ Partial Class ctrEditStreamHeader
         Me.lblPreviewCode.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.lblPreviewCode.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
         Me.lblPreviewCode.Location = New System.Drawing.Point(287, 52)
-        Me.lrEditStreamHeader.SetLRSable(Me.lblPreviewCode, AlleVia.Common.LRSOption.LocationOption)
+        Me.lrEditStreamHeader.SetLRSable(Me.lblPreviewCode, AlleVia.Common.LRSOption.Yes)
         Me.lblPreviewCode.Name = "lblPreviewCode"
         Me.lblPreviewCode.Size = New System.Drawing.Size(133, 16)
         Me.lblPreviewCode.TabIndex = 23
@@ -295,7 +295,7 @@ Partial Class ctrEditStreamHeader
         Me.txtPreviewCode.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.txtPreviewCode.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
         Me.txtPreviewCode.Location = New System.Drawing.Point(287, 68)
-        Me.lrEditStreamHeader.SetLRSable(Me.txtPreviewCode, AlleVia.Common.LRSOption.SizeOption)
+        Me.lrEditStreamHeader.SetLRSable(Me.txtPreviewCode, AlleVia.Common.LRSOption.Break)
         Me.txtPreviewCode.Name = "txtPreviewCode"
         Me.txtPreviewCode.Size = New System.Drawing.Size(111, 21)
         Me.txtPreviewCode.TabIndex = 22
@@ -329,7 +329,7 @@ Partial Class ctrEditStreamHeader
         Me.Controls.Add(Me.dtpDate)
         Me.Controls.Add(Me.lblDate)
         Me.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
-        Me.lrEditStreamHeader.SetLRSable(Me, AlleVia.Common.LRSOption.LocationOption)
+        Me.lrEditStreamHeader.SetLRSable(Me, AlleVia.Common.LRSOption.Yes)
         Me.Name = "ctrEditStreamHeader"
         Me.Size = New System.Drawing.Size(428, 232)
         CType(Me.lrEditStreamHeader, System.ComponentModel.ISupportInitialize).EndInit()

@@ -59,7 +59,7 @@ Partial Class frmCategory
         Me.btnOK.Enabled = False
         Me.btnOK.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.btnOK.Location = New System.Drawing.Point(152, 386)
-        Me.lrCategory.SetLRSable(Me.btnOK, AlleVia.Common.LRSOption.ControlLRS)
+        Me.lrCategory.SetLRSable(Me.btnOK, AlleVia.Common.LRSOption.Yes)
         Me.btnOK.Name = "btnOK"
         Me.btnOK.Size = New System.Drawing.Size(128, 28)
         Me.btnOK.TabIndex = 3
@@ -70,7 +70,7 @@ Partial Class frmCategory
         Me.btnCancel.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.btnCancel.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.btnCancel.Location = New System.Drawing.Point(16, 386)
-        Me.lrCategory.SetLRSable(Me.btnCancel, AlleVia.Common.LRSOption.ControlLRS)
+        Me.lrCategory.SetLRSable(Me.btnCancel, AlleVia.Common.LRSOption.Yes)
         Me.btnCancel.Name = "btnCancel"
         Me.btnCancel.Size = New System.Drawing.Size(128, 28)
         Me.btnCancel.TabIndex = 4
@@ -85,7 +85,7 @@ Partial Class frmCategory
         Me.grbDBCategories.Controls.Add(Me.tvwCat)
         Me.grbDBCategories.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.grbDBCategories.Location = New System.Drawing.Point(4, 6)
-        Me.lrCategory.SetLRSable(Me.grbDBCategories, AlleVia.Common.LRSOption.ControlLRS)
+        Me.lrCategory.SetLRSable(Me.grbDBCategories, AlleVia.Common.LRSOption.Yes)
         Me.grbDBCategories.Name = "grbDBCategories"
         Me.grbDBCategories.Size = New System.Drawing.Size(288, 270)
         Me.grbDBCategories.TabIndex = 6
@@ -102,7 +102,7 @@ Partial Class frmCategory
         Me.tlbCats.CommandLinks.AddRange(New C1.Win.C1Command.C1CommandLink() {Me.C1CommandLink1, Me.C1CommandLink2, Me.C1CommandLink3})
         Me.tlbCats.Dock = System.Windows.Forms.DockStyle.Top
         Me.tlbCats.Location = New System.Drawing.Point(3, 17)
-        Me.lrCategory.SetLRSable(Me.tlbCats, AlleVia.Common.LRSOption.None)
+        Me.lrCategory.SetLRSable(Me.tlbCats, AlleVia.Common.LRSOption.No)
         Me.tlbCats.MinButtonSize = 32
         Me.tlbCats.Movable = False
         Me.tlbCats.Name = "tlbCats"
@@ -113,38 +113,38 @@ Partial Class frmCategory
         'C1CommandLink1
         '
         Me.C1CommandLink1.Command = Me.cmdNew
-        Me.lrCategory.SetLRSable(Me.C1CommandLink1, AlleVia.Common.LRSOption.None)
+        Me.lrCategory.SetLRSable(Me.C1CommandLink1, AlleVia.Common.LRSOption.No)
         '
         'cmdNew
         '
         Me.cmdNew.Icon = CType(resources.GetObject("cmdNew.Icon"), System.Drawing.Icon)
-        Me.lrCategory.SetLRSable(Me.cmdNew, AlleVia.Common.LRSOption.ControlLRS)
+        Me.lrCategory.SetLRSable(Me.cmdNew, AlleVia.Common.LRSOption.Yes)
         Me.cmdNew.Name = "cmdNew"
         Me.cmdNew.Text = "New"
         '
         'C1CommandLink2
         '
         Me.C1CommandLink2.Command = Me.cmdRename
-        Me.lrCategory.SetLRSable(Me.C1CommandLink2, AlleVia.Common.LRSOption.None)
+        Me.lrCategory.SetLRSable(Me.C1CommandLink2, AlleVia.Common.LRSOption.No)
         Me.C1CommandLink2.SortOrder = 1
         '
         'cmdRename
         '
         Me.cmdRename.Icon = CType(resources.GetObject("cmdRename.Icon"), System.Drawing.Icon)
-        Me.lrCategory.SetLRSable(Me.cmdRename, AlleVia.Common.LRSOption.ControlLRS)
+        Me.lrCategory.SetLRSable(Me.cmdRename, AlleVia.Common.LRSOption.Yes)
         Me.cmdRename.Name = "cmdRename"
         Me.cmdRename.Text = "Rename"
         '
         'C1CommandLink3
         '
         Me.C1CommandLink3.Command = Me.cmdDelete
-        Me.lrCategory.SetLRSable(Me.C1CommandLink3, AlleVia.Common.LRSOption.None)
+        Me.lrCategory.SetLRSable(Me.C1CommandLink3, AlleVia.Common.LRSOption.No)
         Me.C1CommandLink3.SortOrder = 2
         '
         'cmdDelete
         '
         Me.cmdDelete.Icon = CType(resources.GetObject("cmdDelete.Icon"), System.Drawing.Icon)
-        Me.lrCategory.SetLRSable(Me.cmdDelete, AlleVia.Common.LRSOption.ControlLRS)
+        Me.lrCategory.SetLRSable(Me.cmdDelete, AlleVia.Common.LRSOption.Yes)
         Me.cmdDelete.Name = "cmdDelete"
         Me.cmdDelete.Text = "Delete"
         '
@@ -157,7 +157,7 @@ Partial Class frmCategory
         Me.cmhCategory.SetC1ContextMenu(Me.tvwCat, Me.ctmCategory)
         Me.tvwCat.HideSelection = False
         Me.tvwCat.Location = New System.Drawing.Point(8, 55)
-        Me.lrCategory.SetLRSable(Me.tvwCat, AlleVia.Common.LRSOption.ControlLRS)
+        Me.lrCategory.SetLRSable(Me.tvwCat, AlleVia.Common.LRSOption.Yes)
         Me.tvwCat.Name = "tvwCat"
         Me.tvwCat.SaveFileName = Nothing
         Me.tvwCat.Size = New System.Drawing.Size(272, 205)
@@ -170,7 +170,7 @@ Partial Class frmCategory
         Me.lblSpecification.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.lblSpecification.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
         Me.lblSpecification.Location = New System.Drawing.Point(16, 290)
-        Me.lrCategory.SetLRSable(Me.lblSpecification, AlleVia.Common.LRSOption.ControlLRS)
+        Me.lrCategory.SetLRSable(Me.lblSpecification, AlleVia.Common.LRSOption.Yes)
         Me.lblSpecification.Name = "lblSpecification"
         Me.lblSpecification.Size = New System.Drawing.Size(264, 16)
         Me.lblSpecification.TabIndex = 8
@@ -183,7 +183,7 @@ Partial Class frmCategory
         Me.txtSpecification.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.txtSpecification.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
         Me.txtSpecification.Location = New System.Drawing.Point(16, 306)
-        Me.lrCategory.SetLRSable(Me.txtSpecification, AlleVia.Common.LRSOption.ToolTipLRS)
+        Me.lrCategory.SetLRSable(Me.txtSpecification, AlleVia.Common.LRSOption.Break)
         Me.txtSpecification.Name = "txtSpecification"
         Me.txtSpecification.ReadOnly = True
         Me.txtSpecification.Size = New System.Drawing.Size(264, 21)
@@ -196,7 +196,7 @@ Partial Class frmCategory
         Me.lblNorm.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.lblNorm.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
         Me.lblNorm.Location = New System.Drawing.Point(16, 334)
-        Me.lrCategory.SetLRSable(Me.lblNorm, AlleVia.Common.LRSOption.ControlLRS)
+        Me.lrCategory.SetLRSable(Me.lblNorm, AlleVia.Common.LRSOption.Yes)
         Me.lblNorm.Name = "lblNorm"
         Me.lblNorm.Size = New System.Drawing.Size(264, 16)
         Me.lblNorm.TabIndex = 10
@@ -209,14 +209,14 @@ Partial Class frmCategory
         Me.cmbNorm.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cmbNorm.Enabled = False
         Me.cmbNorm.Location = New System.Drawing.Point(16, 350)
-        Me.lrCategory.SetLRSable(Me.cmbNorm, AlleVia.Common.LRSOption.ToolTipLRS)
+        Me.lrCategory.SetLRSable(Me.cmbNorm, AlleVia.Common.LRSOption.Break)
         Me.cmbNorm.Name = "cmbNorm"
         Me.cmbNorm.Size = New System.Drawing.Size(264, 21)
         Me.cmbNorm.TabIndex = 11
         '
         'ttp
         '
-        Me.lrCategory.SetLRSable(Me.ttp, AlleVia.Common.LRSOption.ControlLRS)
+        Me.lrCategory.SetLRSable(Me.ttp, AlleVia.Common.LRSOption.Yes)
         '
         'lrCategory
         '
@@ -230,14 +230,14 @@ Partial Class frmCategory
         Me.cmhCategory.Commands.Add(Me.cmdRename)
         Me.cmhCategory.Commands.Add(Me.cmdDelete)
         Me.cmhCategory.Commands.Add(Me.ctmCategory)
-        Me.lrCategory.SetLRSable(Me.cmhCategory, AlleVia.Common.LRSOption.None)
+        Me.lrCategory.SetLRSable(Me.cmhCategory, AlleVia.Common.LRSOption.No)
         Me.cmhCategory.Owner = Me
         '
         'ctmCategory
         '
         Me.ctmCategory.CommandLinks.AddRange(New C1.Win.C1Command.C1CommandLink() {Me.C1CommandLink5, Me.C1CommandLink6, Me.C1CommandLink7})
         Me.ctmCategory.HideNonRecentLinks = False
-        Me.lrCategory.SetLRSable(Me.ctmCategory, AlleVia.Common.LRSOption.None)
+        Me.lrCategory.SetLRSable(Me.ctmCategory, AlleVia.Common.LRSOption.No)
         Me.ctmCategory.Name = "ctmCategory"
         Me.ctmCategory.Text = "Category"
         Me.ctmCategory.VisualStyleBase = CType(8, C1.Win.C1Command.VisualStyle)
@@ -246,20 +246,20 @@ Partial Class frmCategory
         '
         Me.C1CommandLink5.ButtonLook = C1.Win.C1Command.ButtonLookFlags.Text
         Me.C1CommandLink5.Command = Me.cmdNew
-        Me.lrCategory.SetLRSable(Me.C1CommandLink5, AlleVia.Common.LRSOption.None)
+        Me.lrCategory.SetLRSable(Me.C1CommandLink5, AlleVia.Common.LRSOption.No)
         '
         'C1CommandLink6
         '
         Me.C1CommandLink6.ButtonLook = C1.Win.C1Command.ButtonLookFlags.Text
         Me.C1CommandLink6.Command = Me.cmdRename
-        Me.lrCategory.SetLRSable(Me.C1CommandLink6, AlleVia.Common.LRSOption.None)
+        Me.lrCategory.SetLRSable(Me.C1CommandLink6, AlleVia.Common.LRSOption.No)
         Me.C1CommandLink6.SortOrder = 1
         '
         'C1CommandLink7
         '
         Me.C1CommandLink7.ButtonLook = C1.Win.C1Command.ButtonLookFlags.Text
         Me.C1CommandLink7.Command = Me.cmdDelete
-        Me.lrCategory.SetLRSable(Me.C1CommandLink7, AlleVia.Common.LRSOption.ControlLRS)
+        Me.lrCategory.SetLRSable(Me.C1CommandLink7, AlleVia.Common.LRSOption.Yes)
         Me.C1CommandLink7.SortOrder = 2
         '
         'frmCategory
@@ -274,7 +274,7 @@ Partial Class frmCategory
         Me.Controls.Add(Me.btnCancel)
         Me.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
-        Me.lrCategory.SetLRSable(Me, AlleVia.Common.LRSOption.ControlLRS)
+        Me.lrCategory.SetLRSable(Me, AlleVia.Common.LRSOption.Yes)
         Me.MaximizeBox = False
         Me.MinimizeBox = False
         Me.MinimumSize = New System.Drawing.Size(304, 450)

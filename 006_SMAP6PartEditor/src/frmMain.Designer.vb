@@ -155,7 +155,7 @@ Partial Friend Class frmMain
         'imlToolbar
         '
         Me.imlToolbar.ImageStream = CType(resources.GetObject("imlToolbar.ImageStream"), System.Windows.Forms.ImageListStreamer)
-        Me.lrMain.SetLRSable(Me.imlToolbar, AlleVia.Common.LRSOption.Everything)
+        Me.lrMain.SetLRSable(Me.imlToolbar, AlleVia.Common.LRSOption.Yes)
         Me.imlToolbar.TransparentColor = System.Drawing.Color.Transparent
         Me.imlToolbar.Images.SetKeyName(0, "")
         Me.imlToolbar.Images.SetKeyName(1, "")
@@ -177,7 +177,7 @@ Partial Friend Class frmMain
         Me.grbMain.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.grbMain.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
         Me.grbMain.Location = New System.Drawing.Point(4, 28)
-        Me.lrMain.SetLRSable(Me.grbMain, AlleVia.Common.LRSOption.Everything)
+        Me.lrMain.SetLRSable(Me.grbMain, AlleVia.Common.LRSOption.Yes)
         Me.grbMain.Name = "grbMain"
         Me.grbMain.Size = New System.Drawing.Size(484, 450)
         Me.grbMain.TabIndex = 0
@@ -200,7 +200,7 @@ Partial Friend Class frmMain
         Me.tabMain.HotTrack = True
         Me.tabMain.ItemSize = New System.Drawing.Size(62, 18)
         Me.tabMain.Location = New System.Drawing.Point(8, 16)
-        Me.lrMain.SetLRSable(Me.tabMain, AlleVia.Common.LRSOption.Everything)
+        Me.lrMain.SetLRSable(Me.tabMain, AlleVia.Common.LRSOption.Yes)
         Me.tabMain.Name = "tabMain"
         Me.tabMain.SelectedIndex = 0
         Me.tabMain.Size = New System.Drawing.Size(472, 426)
@@ -210,7 +210,7 @@ Partial Friend Class frmMain
         '
         Me.tabFile.Controls.Add(Me.fxgFileProps)
         Me.tabFile.Location = New System.Drawing.Point(4, 22)
-        Me.lrMain.SetLRSable(Me.tabFile, AlleVia.Common.LRSOption.Everything)
+        Me.lrMain.SetLRSable(Me.tabFile, AlleVia.Common.LRSOption.Yes)
         Me.tabFile.Name = "tabFile"
         Me.tabFile.Size = New System.Drawing.Size(464, 400)
         Me.tabFile.TabIndex = 0
@@ -224,7 +224,7 @@ Partial Friend Class frmMain
         Me.fxgFileProps.Dock = System.Windows.Forms.DockStyle.Fill
         Me.fxgFileProps.ExtendLastCol = True
         Me.fxgFileProps.Location = New System.Drawing.Point(0, 0)
-        Me.lrMain.SetLRSable(Me.fxgFileProps, AlleVia.Common.LRSOption.Everything)
+        Me.lrMain.SetLRSable(Me.fxgFileProps, AlleVia.Common.LRSOption.Yes)
         Me.fxgFileProps.Name = "fxgFileProps"
         Me.fxgFileProps.Rows.Count = 1
         Me.fxgFileProps.Rows.DefaultSize = 18
@@ -242,7 +242,7 @@ Partial Friend Class frmMain
         Me.tabSMAPInfo.Controls.Add(Me.ctrEditHeader)
         Me.tabSMAPInfo.Controls.Add(Me.fxgChars)
         Me.tabSMAPInfo.Location = New System.Drawing.Point(4, 22)
-        Me.lrMain.SetLRSable(Me.tabSMAPInfo, AlleVia.Common.LRSOption.Everything)
+        Me.lrMain.SetLRSable(Me.tabSMAPInfo, AlleVia.Common.LRSOption.Yes)
         Me.tabSMAPInfo.Name = "tabSMAPInfo"
         Me.tabSMAPInfo.Size = New System.Drawing.Size(464, 400)
         Me.tabSMAPInfo.TabIndex = 1
@@ -257,7 +257,7 @@ Partial Friend Class frmMain
         Me.cmbLanguage.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
         Me.cmbLanguage.ItemHeight = 13
         Me.cmbLanguage.Location = New System.Drawing.Point(120, 366)
-        Me.lrMain.SetLRSable(Me.cmbLanguage, AlleVia.Common.LRSOption.Inherit)
+        Me.lrMain.SetLRSable(Me.cmbLanguage, AlleVia.Common.LRSOption.Break)
         Me.cmbLanguage.MaxDropDownItems = 10
         Me.cmbLanguage.Name = "cmbLanguage"
         Me.cmbLanguage.Size = New System.Drawing.Size(240, 21)
@@ -270,7 +270,7 @@ Partial Friend Class frmMain
         Me.lblLanguage.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.lblLanguage.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
         Me.lblLanguage.Location = New System.Drawing.Point(8, 370)
-        Me.lrMain.SetLRSable(Me.lblLanguage, AlleVia.Common.LRSOption.Everything)
+        Me.lrMain.SetLRSable(Me.lblLanguage, AlleVia.Common.LRSOption.Yes)
         Me.lblLanguage.Name = "lblLanguage"
         Me.lblLanguage.Size = New System.Drawing.Size(104, 16)
         Me.lblLanguage.TabIndex = 18
@@ -285,7 +285,7 @@ Partial Friend Class frmMain
         Me.chkCheckVersion.CheckState = System.Windows.Forms.CheckState.Checked
         Me.chkCheckVersion.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.chkCheckVersion.Location = New System.Drawing.Point(8, 342)
-        Me.lrMain.SetLRSable(Me.chkCheckVersion, AlleVia.Common.LRSOption.Everything)
+        Me.lrMain.SetLRSable(Me.chkCheckVersion, AlleVia.Common.LRSOption.Yes)
         Me.chkCheckVersion.Name = "chkCheckVersion"
         Me.chkCheckVersion.Size = New System.Drawing.Size(448, 16)
         Me.chkCheckVersion.TabIndex = 22
@@ -299,7 +299,7 @@ Partial Friend Class frmMain
         Me.btnRemoveLang.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.btnRemoveLang.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
         Me.btnRemoveLang.Location = New System.Drawing.Point(372, 366)
-        Me.lrMain.SetLRSable(Me.btnRemoveLang, AlleVia.Common.LRSOption.Everything)
+        Me.lrMain.SetLRSable(Me.btnRemoveLang, AlleVia.Common.LRSOption.Yes)
         Me.btnRemoveLang.Name = "btnRemoveLang"
         Me.btnRemoveLang.Size = New System.Drawing.Size(80, 20)
         Me.btnRemoveLang.TabIndex = 21
@@ -312,7 +312,7 @@ Partial Friend Class frmMain
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.ctrEditHeader.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
         Me.ctrEditHeader.Location = New System.Drawing.Point(-4, 0)
-        Me.lrMain.SetLRSable(Me.ctrEditHeader, AlleVia.Common.LRSOption.Everything)
+        Me.lrMain.SetLRSable(Me.ctrEditHeader, AlleVia.Common.LRSOption.Yes)
         Me.ctrEditHeader.Name = "ctrEditHeader"
         Me.ctrEditHeader.Size = New System.Drawing.Size(472, 228)
         Me.ctrEditHeader.TabIndex = 20
@@ -327,7 +327,7 @@ Partial Friend Class frmMain
         Me.fxgChars.ColumnInfo = "5,0,0,0,0,90,Columns:0{Width:50;}" & Global.Microsoft.VisualBasic.ChrW(9) & "1{Width:50;}" & Global.Microsoft.VisualBasic.ChrW(9) & "2{Width:50;}" & Global.Microsoft.VisualBasic.ChrW(9) & "3{Width:50;}" & Global.Microsoft.VisualBasic.ChrW(9) & "4{Width:50;}" & Global.Microsoft.VisualBasic.ChrW(9)
         Me.fxgChars.ExtendLastCol = True
         Me.fxgChars.Location = New System.Drawing.Point(0, 232)
-        Me.lrMain.SetLRSable(Me.fxgChars, AlleVia.Common.LRSOption.Everything)
+        Me.lrMain.SetLRSable(Me.fxgChars, AlleVia.Common.LRSOption.Yes)
         Me.fxgChars.Name = "fxgChars"
         Me.fxgChars.Rows.Count = 1
         Me.fxgChars.Rows.DefaultSize = 18
@@ -340,7 +340,7 @@ Partial Friend Class frmMain
         '
         Me.tabPiping.Controls.Add(Me.ctrPiping)
         Me.tabPiping.Location = New System.Drawing.Point(4, 22)
-        Me.lrMain.SetLRSable(Me.tabPiping, AlleVia.Common.LRSOption.Everything)
+        Me.lrMain.SetLRSable(Me.tabPiping, AlleVia.Common.LRSOption.Yes)
         Me.tabPiping.Name = "tabPiping"
         Me.tabPiping.Size = New System.Drawing.Size(464, 400)
         Me.tabPiping.TabIndex = 4
@@ -350,7 +350,7 @@ Partial Friend Class frmMain
         '
         Me.ctrPiping.Dock = System.Windows.Forms.DockStyle.Fill
         Me.ctrPiping.Location = New System.Drawing.Point(0, 0)
-        Me.lrMain.SetLRSable(Me.ctrPiping, AlleVia.Common.LRSOption.Everything)
+        Me.lrMain.SetLRSable(Me.ctrPiping, AlleVia.Common.LRSOption.Yes)
         Me.ctrPiping.Name = "ctrPiping"
         Me.ctrPiping.Size = New System.Drawing.Size(464, 400)
         Me.ctrPiping.TabIndex = 0
@@ -359,7 +359,7 @@ Partial Friend Class frmMain
         '
         Me.tabBC.Controls.Add(Me.ctrBC)
         Me.tabBC.Location = New System.Drawing.Point(4, 22)
-        Me.lrMain.SetLRSable(Me.tabBC, AlleVia.Common.LRSOption.Everything)
+        Me.lrMain.SetLRSable(Me.tabBC, AlleVia.Common.LRSOption.Yes)
         Me.tabBC.Name = "tabBC"
         Me.tabBC.Size = New System.Drawing.Size(464, 400)
         Me.tabBC.TabIndex = 5
@@ -369,7 +369,7 @@ Partial Friend Class frmMain
         '
         Me.ctrBC.Dock = System.Windows.Forms.DockStyle.Fill
         Me.ctrBC.Location = New System.Drawing.Point(0, 0)
-        Me.lrMain.SetLRSable(Me.ctrBC, AlleVia.Common.LRSOption.Everything)
+        Me.lrMain.SetLRSable(Me.ctrBC, AlleVia.Common.LRSOption.Yes)
         Me.ctrBC.Name = "ctrBC"
         Me.ctrBC.Size = New System.Drawing.Size(464, 400)
         Me.ctrBC.TabIndex = 0
@@ -378,7 +378,7 @@ Partial Friend Class frmMain
         '
         Me.tabFrameDesign.Controls.Add(Me.ctrFrameDesign)
         Me.tabFrameDesign.Location = New System.Drawing.Point(4, 22)
-        Me.lrMain.SetLRSable(Me.tabFrameDesign, AlleVia.Common.LRSOption.Everything)
+        Me.lrMain.SetLRSable(Me.tabFrameDesign, AlleVia.Common.LRSOption.Yes)
         Me.tabFrameDesign.Name = "tabFrameDesign"
         Me.tabFrameDesign.Size = New System.Drawing.Size(464, 400)
         Me.tabFrameDesign.TabIndex = 6
@@ -389,7 +389,7 @@ Partial Friend Class frmMain
         '
         Me.ctrFrameDesign.Dock = System.Windows.Forms.DockStyle.Fill
         Me.ctrFrameDesign.Location = New System.Drawing.Point(0, 0)
-        Me.lrMain.SetLRSable(Me.ctrFrameDesign, AlleVia.Common.LRSOption.Everything)
+        Me.lrMain.SetLRSable(Me.ctrFrameDesign, AlleVia.Common.LRSOption.Yes)
         Me.ctrFrameDesign.Name = "ctrFrameDesign"
         Me.ctrFrameDesign.Size = New System.Drawing.Size(464, 400)
         Me.ctrFrameDesign.TabIndex = 1
@@ -398,7 +398,7 @@ Partial Friend Class frmMain
         '
         Me.tabDoc.Controls.Add(Me.pgDoc)
         Me.tabDoc.Location = New System.Drawing.Point(4, 22)
-        Me.lrMain.SetLRSable(Me.tabDoc, AlleVia.Common.LRSOption.Everything)
+        Me.lrMain.SetLRSable(Me.tabDoc, AlleVia.Common.LRSOption.Yes)
         Me.tabDoc.Name = "tabDoc"
         Me.tabDoc.Size = New System.Drawing.Size(464, 400)
         Me.tabDoc.TabIndex = 2
@@ -410,7 +410,7 @@ Partial Friend Class frmMain
         Me.pgDoc.HelpVisible = False
         Me.pgDoc.LineColor = System.Drawing.SystemColors.ScrollBar
         Me.pgDoc.Location = New System.Drawing.Point(0, 0)
-        Me.lrMain.SetLRSable(Me.pgDoc, AlleVia.Common.LRSOption.Everything)
+        Me.lrMain.SetLRSable(Me.pgDoc, AlleVia.Common.LRSOption.Yes)
         Me.pgDoc.Name = "pgDoc"
         Me.pgDoc.Size = New System.Drawing.Size(464, 400)
         Me.pgDoc.TabIndex = 0
@@ -420,7 +420,7 @@ Partial Friend Class frmMain
         '
         Me.tabPropItem.Controls.Add(Me.pgPropItem)
         Me.tabPropItem.Location = New System.Drawing.Point(4, 22)
-        Me.lrMain.SetLRSable(Me.tabPropItem, AlleVia.Common.LRSOption.Everything)
+        Me.lrMain.SetLRSable(Me.tabPropItem, AlleVia.Common.LRSOption.Yes)
         Me.tabPropItem.Name = "tabPropItem"
         Me.tabPropItem.Size = New System.Drawing.Size(464, 400)
         Me.tabPropItem.TabIndex = 3
@@ -432,7 +432,7 @@ Partial Friend Class frmMain
         Me.pgPropItem.HelpVisible = False
         Me.pgPropItem.LineColor = System.Drawing.SystemColors.ScrollBar
         Me.pgPropItem.Location = New System.Drawing.Point(0, 0)
-        Me.lrMain.SetLRSable(Me.pgPropItem, AlleVia.Common.LRSOption.Everything)
+        Me.lrMain.SetLRSable(Me.pgPropItem, AlleVia.Common.LRSOption.Yes)
         Me.pgPropItem.Name = "pgPropItem"
         Me.pgPropItem.Size = New System.Drawing.Size(464, 400)
         Me.pgPropItem.TabIndex = 0
@@ -440,19 +440,19 @@ Partial Friend Class frmMain
         '
         'ctmGrid
         '
-        Me.lrMain.SetLRSable(Me.ctmGrid, AlleVia.Common.LRSOption.Everything)
+        Me.lrMain.SetLRSable(Me.ctmGrid, AlleVia.Common.LRSOption.Yes)
         Me.ctmGrid.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.ctmAdd, Me.ctmDelete})
         '
         'ctmAdd
         '
         Me.ctmAdd.Index = 0
-        Me.lrMain.SetLRSable(Me.ctmAdd, AlleVia.Common.LRSOption.Everything)
+        Me.lrMain.SetLRSable(Me.ctmAdd, AlleVia.Common.LRSOption.Yes)
         Me.ctmAdd.Text = "Add new"
         '
         'ctmDelete
         '
         Me.ctmDelete.Index = 1
-        Me.lrMain.SetLRSable(Me.ctmDelete, AlleVia.Common.LRSOption.Everything)
+        Me.lrMain.SetLRSable(Me.ctmDelete, AlleVia.Common.LRSOption.Yes)
         Me.ctmDelete.Text = "Delete"
         '
         'btnCancel
@@ -462,7 +462,7 @@ Partial Friend Class frmMain
         Me.btnCancel.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.btnCancel.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
         Me.btnCancel.Location = New System.Drawing.Point(204, 486)
-        Me.lrMain.SetLRSable(Me.btnCancel, AlleVia.Common.LRSOption.Everything)
+        Me.lrMain.SetLRSable(Me.btnCancel, AlleVia.Common.LRSOption.Yes)
         Me.btnCancel.Name = "btnCancel"
         Me.btnCancel.Size = New System.Drawing.Size(128, 28)
         Me.btnCancel.TabIndex = 2
@@ -475,7 +475,7 @@ Partial Friend Class frmMain
         Me.btnOK.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.btnOK.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
         Me.btnOK.Location = New System.Drawing.Point(340, 486)
-        Me.lrMain.SetLRSable(Me.btnOK, AlleVia.Common.LRSOption.Everything)
+        Me.lrMain.SetLRSable(Me.btnOK, AlleVia.Common.LRSOption.Yes)
         Me.btnOK.Name = "btnOK"
         Me.btnOK.Size = New System.Drawing.Size(128, 28)
         Me.btnOK.TabIndex = 1
@@ -483,47 +483,47 @@ Partial Friend Class frmMain
         '
         'mnuMain
         '
-        Me.lrMain.SetLRSable(Me.mnuMain, AlleVia.Common.LRSOption.Everything)
+        Me.lrMain.SetLRSable(Me.mnuMain, AlleVia.Common.LRSOption.Yes)
         Me.mnuMain.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuFile, Me.mnuCustomProperties, Me.mnuSMAPInfo, Me.mnuHelp})
         '
         'mnuFile
         '
         Me.mnuFile.Index = 0
-        Me.lrMain.SetLRSable(Me.mnuFile, AlleVia.Common.LRSOption.Everything)
+        Me.lrMain.SetLRSable(Me.mnuFile, AlleVia.Common.LRSOption.Yes)
         Me.mnuFile.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuPropSync, Me.mnuSep2, Me.mnuExit})
         Me.mnuFile.Text = "&File"
         '
         'mnuPropSync
         '
         Me.mnuPropSync.Index = 0
-        Me.lrMain.SetLRSable(Me.mnuPropSync, AlleVia.Common.LRSOption.Everything)
+        Me.lrMain.SetLRSable(Me.mnuPropSync, AlleVia.Common.LRSOption.Yes)
         Me.mnuPropSync.Shortcut = System.Windows.Forms.Shortcut.CtrlShiftS
         Me.mnuPropSync.Text = "&Synchronize"
         '
         'mnuSep2
         '
         Me.mnuSep2.Index = 1
-        Me.lrMain.SetLRSable(Me.mnuSep2, AlleVia.Common.LRSOption.Declaration)
+        Me.lrMain.SetLRSable(Me.mnuSep2, AlleVia.Common.LRSOption.No)
         Me.mnuSep2.Text = "-"
         '
         'mnuExit
         '
         Me.mnuExit.Index = 2
-        Me.lrMain.SetLRSable(Me.mnuExit, AlleVia.Common.LRSOption.Everything)
+        Me.lrMain.SetLRSable(Me.mnuExit, AlleVia.Common.LRSOption.Yes)
         Me.mnuExit.Shortcut = System.Windows.Forms.Shortcut.CtrlShiftX
         Me.mnuExit.Text = "&Exit"
         '
         'mnuCustomProperties
         '
         Me.mnuCustomProperties.Index = 1
-        Me.lrMain.SetLRSable(Me.mnuCustomProperties, AlleVia.Common.LRSOption.Everything)
+        Me.lrMain.SetLRSable(Me.mnuCustomProperties, AlleVia.Common.LRSOption.Yes)
         Me.mnuCustomProperties.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuAddCustom, Me.mnuDeleteCustom})
         Me.mnuCustomProperties.Text = "&Custom properties"
         '
         'mnuAddCustom
         '
         Me.mnuAddCustom.Index = 0
-        Me.lrMain.SetLRSable(Me.mnuAddCustom, AlleVia.Common.LRSOption.Everything)
+        Me.lrMain.SetLRSable(Me.mnuAddCustom, AlleVia.Common.LRSOption.Yes)
         Me.mnuAddCustom.Shortcut = System.Windows.Forms.Shortcut.CtrlIns
         Me.mnuAddCustom.Text = "&Add new"
         '
@@ -531,21 +531,21 @@ Partial Friend Class frmMain
         '
         Me.mnuDeleteCustom.Enabled = False
         Me.mnuDeleteCustom.Index = 1
-        Me.lrMain.SetLRSable(Me.mnuDeleteCustom, AlleVia.Common.LRSOption.Everything)
+        Me.lrMain.SetLRSable(Me.mnuDeleteCustom, AlleVia.Common.LRSOption.Yes)
         Me.mnuDeleteCustom.Shortcut = System.Windows.Forms.Shortcut.CtrlDel
         Me.mnuDeleteCustom.Text = "&Delete"
         '
         'mnuSMAPInfo
         '
         Me.mnuSMAPInfo.Index = 2
-        Me.lrMain.SetLRSable(Me.mnuSMAPInfo, AlleVia.Common.LRSOption.Everything)
+        Me.lrMain.SetLRSable(Me.mnuSMAPInfo, AlleVia.Common.LRSOption.Yes)
         Me.mnuSMAPInfo.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuAddChar, Me.mnuDeleteChar, Me.mnuSep, Me.mnuCat, Me.mnuVisNav})
         Me.mnuSMAPInfo.Text = "&SMAP info"
         '
         'mnuAddChar
         '
         Me.mnuAddChar.Index = 0
-        Me.lrMain.SetLRSable(Me.mnuAddChar, AlleVia.Common.LRSOption.Everything)
+        Me.lrMain.SetLRSable(Me.mnuAddChar, AlleVia.Common.LRSOption.Yes)
         Me.mnuAddChar.Shortcut = System.Windows.Forms.Shortcut.ShiftIns
         Me.mnuAddChar.Text = "&Add new characteristic"
         '
@@ -553,48 +553,48 @@ Partial Friend Class frmMain
         '
         Me.mnuDeleteChar.Enabled = False
         Me.mnuDeleteChar.Index = 1
-        Me.lrMain.SetLRSable(Me.mnuDeleteChar, AlleVia.Common.LRSOption.Everything)
+        Me.lrMain.SetLRSable(Me.mnuDeleteChar, AlleVia.Common.LRSOption.Yes)
         Me.mnuDeleteChar.Shortcut = System.Windows.Forms.Shortcut.ShiftDel
         Me.mnuDeleteChar.Text = "&Delete characteristic"
         '
         'mnuSep
         '
         Me.mnuSep.Index = 2
-        Me.lrMain.SetLRSable(Me.mnuSep, AlleVia.Common.LRSOption.Declaration)
+        Me.lrMain.SetLRSable(Me.mnuSep, AlleVia.Common.LRSOption.No)
         Me.mnuSep.Text = "-"
         '
         'mnuCat
         '
         Me.mnuCat.Index = 3
-        Me.lrMain.SetLRSable(Me.mnuCat, AlleVia.Common.LRSOption.Everything)
+        Me.lrMain.SetLRSable(Me.mnuCat, AlleVia.Common.LRSOption.Yes)
         Me.mnuCat.Shortcut = System.Windows.Forms.Shortcut.CtrlShiftC
         Me.mnuCat.Text = "&Category ..."
         '
         'mnuVisNav
         '
         Me.mnuVisNav.Index = 4
-        Me.lrMain.SetLRSable(Me.mnuVisNav, AlleVia.Common.LRSOption.Everything)
+        Me.lrMain.SetLRSable(Me.mnuVisNav, AlleVia.Common.LRSOption.Yes)
         Me.mnuVisNav.Shortcut = System.Windows.Forms.Shortcut.CtrlShiftN
         Me.mnuVisNav.Text = "Visual &navigation category ..."
         '
         'mnuHelp
         '
         Me.mnuHelp.Index = 3
-        Me.lrMain.SetLRSable(Me.mnuHelp, AlleVia.Common.LRSOption.Everything)
+        Me.lrMain.SetLRSable(Me.mnuHelp, AlleVia.Common.LRSOption.Yes)
         Me.mnuHelp.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuSubHelp, Me.mnuAbout})
         Me.mnuHelp.Text = "Help"
         '
         'mnuSubHelp
         '
         Me.mnuSubHelp.Index = 0
-        Me.lrMain.SetLRSable(Me.mnuSubHelp, AlleVia.Common.LRSOption.Everything)
+        Me.lrMain.SetLRSable(Me.mnuSubHelp, AlleVia.Common.LRSOption.Yes)
         Me.mnuSubHelp.Shortcut = System.Windows.Forms.Shortcut.F1
         Me.mnuSubHelp.Text = "Help"
         '
         'mnuAbout
         '
         Me.mnuAbout.Index = 1
-        Me.lrMain.SetLRSable(Me.mnuAbout, AlleVia.Common.LRSOption.Everything)
+        Me.lrMain.SetLRSable(Me.mnuAbout, AlleVia.Common.LRSOption.Yes)
         Me.mnuAbout.Text = "About"
         Me.mnuAbout.Visible = False
         '
@@ -608,7 +608,7 @@ Partial Friend Class frmMain
         Me.tlbMain.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
         Me.tlbMain.ImageList = Me.imlToolbar
         Me.tlbMain.Location = New System.Drawing.Point(0, 0)
-        Me.lrMain.SetLRSable(Me.tlbMain, AlleVia.Common.LRSOption.Everything)
+        Me.lrMain.SetLRSable(Me.tlbMain, AlleVia.Common.LRSOption.Yes)
         Me.tlbMain.Name = "tlbMain"
         Me.tlbMain.ShowToolTips = True
         Me.tlbMain.Size = New System.Drawing.Size(492, 34)
@@ -618,19 +618,19 @@ Partial Friend Class frmMain
         'tlbPropSync
         '
         Me.tlbPropSync.ImageIndex = 0
-        Me.lrMain.SetLRSable(Me.tlbPropSync, AlleVia.Common.LRSOption.Everything)
+        Me.lrMain.SetLRSable(Me.tlbPropSync, AlleVia.Common.LRSOption.Yes)
         Me.tlbPropSync.Name = "tlbPropSync"
         '
         'tlbSep0
         '
-        Me.lrMain.SetLRSable(Me.tlbSep0, AlleVia.Common.LRSOption.Everything)
+        Me.lrMain.SetLRSable(Me.tlbSep0, AlleVia.Common.LRSOption.Yes)
         Me.tlbSep0.Name = "tlbSep0"
         Me.tlbSep0.Style = System.Windows.Forms.ToolBarButtonStyle.Separator
         '
         'tlbAddCustom
         '
         Me.tlbAddCustom.ImageIndex = 2
-        Me.lrMain.SetLRSable(Me.tlbAddCustom, AlleVia.Common.LRSOption.Everything)
+        Me.lrMain.SetLRSable(Me.tlbAddCustom, AlleVia.Common.LRSOption.Yes)
         Me.tlbAddCustom.Name = "tlbAddCustom"
         Me.tlbAddCustom.ToolTipText = "Add custom properties"
         '
@@ -638,20 +638,20 @@ Partial Friend Class frmMain
         '
         Me.tlbDeleteCustom.Enabled = False
         Me.tlbDeleteCustom.ImageIndex = 3
-        Me.lrMain.SetLRSable(Me.tlbDeleteCustom, AlleVia.Common.LRSOption.Everything)
+        Me.lrMain.SetLRSable(Me.tlbDeleteCustom, AlleVia.Common.LRSOption.Yes)
         Me.tlbDeleteCustom.Name = "tlbDeleteCustom"
         Me.tlbDeleteCustom.ToolTipText = "Delete custom properties"
         '
         'tlbSep1
         '
-        Me.lrMain.SetLRSable(Me.tlbSep1, AlleVia.Common.LRSOption.Everything)
+        Me.lrMain.SetLRSable(Me.tlbSep1, AlleVia.Common.LRSOption.Yes)
         Me.tlbSep1.Name = "tlbSep1"
         Me.tlbSep1.Style = System.Windows.Forms.ToolBarButtonStyle.Separator
         '
         'tlbAddChar
         '
         Me.tlbAddChar.ImageIndex = 5
-        Me.lrMain.SetLRSable(Me.tlbAddChar, AlleVia.Common.LRSOption.Everything)
+        Me.lrMain.SetLRSable(Me.tlbAddChar, AlleVia.Common.LRSOption.Yes)
         Me.tlbAddChar.Name = "tlbAddChar"
         Me.tlbAddChar.ToolTipText = "Add SMAP properties"
         '
@@ -659,27 +659,27 @@ Partial Friend Class frmMain
         '
         Me.tlbDeleteChar.Enabled = False
         Me.tlbDeleteChar.ImageIndex = 6
-        Me.lrMain.SetLRSable(Me.tlbDeleteChar, AlleVia.Common.LRSOption.Everything)
+        Me.lrMain.SetLRSable(Me.tlbDeleteChar, AlleVia.Common.LRSOption.Yes)
         Me.tlbDeleteChar.Name = "tlbDeleteChar"
         Me.tlbDeleteChar.ToolTipText = "Delete SMAP properties"
         '
         'tlbSep2
         '
-        Me.lrMain.SetLRSable(Me.tlbSep2, AlleVia.Common.LRSOption.Everything)
+        Me.lrMain.SetLRSable(Me.tlbSep2, AlleVia.Common.LRSOption.Yes)
         Me.tlbSep2.Name = "tlbSep2"
         Me.tlbSep2.Style = System.Windows.Forms.ToolBarButtonStyle.Separator
         '
         'tlbCat
         '
         Me.tlbCat.ImageIndex = 8
-        Me.lrMain.SetLRSable(Me.tlbCat, AlleVia.Common.LRSOption.Everything)
+        Me.lrMain.SetLRSable(Me.tlbCat, AlleVia.Common.LRSOption.Yes)
         Me.tlbCat.Name = "tlbCat"
         Me.tlbCat.ToolTipText = "Select category"
         '
         'tlbVisNav
         '
         Me.tlbVisNav.ImageIndex = 9
-        Me.lrMain.SetLRSable(Me.tlbVisNav, AlleVia.Common.LRSOption.Everything)
+        Me.lrMain.SetLRSable(Me.tlbVisNav, AlleVia.Common.LRSOption.Yes)
         Me.tlbVisNav.Name = "tlbVisNav"
         Me.tlbVisNav.ToolTipText = "Select visual naviagtion category"
         '
@@ -700,7 +700,7 @@ Partial Friend Class frmMain
         Me.Controls.Add(Me.btnCancel)
         Me.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
-        Me.lrMain.SetLRSable(Me, AlleVia.Common.LRSOption.Everything)
+        Me.lrMain.SetLRSable(Me, AlleVia.Common.LRSOption.Yes)
         Me.Menu = Me.mnuMain
         Me.MinimumSize = New System.Drawing.Size(500, 550)
         Me.Name = "frmMain"

@@ -65,7 +65,7 @@ Partial Public Class frmVisNav
         Me.ctrVisNav.CurrentLevelVNC = Nothing
         Me.ctrVisNav.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
         Me.ctrVisNav.Location = New System.Drawing.Point(8, 21)
-        Me.lrVisNav.SetLRSable(Me.ctrVisNav, AlleVia.Common.LRSOption.LRS_ENABLE)
+        Me.lrVisNav.SetLRSable(Me.ctrVisNav, AlleVia.Common.LRSOption.Yes)
         Me.ctrVisNav.Name = "ctrVisNav"
         Me.ctrVisNav.Size = New System.Drawing.Size(468, 151)
         Me.ctrVisNav.TabIndex = 0
@@ -76,7 +76,7 @@ Partial Public Class frmVisNav
         Me.btnOK.Enabled = False
         Me.btnOK.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.btnOK.Location = New System.Drawing.Point(352, 336)
-        Me.lrVisNav.SetLRSable(Me.btnOK, AlleVia.Common.LRSOption.LRS_ENABLE)
+        Me.lrVisNav.SetLRSable(Me.btnOK, AlleVia.Common.LRSOption.Yes)
         Me.btnOK.Name = "btnOK"
         Me.btnOK.Size = New System.Drawing.Size(128, 28)
         Me.btnOK.TabIndex = 5
@@ -87,7 +87,7 @@ Partial Public Class frmVisNav
         Me.btnCancel.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.btnCancel.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.btnCancel.Location = New System.Drawing.Point(216, 336)
-        Me.lrVisNav.SetLRSable(Me.btnCancel, AlleVia.Common.LRSOption.LRS_ENABLE)
+        Me.lrVisNav.SetLRSable(Me.btnCancel, AlleVia.Common.LRSOption.Yes)
         Me.btnCancel.Name = "btnCancel"
         Me.btnCancel.Size = New System.Drawing.Size(128, 28)
         Me.btnCancel.TabIndex = 6
@@ -108,7 +108,7 @@ Partial Public Class frmVisNav
         Me.grbEndCat.Controls.Add(Me.pbxEndCat)
         Me.grbEndCat.Controls.Add(Me.lblEndDot)
         Me.grbEndCat.Location = New System.Drawing.Point(4, 188)
-        Me.lrVisNav.SetLRSable(Me.grbEndCat, AlleVia.Common.LRSOption.LRS_ENABLE)
+        Me.lrVisNav.SetLRSable(Me.grbEndCat, AlleVia.Common.LRSOption.Yes)
         Me.grbEndCat.Name = "grbEndCat"
         Me.grbEndCat.Size = New System.Drawing.Size(484, 140)
         Me.grbEndCat.TabIndex = 7
@@ -121,7 +121,7 @@ Partial Public Class frmVisNav
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.txtVisNavCatParent.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.txtVisNavCatParent.Location = New System.Drawing.Point(320, 20)
-        Me.lrVisNav.SetLRSable(Me.txtVisNavCatParent, AlleVia.Common.LRSOption.LRS_READONLY)
+        Me.lrVisNav.SetLRSable(Me.txtVisNavCatParent, AlleVia.Common.LRSOption.Break)
         Me.txtVisNavCatParent.Name = "txtVisNavCatParent"
         Me.txtVisNavCatParent.ReadOnly = True
         Me.txtVisNavCatParent.Size = New System.Drawing.Size(84, 21)
@@ -131,7 +131,7 @@ Partial Public Class frmVisNav
         'lblVisNavCat
         '
         Me.lblVisNavCat.Location = New System.Drawing.Point(148, 24)
-        Me.lrVisNav.SetLRSable(Me.lblVisNavCat, AlleVia.Common.LRSOption.LRS_ENABLE)
+        Me.lrVisNav.SetLRSable(Me.lblVisNavCat, AlleVia.Common.LRSOption.Yes)
         Me.lblVisNavCat.Name = "lblVisNavCat"
         Me.lblVisNavCat.Size = New System.Drawing.Size(168, 16)
         Me.lblVisNavCat.TabIndex = 24
@@ -142,7 +142,7 @@ Partial Public Class frmVisNav
         Me.txtVisNavCatEnd.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.txtVisNavCatEnd.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.txtVisNavCatEnd.Location = New System.Drawing.Point(412, 20)
-        Me.lrVisNav.SetLRSable(Me.txtVisNavCatEnd, AlleVia.Common.LRSOption.LRS_READONLY)
+        Me.lrVisNav.SetLRSable(Me.txtVisNavCatEnd, AlleVia.Common.LRSOption.Break)
         Me.txtVisNavCatEnd.Name = "txtVisNavCatEnd"
         Me.txtVisNavCatEnd.Size = New System.Drawing.Size(60, 21)
         Me.txtVisNavCatEnd.TabIndex = 23
@@ -153,7 +153,7 @@ Partial Public Class frmVisNav
         Me.btnEndImage.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.btnEndImage.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
         Me.btnEndImage.Location = New System.Drawing.Point(448, 110)
-        Me.lrVisNav.SetLRSable(Me.btnEndImage, AlleVia.Common.LRSOption.LRS_ENABLE)
+        Me.lrVisNav.SetLRSable(Me.btnEndImage, AlleVia.Common.LRSOption.Yes)
         Me.btnEndImage.Name = "btnEndImage"
         Me.btnEndImage.Size = New System.Drawing.Size(24, 21)
         Me.btnEndImage.TabIndex = 22
@@ -165,7 +165,7 @@ Partial Public Class frmVisNav
         Me.lblEndImage.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.lblEndImage.Location = New System.Drawing.Point(148, 94)
-        Me.lrVisNav.SetLRSable(Me.lblEndImage, AlleVia.Common.LRSOption.LRS_ENABLE)
+        Me.lrVisNav.SetLRSable(Me.lblEndImage, AlleVia.Common.LRSOption.Yes)
         Me.lblEndImage.Name = "lblEndImage"
         Me.lblEndImage.Size = New System.Drawing.Size(320, 16)
         Me.lblEndImage.TabIndex = 4
@@ -177,7 +177,7 @@ Partial Public Class frmVisNav
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.txtEndImage.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.txtEndImage.Location = New System.Drawing.Point(140, 110)
-        Me.lrVisNav.SetLRSable(Me.txtEndImage, AlleVia.Common.LRSOption.LRS_READONLY)
+        Me.lrVisNav.SetLRSable(Me.txtEndImage, AlleVia.Common.LRSOption.Break)
         Me.txtEndImage.Name = "txtEndImage"
         Me.txtEndImage.ReadOnly = True
         Me.txtEndImage.Size = New System.Drawing.Size(312, 21)
@@ -188,7 +188,7 @@ Partial Public Class frmVisNav
         Me.lblCatSpec.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.lblCatSpec.Location = New System.Drawing.Point(148, 50)
-        Me.lrVisNav.SetLRSable(Me.lblCatSpec, AlleVia.Common.LRSOption.LRS_ENABLE)
+        Me.lrVisNav.SetLRSable(Me.lblCatSpec, AlleVia.Common.LRSOption.Yes)
         Me.lblCatSpec.Name = "lblCatSpec"
         Me.lblCatSpec.Size = New System.Drawing.Size(320, 16)
         Me.lblCatSpec.TabIndex = 2
@@ -200,7 +200,7 @@ Partial Public Class frmVisNav
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.txtCatSpec.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.txtCatSpec.Location = New System.Drawing.Point(140, 66)
-        Me.lrVisNav.SetLRSable(Me.txtCatSpec, AlleVia.Common.LRSOption.LRS_READONLY)
+        Me.lrVisNav.SetLRSable(Me.txtCatSpec, AlleVia.Common.LRSOption.Break)
         Me.txtCatSpec.Name = "txtCatSpec"
         Me.txtCatSpec.ReadOnly = True
         Me.txtCatSpec.Size = New System.Drawing.Size(332, 21)
@@ -212,7 +212,7 @@ Partial Public Class frmVisNav
                     Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
         Me.pbxEndCat.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.pbxEndCat.Location = New System.Drawing.Point(8, 27)
-        Me.lrVisNav.SetLRSable(Me.pbxEndCat, AlleVia.Common.LRSOption.LRS_ENABLE)
+        Me.lrVisNav.SetLRSable(Me.pbxEndCat, AlleVia.Common.LRSOption.Yes)
         Me.pbxEndCat.Name = "pbxEndCat"
         Me.pbxEndCat.Size = New System.Drawing.Size(124, 105)
         Me.pbxEndCat.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
@@ -223,7 +223,7 @@ Partial Public Class frmVisNav
         '
         Me.lblEndDot.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.lblEndDot.Location = New System.Drawing.Point(404, 24)
-        Me.lrVisNav.SetLRSable(Me.lblEndDot, AlleVia.Common.LRSOption.LRS_ENABLE)
+        Me.lrVisNav.SetLRSable(Me.lblEndDot, AlleVia.Common.LRSOption.Yes)
         Me.lblEndDot.Name = "lblEndDot"
         Me.lblEndDot.Size = New System.Drawing.Size(10, 16)
         Me.lblEndDot.TabIndex = 26
@@ -236,7 +236,7 @@ Partial Public Class frmVisNav
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.grbParentCat.Controls.Add(Me.ctrVisNav)
         Me.grbParentCat.Location = New System.Drawing.Point(4, 4)
-        Me.lrVisNav.SetLRSable(Me.grbParentCat, AlleVia.Common.LRSOption.LRS_ENABLE)
+        Me.lrVisNav.SetLRSable(Me.grbParentCat, AlleVia.Common.LRSOption.Yes)
         Me.grbParentCat.Name = "grbParentCat"
         Me.grbParentCat.Size = New System.Drawing.Size(484, 180)
         Me.grbParentCat.TabIndex = 8
@@ -258,7 +258,7 @@ Partial Public Class frmVisNav
         Me.Controls.Add(Me.btnCancel)
         Me.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
-        Me.lrVisNav.SetLRSable(Me, AlleVia.Common.LRSOption.LRS_ENABLE)
+        Me.lrVisNav.SetLRSable(Me, AlleVia.Common.LRSOption.Yes)
         Me.MinimumSize = New System.Drawing.Size(500, 400)
         Me.Name = "frmVisNav"
         Me.Text = "Visual navigation category"

@@ -417,7 +417,7 @@ Public Class BCStream
     ''' class and default unit all follow from the attribute.
     ''' </summary>
     Public Class BCItem
-        Inherits SMAP6.Base.PropItem
+        Inherits PropItem
 
         Public Property bcAttr() As BC_ATTR
             Get

@@ -190,7 +190,7 @@ Public Class Category
             Return m_CSData
         End Get
     End Property
-    Public Property GUIDVer() As SMAP6.Base.GUIDVer
+    Public Property GUIDVer() As SMAP6.Base.GUIDVer Implements I_Category.GUIDVer
         Get
             Return mGUIDVer
         End Get
@@ -472,7 +472,7 @@ Public Class Category
         Next
     End Sub
 #Region " Property definitions reading "
-    Private smapID As Collections.Specialized.HybridDictionary
+    Private smapID As System.Collections.Specialized.HybridDictionary
     Private Sub LoadSmapPropDef(ByRef SI As SMAPInfo)
         smapID = New System.Collections.Specialized.HybridDictionary(8)
         For i As Integer = 0 To SI.pm.nPropSum - 1
@@ -517,7 +517,7 @@ Public Class Category
         '' Remember UGS branch name
         If SI.HasLang(DefaultLanguage) Then
             DefLang = DefaultLanguage
-            m_UGSBranch = SI.stream(DefLang).strCatPath.TrimEnd({"\"c}).Trim
+            m_UGSBranch = SI.stream.LH(DefLang).strCatPath.TrimEnd({"\"c}).Trim
         Else
             DefLang = Singleton(Of LRS).Instance.Language
             m_UGSBranch = ""
@@ -526,10 +526,10 @@ Public Class Category
         For Each xlang In SupportedLanguages
             ' Trailing backslashes are dropped; an empty specification defaults to the last
             ' segment of the branch.
-            xstrBranch = SI.stream(xlang).strCatPath.TrimEnd({"\"c}).Trim
-            xstrSpec = SI.stream(xlang).strCatSpec.Trim
+            xstrBranch = SI.stream.LH(xlang).strCatPath.TrimEnd({"\"c}).Trim
+            xstrSpec = SI.stream.LH(xlang).strCatSpec.Trim
             If xstrBranch <> "" Then
-                If xstrSpec = "" Then xstrSpec = Utils.GetLastCat(xstrBranch)
+                If xstrSpec = "" Then xstrSpec = Base.Utils.GetLastCat(xstrBranch)
                 LangStr.Add("BRANCH@" & CStr(xlang), xstrBranch)
                 LangStr.Add("SPEC@" & CStr(xlang), xstrSpec)
                 If xlang = DefLang Then
@@ -585,7 +585,7 @@ Public Class Category
 
         Dim relPath As String = ""
         If Not FileServer.IsURL(_basePath) Then
-            If _basePath <> GenFolder Then relPath = Utils.GetLastCat(_basePath)
+            If _basePath <> GenFolder Then relPath = Base.Utils.GetLastCat(_basePath)
             xFFolder = FileServer.BuildPath(relPath, xFFolder)
             xFFolder = FileServer.BuildPath(GenFolder, xFFolder)
         Else
@@ -703,7 +703,7 @@ Public Class Category
             If HasPIP Then UGS.cs_change_desc(d.GUIDVer.GUID, stTypedilu)
             If HasBC Then UGS.BC_change_desc(d.GUIDVer.GUID, stTypedilu)
             ' Profile part types are also added to the FW table under the category norm.
-            If Utils.Is_ProfilParttype(stTypedilu) Then UGS.FW_Add(d.GUIDVer.GUID, Norma, stTypedilu)
+            If Base.Utils.Is_ProfilParttype(stTypedilu) Then UGS.FW_Add(d.GUIDVer.GUID, Norma, stTypedilu)
         End If
         ' Without a pipe class property, the UGS branch read from the default language is used as
         ' pipe class.
@@ -877,7 +877,7 @@ Public Class Category
     ''' </summary>
     Private Function NoCheckVer(ByRef sender As DBDocument) As Boolean
         Dim xdc As New DBDocument(CType(sender, FileDocument).FilePath)
-        xdc.DB_Read(DOCATTRIB.StatusID, DOCATTRIB.GUIDVer, DOCATTRIB.ID_Cat)
+        xdc.DB_Read(New DOCATTRIB() {DOCATTRIB.StatusID, DOCATTRIB.GUIDVer, DOCATTRIB.ID_Cat})
         If xdc.ID < 0 Then Return False
         Select Case xdc.StatusID
             Case STATUS.VALID
@@ -998,7 +998,7 @@ Public Class Category
     ''' <summary>BC stream</summary>
     Private xBC As BCStream
     ''' <summary>Piping definition of UGS category</summary>
-    Private xPIPCSdef As CSDefinition
+    Private xPIPCSdef As Integer()
 
 #End Region
 

@@ -451,7 +451,7 @@ End Sub
 
 #Region "I report"
 
-Protected Overridable Sub onDataChange() Implements SMAP6.Base.I_Reportable.onDataChange
+Protected Overridable Sub onDataChange()
   RaiseEvent DataChange()
 End Sub
 Public Event DataChange() Implements SMAP6.Base.I_Reportable.DataChange
@@ -503,7 +503,7 @@ End Sub
 ''' This replaces the whole contents with the filter result and always raises DataChange, even
 ''' while events are being remembered.
 ''' </summary>
-Public Overridable Sub onFilterChanged() Implements I_Filtrable.onFilterChanged
+Public Overridable Sub onFilterChanged()
   Me.Clear()
   DB.DBDoc.ProcessFilter(Filter, Me)
   m_FLoaded = True

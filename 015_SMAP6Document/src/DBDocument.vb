@@ -19,9 +19,9 @@ Partial Public Class DBDocument
     Public Event BeforeRegistate(ByRef Cancel As Boolean, ByRef Doc As DBDocument)
     Public Event AfterRegistrate(ByVal Doc As DBDocument)
 
-    Friend ReadOnly Property LangStr As Collections.Specialized.StringDictionary
+    Friend ReadOnly Property LangStr As System.Collections.Specialized.StringDictionary
         Get
-            If m_LangStr Is Nothing Then m_LangStr = New Collections.Specialized.StringDictionary
+            If m_LangStr Is Nothing Then m_LangStr = New System.Collections.Specialized.StringDictionary
             Return m_LangStr
         End Get
     End Property
@@ -67,7 +67,7 @@ Partial Public Class DBDocument
             Return m_dbPropsDefLoaded
         End Get
     End Property
-    Private m_dbPropsDefLoaded As Boolean = False
+    Protected m_dbPropsDefLoaded As Boolean = False
 
     ''' <summary>
     ''' creates a new SMAPDBDocument with Properties definition PropDef 

@@ -4,11 +4,11 @@ Imports SMAP6
 
 Public Class Document
     Implements I_Document, SMAP6.Base.I_DocDisplay, IDisposable, SMAP6.Base.I_ReportableUpdate
-    Shared DISPLAY_NONE As String = Singleton(Of LRS).Instance("strNone", "#<strNone>")
+    Protected Shared DISPLAY_NONE As String = Singleton(Of LRS).Instance("strNone", "#<strNone>")
 
 #Region "MEMBERS"
     Protected m_Props As PropMan
-    Protected m_Row As DB6.dsDocR.DocRow
+    Protected m_Row As dsDoc.DocRow
     Protected m_Ext, m_FilenameWE As String
     Protected m_CadActDoc As Boolean 'Actual document in Cad (specific case. Path is not set yet)
     Protected mGUIDVer As SMAP6.Base.GUIDVer = SMAP6.Base.GUIDVer.EMPTY
@@ -583,7 +583,7 @@ Public Class Document
     ''' silently with the table as far as it got.
     ''' </summary>
     Friend Sub Fill(ByRef dt As System.Data.DataTable, ByVal Pfilter As PropertyIDList, ByVal Dfilter As DocAttribList, _
-           ByVal FilterChanged As Boolean, ByVal units As Boolean, ByVal RemoveC As Boolean, ByVal SortCOl As Integer)
+           ByVal FilterChanged As Boolean, ByVal units As Boolean, ByVal RemoveC As Boolean, ByVal SortCOl As Integer) Implements SMAP6.Base.I_Reportable.Fill
         Try
             Fill(CType(dt, dsPropRep.PropValDataTable), Pfilter, Dfilter, FilterChanged, units, RemoveC, SortCOl)
         Catch ex As Exception

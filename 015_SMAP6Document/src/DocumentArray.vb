@@ -338,7 +338,7 @@ Public Class FileDisplayArray : Inherits Hashtable : Implements I_DocArray
         MyBase.Add(CType(value, I_DocDisplay).DisplayPath, value)
     End Sub
 
-    Public Overloads Function Contains(ByVal displaypath As String) As Boolean
+    Public Overloads Function Contains(ByVal displaypath As String) As Boolean Implements I_DocArray.Contains
         Return MyBase.Contains(displaypath)
     End Function
 
@@ -352,7 +352,7 @@ Public Class FileDisplayArray : Inherits Hashtable : Implements I_DocArray
         max -= 1
     End Function
 
-    Default Public ReadOnly Property Item(ByVal DisplayPath As String) As I_Document
+    Default Public Shadows ReadOnly Property Item(ByVal DisplayPath As String) As I_Document Implements I_DocArray.Item
         Get
             Return CType(MyBase.Item(DisplayPath), I_Document)
         End Get
@@ -380,7 +380,7 @@ Public Class FileDisplayArray : Inherits Hashtable : Implements I_DocArray
         End Get
     End Property
 
-    Public Overrides ReadOnly Property Count() As Integer
+    Public Overrides ReadOnly Property Count() As Integer Implements I_DocArray.Count
         Get
             Return MyBase.Count
         End Get
@@ -620,7 +620,7 @@ Public Class FileGener
     ''' upper-case. With an empty cllFolders no check runs and the first resolved name is
     ''' returned.
     ''' </summary>
-    Public Function GetFileName(ByVal Template As String, ByVal initValue As String, ByVal bUseFolderOn1Level As Boolean, ByVal cllFolders As Collections.Specialized.StringCollection, ByVal cllProhibitNames As Collections.Specialized.StringCollection) As String
+    Public Function GetFileName(ByVal Template As String, ByVal initValue As String, ByVal bUseFolderOn1Level As Boolean, ByVal cllFolders As System.Collections.Specialized.StringCollection, ByVal cllProhibitNames As System.Collections.Specialized.StringCollection) As String
         Template = Template.Trim
         initValue = initValue.Trim
 
@@ -720,7 +720,7 @@ Public Class FileGener
         Return New String(ch)
     End Function
 
-    Public Class GeneratorOverflowException : Inherits SMAP6.Base.MultiLangException
+    Public Class GeneratorOverflowException : Inherits SMAP6.MultiLangException
         Public Sub New()
             MyBase.New()
         End Sub

@@ -25,14 +25,14 @@ Partial Public Class FileDocument
 
 #Region "Exceptions"
     Public Class CannotReadPropertiesException
-        Inherits SMAP6.Base.MultiLangException
+        Inherits SMAP6.MultiLangException
         Public Sub New()
             MyBase.New()
         End Sub
     End Class
 
     Public Class NCFCannotResolveException
-        Inherits SMAP6.Base.MultiLangException
+        Inherits SMAP6.MultiLangException
         Public Sub New(file As String)
             MyBase.New(file)
         End Sub
@@ -221,7 +221,7 @@ Partial Public Class FileDocument
     End Sub
 
 #Region "FileProperties"
-    Private m_FilePropsloaded As Boolean = False
+    Protected m_FilePropsloaded As Boolean = False
 
     Public Property File_PropsLoaded() As Boolean
         Get

@@ -255,11 +255,11 @@ Public Class GenStream
         If pm Is Nothing Then Exit Sub
         Select Case nClass
             Case PROP_CLASS.CUSTOM
-                pm.set_Custom(strName, strValue)
+                pm.Custom(strName) = strValue
             Case Else
                 If pm.IsClassSupported(nClass) AndAlso id > 0 _
                 Then
-                    pm.set_File(nClass, id, strValue)
+                    pm.File(nClass, id) = strValue
                 End If
         End Select
 

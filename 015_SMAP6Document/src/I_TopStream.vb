@@ -4,7 +4,7 @@ Imports AlleVia
 ''' Top-level stream of a document, either single-part or multi-part.
 ''' </summary>
 Public Interface I_TopStream
-    Inherits I_Stream
+    Inherits I_Stream, I_Check
 
     ReadOnly Property nStreamType() As SMAPInfo.STREAM_TYPE
     ''' <summary>

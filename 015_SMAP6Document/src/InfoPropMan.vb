@@ -8,7 +8,7 @@ Imports AlleVia.Common
 ''' </summary>
 Public Class InfoPropMan
     Inherits PropMan
-    Implements I_SMAPPropArray, I_ValArray, I_MultiLang, I_MultiVar
+    Implements I_SMAPPropArray, I_ValArray, I_MultiLang, I_MultiVar, I_Check, I_Serializable
 
     ''' <summary>
     ''' A new manager starts with an empty dataset, and a UnitMan is created only when um is still
@@ -420,7 +420,7 @@ Public Class InfoPropMan
             .AcceptChanges()
         End With
     End Sub
-    Default Public ReadOnly Property Item(ByVal iProp As Integer, ByVal iPart As Integer, ByVal nLangID As Language) As PropItem
+    Default Public Overloads ReadOnly Property Item(ByVal iProp As Integer, ByVal iPart As Integer, ByVal nLangID As Language) As PropItem
         Get
             ' Failures are logged and give Nothing instead of an exception.
             Try
@@ -432,7 +432,7 @@ Public Class InfoPropMan
         End Get
     End Property
 
-    Default Public ReadOnly Property Item(ByVal guidProp As String, Optional ByVal iPart As Integer = 0) As PropItem
+    Default Public Overloads ReadOnly Property Item(ByVal guidProp As String, Optional ByVal iPart As Integer = 0) As PropItem
         Get
             ' Looks up by GUID in the interface language. An unknown GUID throws
             ' GuidNotFoundException here rather than returning Nothing.
@@ -797,7 +797,7 @@ Public Class InfoPropMan
             End If
         End Set
     End Property
-    Public Sub AddVal(ByVal iPart As Integer, ByVal iProp As Integer, ByVal iVal As Integer, ByVal numVal As Double, ByVal strVal As String, Optional ByVal nValFormat As VAL_FORMAT = VAL_FORMAT.GENERAL, Optional ByVal bIsDefault As Boolean = False)
+    Public Overloads Sub AddVal(ByVal iPart As Integer, ByVal iProp As Integer, ByVal iVal As Integer, ByVal numVal As Double, ByVal strVal As String, Optional ByVal nValFormat As VAL_FORMAT = VAL_FORMAT.GENERAL, Optional ByVal bIsDefault As Boolean = False)
         ' Val rows have no default flag, so bIsDefault is kept only for value 0.
         If iVal = 0 Then
             AddPart(iPart, iProp, numVal, strVal, nValFormat, bIsDefault)
@@ -831,7 +831,7 @@ Public Class InfoPropMan
                     .strDesc = value.Label
 
                     ' Find smap prop def from database. If not found, use the given value.
-                    Dim defItem As I_Property = Me.DBCache.Properties(Me.DBCache.Properties.Find(value))
+                    Dim defItem As I_Property = DBCache.Properties(DBCache.Properties.Find(value))
                     If defItem Is Nothing Then defItem = value
 
 
@@ -851,7 +851,7 @@ Public Class InfoPropMan
                 Throw New NotSupportedException
         End Select
     End Sub
-    Public Overloads Sub Clear() Implements I_SMAPPropArray.Clear
+    Public Overloads Sub Clear()
         MyBase.Clear()
         pds.Clear()
     End Sub
@@ -921,7 +921,7 @@ Public Class InfoPropMan
         End Get
     End Property
 
-    Default Public ReadOnly Property Item(ByVal id_cat As Integer, ByVal id_prop As Integer) As I_SMAPProperty Implements I_SMAPPropArray.Item
+    Default Public Overloads ReadOnly Property Item(ByVal id_cat As Integer, ByVal id_prop As Integer) As I_SMAPProperty Implements I_SMAPPropArray.Item
         Get
             Return LNG_Item(id_cat, id_prop, Settings.DefaultLanguage)
         End Get

@@ -62,7 +62,7 @@ Public Class LangHeader
 		Try
 			' Validation errors are logged instead of thrown, so Check reports them together
 			' with the empty-path error.
-			FileServer.ValidatePathPart(FileServer.PathFromNorm(Me.strEndCat, True), Language.ALL, 32, 1, False)
+			FileServer.ValidatePathPart(FileServer.PathFromNorm(Me.strEndCat, True), Language.Empty, 32, 1, False)
 		Catch e As Exception
 			lm.Log(e, LogMan.LOG_MODE.ERR)
 			b = False
@@ -184,7 +184,7 @@ Public Class LangHeader
 			Dim strCat As String = Me.strEndCat
 			' Falls back to the last category of the default language, and after that to the
 			' header's VisNav category itself.
-			If Len(strCat) = 0 Then strCat = Utils.GetLastCat(si.ids.LangInfo.FindByiLangID(SMAP6.Base.Settings.DefaultLanguage).strCatPath)
+			If Len(strCat) = 0 Then strCat = Base.Utils.GetLastCat(si.ids.LangInfo.FindByiLangID(SMAP6.Base.Settings.DefaultLanguage).strCatPath)
 
 			If Len(strCat) > 0 Then
 				sNode &= CATEGORY_SEPARATOR

@@ -36,7 +36,7 @@ Public Class MultiStream : Inherits LogBase : Implements I_TopStream, I_Stream
     ''' Delegates to the owning document; the stream keeps no language list of its own.
     ''' </summary>
     <ComponentModel.Browsable(False)> _
-    Public Overloads Function HasLang(ByVal nLangID As Common.Language) As Boolean Implements I_TopStream.HasLang, I_Stream.HasLang
+    Public Overloads Function HasLang(ByVal nLangID As Common.Language) As Boolean Implements I_TopStream.HasLang
         Return parent.HasLang(nLangID)
     End Function
 
@@ -76,7 +76,7 @@ Public Class MultiStream : Inherits LogBase : Implements I_TopStream, I_Stream
     ''' Runs every check even after a failure, so all problems reach the log. Pass Nothing for lm to
     ''' check without logging.
     ''' </summary>
-    Public Function Check(ByVal lm As LogMan) As Boolean Implements I_Stream.Check
+    Public Function Check(ByVal lm As LogMan) As Boolean Implements I_TopStream.Check
         Dim bRes As Boolean = True
 
 #Region " Check Rows "

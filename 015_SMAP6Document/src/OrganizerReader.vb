@@ -1580,8 +1580,8 @@ skip:
   ' Deletes exposedly saved history in custom properties of the document. It is used on the conversion to the new
   ' configuration or the Organizer updating.
   Public Sub DeleteExposedHistory(ByVal pFileProp As PropMan)
-    Dim pSc As New Collections.Specialized.StringCollection
-    Dim pSe As Collections.Specialized.StringEnumerator
+    Dim pSc As New System.Collections.Specialized.StringCollection
+    Dim pSe As System.Collections.Specialized.StringEnumerator
     Dim sCus As String
     Dim pPvT As PropValTwin
 
@@ -1939,7 +1939,7 @@ skip:
     ' to k*256+255, so position 256 already falls into the second block. Worked example: 255
     ' characters give 256, while 256 or 300 characters give 512. Slots that no input reaches stay
     ' spaces.
-    sHelp = Space(Len(sBuffer) \ 256 * 256 + 256)
+    sHelp = Space((Len(sBuffer) \ 256) * 256 + 256)
     For pCur = 1 To Len(sBuffer)
       ' Moves each character to a scrambled slot inside its own 256-character block. The offset
       ' within the block is XORed with a key that changes per block, which swaps the 256 offsets
@@ -1968,7 +1968,7 @@ skip:
           'Remove header, we didnt need it.
           sBuffer = Mid$(sBuffer, 31)
 
-          sHelp = Space(Len(sBuffer) \ 256 * 256 + 256)
+          sHelp = Space((Len(sBuffer) \ 256) * 256 + 256)
           For pCur = 1 To Len(sBuffer)
             ' Inverse of CodeBuffer: reads the scrambled slot back into its natural position.
             ' Positions past the stored length read "" and stay spaces, so the decoded XML carries
@@ -1993,7 +1993,7 @@ skip:
           'Remove header, we didnt need it.
           sBufferSecond = Mid$(sBufferSecond, 31)
 
-          sHelp = Space(Len(sBufferSecond) \ 256 * 256 + 256)
+          sHelp = Space((Len(sBufferSecond) \ 256) * 256 + 256)
           For pCur = 1 To Len(sBufferSecond)
             pCur2 = (pCur \ 256) * 256 + ((pCur Mod 256) Xor (((pCur \ 256) + 1) * &H39 Mod 256)) + 1
             Mid$(sHelp, pCur, 1) = Mid$(sBufferSecond, pCur2, 1)

@@ -43,13 +43,13 @@ Public Class Pager
         End Set
     End Property
 
-    Dim m_Data As Document.MultiDocArray
-    Public ReadOnly Property Data() As Base.I_SMAPDocArray Implements Base.I_Reportable.Data
+    Dim m_Data As MultiDocArray
+    Public ReadOnly Property Data() As Base.I_SMAPDocArray
         Get
             ' Data is created on first use, and its DataChange is forwarded as this pager's
             ' DataChange.
             If m_Data Is Nothing Then
-                m_Data = New Document.MultiDocArray(True)
+                m_Data = New MultiDocArray(True)
                 AddHandler m_Data.DataChange, AddressOf on_m_dataChanged
             End If
             Return m_Data
@@ -219,8 +219,8 @@ Public Class Pager
     ''' <param name="DT">DataTable to process</param>
     ''' <param name="Pfilter">Properties filter to apply, <code>Nothing</code> if none</param>
     ''' <param name="units">Whether to show PROP(UNIT) columns</param>
-    Friend Sub Fill(ByRef DT As System.Data.DataTable, ByVal Pfilter As Base.PropertyIDList, ByVal Dfilter As Base.DocAttribList, ByVal FilterChanged As Boolean, ByVal units As Boolean, ByVal RemoveC As Boolean, Optional ByVal SortCOl As Integer = 0)
-        CType(Data, Document.MultiDocArray).Fill(DT, Pfilter, Dfilter, FilterChanged, units, RemoveC, SortCOl)
+    Friend Sub Fill(ByRef DT As System.Data.DataTable, ByVal Pfilter As Base.PropertyIDList, ByVal Dfilter As Base.DocAttribList, ByVal FilterChanged As Boolean, ByVal units As Boolean, ByVal RemoveC As Boolean, ByVal SortCOl As Integer) Implements Base.I_Reportable.Fill
+        CType(Data, MultiDocArray).Fill(DT, Pfilter, Dfilter, FilterChanged, units, RemoveC, SortCOl)
     End Sub
 #End Region
 
@@ -317,10 +317,10 @@ Public Class Pager
         End Set
     End Property
 
-    Public Sub EventRememberStart() Implements Base.I_Reportable.EventRememberStart
+    Public Sub EventRememberStart()
         m_Data.EventRememberStart()
     End Sub
-    Public Sub EventRememberEnd() Implements Base.I_Reportable.EventRememberEnd
+    Public Sub EventRememberEnd()
         m_Data.EventRememberEnd()
     End Sub
 

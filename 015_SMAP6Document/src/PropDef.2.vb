@@ -123,7 +123,7 @@ Public Class PropDef
         Return resp
     End Function
 
-    Public Overridable Sub Synchronize() Implements I_Property.Synchronize
+    Public Overridable Sub Synchronize()
         Dim k As Integer
         'Agregado 290109
         Dim IDold As Integer = ID
@@ -493,8 +493,8 @@ Public Class ValueDef
         ' Offsets 4, 5 and 6 above VirtualStartPos hold dates stored as tick counts. For example,
         ' ID = VirtualStartPos + 5 is formatted as a long date. A value that does not convert to
         ' Long is returned unchanged.
-        Dim pos As Integer = Me.ID_Prop - ClassDocument.Cache.StdProperties.VirtualStartPos
-        If Me.ID_Prop > ClassDocument.Cache.StdProperties.VirtualStartPos Then
+        Dim pos As Integer = Me.ID_Prop - Cache.StdProperties.VirtualStartPos
+        If Me.ID_Prop > Cache.StdProperties.VirtualStartPos Then
             Select Case pos
                 Case 4, 5, 6
                     Try

@@ -34,7 +34,7 @@ Public Class PropsDict : Inherits Hashtable : Implements CB.I_PropArray, CB.I_Re
         Return MyBase.Contains(id.ToString)
     End Function
 
-    Public Overloads Sub Add(ByVal value As I_Property)
+    Public Overloads Sub Add(ByVal value As I_Property) Implements CB.I_PropArray.Add
         ' The key is the ID at the time of adding. A duplicate ID makes Hashtable.Add throw
         ' ArgumentException.
         MyBase.Add(value.ID.ToString, value)

@@ -14,7 +14,7 @@ Public Class PropItem
     'property ID
     Protected m_iProp As Integer
     Protected m_iPart As Integer
-    Protected m_nLangID As Language = Language.I
+    Protected m_nLangID As Language = Language.Empty
     Friend m_strName As String = ""
     Friend m_guidProp As String
 
@@ -58,7 +58,7 @@ Public Class PropItem
     Sub New()
         Me.m_iProp = 0
         Me.m_iPart = 0
-        Me.m_nLangID = Language.I
+        Me.m_nLangID = Language.Empty
         If um Is Nothing Then _
             um = New UnitMan
     End Sub
@@ -69,11 +69,11 @@ Public Class PropItem
     Sub New(ByRef um As UnitMan)
         Me.m_iProp = 0
         Me.m_iPart = 0
-        Me.m_nLangID = Language.I
+        Me.m_nLangID = Language.Empty
         PropItem.um = um
     End Sub
 
-    Sub New(ByVal iProp As Integer, Optional ByVal iPart As Integer = 0, Optional ByVal nLangID As Language = Language.I)
+    Sub New(ByVal iProp As Integer, Optional ByVal iPart As Integer = 0, Optional ByVal nLangID As Language = Language.Empty)
         Me.m_iProp = iProp
         Me.m_iPart = iPart
         Me.m_nLangID = nLangID
@@ -84,7 +84,7 @@ Public Class PropItem
 #Region " --------------------------------------- ID "
 
     <Category("ID")>
-    Public Overridable Property ID As Integer
+    Public Overridable Property ID As Integer Implements I_Property.ID
         Get
             Return m_iProp
         End Get
@@ -113,7 +113,7 @@ Public Class PropItem
     End Property
 
     <Category("ID")>
-    Public Overridable Property Name As String
+    Public Overridable Property Name As String Implements I_Property.Name
         Get
             Return m_strName
         End Get
@@ -123,7 +123,7 @@ Public Class PropItem
     End Property
 
     <Category("ID")>
-    Public Overridable Property GUIDProp As String
+    Public Overridable Property GUIDProp As String Implements I_Property.GUIDProp
         Get
             Return m_guidProp
         End Get
@@ -213,7 +213,7 @@ Public Class PropItem
             End Select
         End Get
     End Property
-    <Category("Definition")> Public Property Flags As PROP_FLAG
+    <Category("Definition")> Public Property Flags As PROP_FLAG Implements I_SMAPProperty.Flags
         Get
             Return m_nFlags
         End Get
@@ -221,7 +221,7 @@ Public Class PropItem
             m_nFlags = value
         End Set
     End Property
-    <Category("Definition")> Public Property Label As String
+    <Category("Definition")> Public Property Label As String Implements I_SMAPProperty.Label
         Get
             Return m_strLabel
         End Get
@@ -233,7 +233,7 @@ Public Class PropItem
 
 #Region " --------------------------------------- Unit"
 
-    <Category("Unit")> Public Overridable Property UnitClass As UNIT_CLASS
+    <Category("Unit")> Public Overridable Property UnitClass As UNIT_CLASS Implements I_Property.UnitClass
         Get
             Return m_nUnitClass
         End Get
@@ -257,7 +257,7 @@ Public Class PropItem
         End Set
     End Property
 
-    <Category("Unit")> Public Overridable Property Unit As UNIT
+    <Category("Unit")> Public Overridable Property Unit As UNIT Implements I_SMAPProperty.Unit
         Get
             Return m_nUnit
         End Get
@@ -266,7 +266,7 @@ Public Class PropItem
         End Set
     End Property
 
-    <Category("Unit")> Public Overridable Property CustomUnit As String
+    <Category("Unit")> Public Overridable Property CustomUnit As String Implements I_SMAPProperty.CustomUnit
         Get
             Return m_strCustomUnit
         End Get
@@ -448,11 +448,11 @@ Public Class PropItem
                     ' Trim removes bracket characters from both ends. If nothing was removed, the
                     ' text had no brackets and is rejected. The element count is set before
                     ' writing, so the alias arrays are already sized for every index.
-                    strV = value.Trim(Interval.strBrackets)
+                    strV = value.Trim(Base.Interval.strBrackets)
                     If strV = value Then
                         Throw New ArgumentException("vector needs brackets")
                     End If
-                    Dim astr() As String = strV.Split(Interval.strDelims)
+                    Dim astr() As String = strV.Split(Base.Interval.strDelims)
                     nValSum = astr.Length
                     For i As Integer = 0 To nValSum - 1
                         strDisplayValue(i) = astr(i).Trim
@@ -924,7 +924,7 @@ Public Class PropItem
 #End Region
 
 #Region " --------------------------------------- retro "
-    Public Function DBLoaded() As Boolean
+    Public Function DBLoaded() As Boolean Implements I_Property.DBLoaded
         Return False
     End Function
 
@@ -945,7 +945,7 @@ Public Class PropItem
     ''' <summary>
     ''' Always True, while DBLoaded always returns False.
     ''' </summary>
-    Public Function Loaded() As Boolean
+    Public Function Loaded() As Boolean Implements I_Property.Loaded
         Return True
     End Function
 
@@ -953,7 +953,7 @@ Public Class PropItem
     ''' Always reports a constant single property. The setter only validates the value and stores
     ''' nothing.
     ''' </summary>
-    <Category("Definition")> Public Overridable Property SmapType As PROP_CLASS
+    <Category("Definition")> Public Overridable Property SmapType As PROP_CLASS Implements I_Property.SmapType
         Get
             Return PROP_CLASS.constSingleSmapProp
         End Get
@@ -972,14 +972,14 @@ Public Class PropItem
         Return Me.GUIDProp
     End Function
 
-    Public Function getNew() As I_SMAPProperty
+    Public Function getNew() As I_SMAPProperty Implements I_SMAPProperty.getNew
         Return New PropItem
     End Function
 
     ''' <summary>
     ''' Not supported for reading or writing.
     ''' </summary>
-    Overridable Property id_cat As Integer
+    Overridable Property id_cat As Integer Implements I_SMAPProperty.id_cat
         Get
             Throw New NotSupportedException
         End Get
@@ -988,7 +988,7 @@ Public Class PropItem
         End Set
     End Property
 
-    Overridable Property Variable As String
+    Overridable Property Variable As String Implements I_SMAPProperty.Variable
         Get
             Return strVariable
         End Get
@@ -1033,7 +1033,7 @@ Public Class PropItem
     ''' Does check. Files warning/error in lm.
     ''' Returns False if error(s) was found
     ''' </summary>
-    Public Function Check(lm As LogMan) As Boolean
+    Public Function Check(lm As LogMan) As Boolean Implements I_Check.Check
         ' Every check runs even after a failure, so all problems are logged in one pass.
         Dim bOk As Boolean = True
 

@@ -84,7 +84,7 @@ Public Class PropertyStorage
     RaiseEvent PropertyOrderChanged(Me, New PropertyOrderEventArgs(whatPropID))
   End Sub
 
-  Public Sub Store(Optional ByVal ErrFileList As Collections.Specialized.StringCollection = Nothing)
+  Public Sub Store(Optional ByVal ErrFileList As System.Collections.Specialized.StringCollection = Nothing)
     Try
       SMB.FileServer.WriteXML(Me, srcPath, XmlWriteMode.IgnoreSchema)
     Catch ex As Exception
@@ -98,7 +98,7 @@ Public Class PropertyStorage
   ''' If the file exists but cannot be read, the error is logged and the rows are rebuilt. A missing
   ''' file is rebuilt without logging. Both paths then sync with the database and apply settings.
   ''' </summary>
-  Public Sub Load(Optional ByVal ErrFileList As Collections.Specialized.StringCollection = Nothing)
+  Public Sub Load(Optional ByVal ErrFileList As System.Collections.Specialized.StringCollection = Nothing)
     Clear()
     Try
       SMB.FileServer.ReadXML(Me, srcPath, XmlReadMode.IgnoreSchema)

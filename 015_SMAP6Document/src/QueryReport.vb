@@ -157,7 +157,7 @@ Public Class QueryReport
     End Set
   End Property
 
-  Public Sub LoadFromFile() Implements Base.I_Report.LoadFromFile
+  Public Sub LoadFromFile()
     If srcFName Is Nothing Then Return
     LoadFromFile(Base.FileServer.BuildPath(Base.FileServer.GetTempDirectory, srcFName))
   End Sub
@@ -199,7 +199,7 @@ Public Class QueryReport
   ''' <summary>
   ''' With no Term rows the function returns Nothing.
   ''' </summary>
-  Public Function CreateFilterTerm() As Base.FilterTerm Implements Base.I_Report.CreateFilterTerm
+  Public Function CreateFilterTerm() As Base.FilterTerm
     Dim cats As Base.CatListID
     Dim valFormat As Base.VAL_FORMAT
     If Term.Count <> 0 Then

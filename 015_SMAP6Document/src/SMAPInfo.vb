@@ -503,7 +503,7 @@ Public Class SMAPInfo
     ''' property manager. The version comes first so that svi picks the matching format for
     ''' everything after it.
     ''' </summary>
-    Public Overrides Sub Serialize(ByRef sm As StreamMan) Implements I_Stream.Serialize
+    Public Overrides Sub Serialize(ByRef sm As StreamMan)
         sm.Access(StreamVersion)
         ' On read this sets the stream type from the file, which creates an empty stream of
         ' that type for the header to fill.
@@ -573,8 +573,8 @@ Public Class SMAPInfo
             StreamVersionInfo.ser50.SerializeDataSet(ids50, sm)
 
             With Me.ids
-                Utils.CopyDataTable(ids50.PartInfo, .PartInfo)
-                Utils.CopyDataTable(ids50.LangInfo, .LangInfo)
+                Base.Utils.CopyDataTable(ids50.PartInfo, .PartInfo)
+                Base.Utils.CopyDataTable(ids50.LangInfo, .LangInfo)
 
                 Dim strPartFolder As String
                 For Each li50 As InfoDataSet50.PartLangInfoRow In ids50.PartLangInfo
@@ -626,7 +626,7 @@ Public Class SMAPInfo
                     .Lang.AddLangRow(lrow.iProp, lrow.iLangID, lrow.strPropName)
                 Next lrow
 
-                Utils.CopyDataTable(pds50.Part, .Part)
+                Base.Utils.CopyDataTable(pds50.Part, .Part)
 
                 ' Parts from 5.0 are never marked as definitions.
                 For Each tmp As PropertyDataSet.PartRow In .Part
@@ -637,7 +637,7 @@ Public Class SMAPInfo
         Else
             StreamVersionInfo.ser50.SerializeDataSet(ids50, sm, ids50.LangInfo.TableName)
 
-            Utils.CopyDataTable(ids50.LangInfo, Me.ids.LangInfo)
+            Base.Utils.CopyDataTable(ids50.LangInfo, Me.ids.LangInfo)
             Me.ids.AcceptChanges()
 
             StreamVersionInfo.ser50.SerializeDataTable(pds50.Type, sm)

@@ -101,7 +101,7 @@ Public Class SMAPValueDef
     ''' </remarks>
     Public Property DisplayValue() As String
         Get
-            Dim ihnv As Interval
+            Dim ihnv As Base.Interval
             Select Case PropClass
                 Case PROP_CLASS.not_spez
                     Return ""
@@ -129,7 +129,7 @@ Public Class SMAPValueDef
                         ' wenn StrVal schon ein Intervall beinhaltet
                         Return StrVal
                     Else
-                        ihnv = New Interval(UnitMan.ValueToUnit(Me.NumVal(0), UnitClass, Unit, True), UnitMan.ValueToUnit(Me.NumVal(1), UnitClass, Unit, True))
+                        ihnv = New Base.Interval(UnitMan.ValueToUnit(Me.NumVal(0), UnitClass, Unit, True), UnitMan.ValueToUnit(Me.NumVal(1), UnitClass, Unit, True))
                         Return ihnv.ToString
                     End If
                 ' Supported classes such as linked, from_db, auto_type or calculated also end
@@ -154,11 +154,11 @@ Public Class SMAPValueDef
                     End If
                 Case PROP_CLASS.intervall
                     Dim ihnv As New SmapInterval(value)
-                    If ihnv.LBound = Double.NaN Or ihnv.UBound = Double.NaN Then
+                    If Double.IsNaN(ihnv.LBound) Or Double.IsNaN(ihnv.UBound) Then
                         Throw New InvalidCastException("cannot parse interval='" & value & "'")
                     End If
-                    Me.NumVal(0) = CType(ihnv, Interval).LBound
-                    Me.NumVal(1) = CType(ihnv, Interval).UBound
+                    Me.NumVal(0) = CType(ihnv, Base.Interval).LBound
+                    Me.NumVal(1) = CType(ihnv, Base.Interval).UBound
                     ' Storing the normalized text lets the getter return it directly instead
                     ' of rebuilding it.
                     StrVal = ihnv.ToString

@@ -66,7 +66,7 @@ Public Class SingleStream : Inherits LogBase : Implements I_TopStream, I_Indexed
     ''' Checks if a given language is available in the current document
     ''' </Summary>
     <ComponentModel.Browsable(False)> _
-    Public Overloads Function HasLang(ByVal nLangID As Common.Language) As Boolean Implements I_TopStream.HasLang, I_Stream.HasLang
+    Public Overloads Function HasLang(ByVal nLangID As Common.Language) As Boolean Implements I_TopStream.HasLang
         Return Me.parent.HasLang(nLangID)
     End Function
 
@@ -166,7 +166,7 @@ Public Class SingleStream : Inherits LogBase : Implements I_TopStream, I_Indexed
     ''' <Summary>
     ''' Checks if all data within the document is consistent
     ''' </Summary>
-    Public Overloads Function Check(ByVal lm As LogMan) As Boolean Implements I_Stream.Check
+    Public Overloads Function Check(ByVal lm As LogMan) As Boolean Implements I_TopStream.Check
         Dim bRes As Boolean = True
 
 #Region " SH "
@@ -305,23 +305,23 @@ Public Class SingleStream : Inherits LogBase : Implements I_TopStream, I_Indexed
     Public Property strPartFileName() As String
         Get
             ' Reads and writes through the header of the resolved language only.
-            Return Me.LH.item(Me.iPart).strPartFileName
+            Return Me.LH.LD(Me.iPart).strPartFileName
         End Get
         Set(ByVal Value As String)
-            Me.LH.item(Me.iPart).strPartFileName = Value
+            Me.LH.LD(Me.iPart).strPartFileName = Value
         End Set
     End Property
     Public Property strPartFolder() As String
         Get
-            Return Me.LH.item(Me.m_iPart).strPartFolder
+            Return Me.LH.LD(Me.m_iPart).strPartFolder
         End Get
         Set(ByVal Value As String)
-            Me.LH.item(Me.m_iPart).strPartFolder = Value
+            Me.LH.LD(Me.m_iPart).strPartFolder = Value
         End Set
     End Property
     Public ReadOnly Property strFullPath() As String
         Get
-            Return FileServer.BuildPath(Me.LH.item(Me.m_iPart).strPartFolder, Me.LH.item(Me.m_iPart).strPartFileName)
+            Return FileServer.BuildPath(Me.LH.LD(Me.m_iPart).strPartFolder, Me.LH.LD(Me.m_iPart).strPartFileName)
         End Get
     End Property
 

@@ -68,13 +68,13 @@ Public Class SmapManagProperty
     Sub SetByTemplateFileName(ByVal eSuffix As TemplateSuffixes)
         eState = SMAPManagPropStates.SetByTemplate
         Select Case eSuffix
-            Case Base.TemplateSuffixes.Template
+            Case TemplateSuffixes.Template
                 sSuffix = "_tp"
-            Case Base.TemplateSuffixes.Create
+            Case TemplateSuffixes.Create
                 sSuffix = "_cr"
-            Case Base.TemplateSuffixes.Import
+            Case TemplateSuffixes.Import
                 sSuffix = "_im"
-            Case Base.TemplateSuffixes.PlaceAndPlausibility
+            Case TemplateSuffixes.PlaceAndPlausibility
                 sSuffix = "_in"
             Case Else
                 sSuffix = ""

@@ -14,7 +14,7 @@ Public Class StatusResolver
     ''' resource name stores no text.
     ''' </summary>
     Private Class StatusML
-        Private data As New Collections.Specialized.StringCollection
+        Private data As New System.Collections.Specialized.StringCollection
         Public Sub New(ByVal poz As Integer)
             Dim _l As Language
 
@@ -64,7 +64,7 @@ Public Class StatusResolver
     ''' Key is the status value as a string. The True argument makes key lookup
     ''' case-insensitive.
     ''' </summary>
-    Private Shared StatusStr As Collections.Specialized.HybridDictionary
+    Private Shared StatusStr As System.Collections.Specialized.HybridDictionary
     Private Shared lrsNone As String = AlleVia.Common.Singleton(Of LRS).Instance("strNone", "#<strNone>")
 
     ''' <summary>
@@ -84,7 +84,7 @@ Public Class StatusResolver
 
     Private Shared bInitOK As Boolean
     Private Shared Sub Init()
-        StatusStr = New Collections.Specialized.HybridDictionary(15, True)
+        StatusStr = New System.Collections.Specialized.HybridDictionary(15, True)
         Dim sta As Base.STATUS()
 
         Dim j As Integer = 0

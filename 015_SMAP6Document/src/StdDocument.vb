@@ -87,7 +87,7 @@ Public Class StdDocument
             OnDataChange()
         Else ' Generieren fehlgeschlagen
             ' A failed generation is only reported. The status is left unchanged.
-            MsgBox(LRS("strGenerateError"), MsgBoxStyle.Critical, PartName)
+            MsgBox(Singleton(Of LRS).Instance("strGenerateError", "#<strGenerateError>"), MsgBoxStyle.Critical, PartName)
         End If
     End Sub
 
@@ -155,7 +155,7 @@ Public Class StdDocument
                 si.ss.LD(thisLng).strPartFileName = Me.FileName
             End If
         Next
-        Lang = LRS.Language
+        Lang = Singleton(Of LRS).Instance.Language
 
         Dim cat As New Category()
         cat.ID = Me.ID_Cat
@@ -366,7 +366,7 @@ Public Class StdDocument
             ' GenSMAPInfoCreationException is thrown.
             If si.nStreamType = SMAPInfo.STREAM_TYPE.MULTISTREAM Then
                 Try
-                    Dim ssi As SingleStream = si.ms(idVariant)
+                    Dim ssi As SingleStream = si.ms.SS(idVariant)
                     genf.Advance($"SS[{idVariant}]")
                     siio = ssi.Separate()
 
@@ -435,7 +435,7 @@ Public Class StdDocument
             End Try
 
             Try
-                siio.pm.Custom(AlleVia.Common.LRS("strVersion")) = siio.ss.SH.strPartVersion
+                siio.pm.Custom(Singleton(Of LRS).Instance("strVersion", "#<strVersion>")) = siio.ss.SH.strPartVersion
             Catch ex As Exception
                 If Not siio.lm Is Nothing Then siio.lm.Log(ex, LogMan.LOG_MODE.ALL)
             End Try
@@ -448,7 +448,7 @@ Public Class StdDocument
                 ' The manufacturer abbreviation is replaced only when a multilingual string
                 ' exists for the built key in the UI language. The text is then taken in the
                 ' CAD install language.
-                If Utils.HasMulstr(strHerst, LRS.Language) Then siio.pm.Cad(CAD_ID.Herst_krz) = GetMulStr(strHerst, Cad.CADClient.CADInstallLang).Trim
+                If Base.Utils.HasMulstr(strHerst, Singleton(Of LRS).Instance.Language) Then siio.pm.Cad(CAD_ID.Herst_krz) = GetMulStr(strHerst, Cad.CADClient.CADInstallLang).Trim
             Catch ex As Exception
                 If Not siio.lm Is Nothing Then siio.lm.Log(ex, LogMan.LOG_MODE.ALL)
             End Try

@@ -208,8 +208,7 @@ Public Class StreamHeader
 		End Set
 	End Property
 
-       Public Property nCadType() As CAD_TYPE _
-           Implements I_Stream.nCadType
+       Public Property nCadType() As CAD_TYPE
            Get
                Return CType(m_nCadType, CAD_TYPE)
            End Get
@@ -226,8 +225,7 @@ Public Class StreamHeader
        ''' </summary>
        Dim m_nCadType As Integer = CInt(CAD_TYPE.INVENTOR)
 
-       Public Property strCadType() As String _
-           Implements I_Stream.strCadType
+       Public Property strCadType() As String
            Get
                Return m_strCadType
            End Get

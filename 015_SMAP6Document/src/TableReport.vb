@@ -102,7 +102,7 @@ Public Class TableReport
     ''' <summary>
     ''' Attached to the ListChange events of both filter lists.
     ''' </summary>
-    Public Sub onRepFilterChanged() Implements SMAP6.Base.I_Report.onRepFilterChanged
+    Public Sub onRepFilterChanged()
         bFilterChanged = True
     End Sub
 
@@ -148,7 +148,7 @@ Public Class TableReport
     ''' <summary>
     ''' Neuerstellung der Tabelle.
     ''' </summary>
-    Sub Rebind()
+    Sub Rebind() Implements SMAP6.Base.I_Report.Rebind
         RaiseEvent BeginLoadData()
         ' Reading Data creates the table on first use, and subclasses set column captions
         ' there, so m_Data is never Nothing when passed to Fill.

@@ -32,13 +32,13 @@ Public Class UGSMultiPart
         MyBase.Delete(Filepath)
     End Sub
     Dim DocByGuid As New Dictionary(Of Guid, Base.I_Document)
-    Default Public ReadOnly Property Item(ByVal guid As Guid) As Base.I_Document
+    Default Public Overloads ReadOnly Property Item(ByVal guid As Guid) As Base.I_Document
         Get
             ' An unknown GUID throws KeyNotFoundException; call Contains first.
             Return DocByGuid.Item(guid)
         End Get
     End Property
-    Public Function Contains(ByVal guid As Guid) As Boolean
+    Public Overloads Function Contains(ByVal guid As Guid) As Boolean
         Return DocByGuid.ContainsKey(guid)
     End Function
 End Class

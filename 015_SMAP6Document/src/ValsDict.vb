@@ -17,7 +17,7 @@ Public Class ValsDict : Inherits DictionaryBase
     ''' <summary>
     ''' returns the collection of keys used by the dictionary
     ''' </summary>
-    Public ReadOnly Property Keys() As System.Collections.ICollection Implements SMAP6.Base.I_ValArray.Keys
+    Public ReadOnly Property Keys() As System.Collections.ICollection
         Get
             Return Dictionary.Keys
         End Get
@@ -26,7 +26,7 @@ Public Class ValsDict : Inherits DictionaryBase
     ''' <summary>
     ''' returns the collection of Values of the dictionary
     ''' </summary>
-    Public ReadOnly Property Values() As System.Collections.ICollection Implements SMAP6.Base.I_ValArray.Values
+    Public ReadOnly Property Values() As System.Collections.ICollection
         Get
             Return Dictionary.Values
         End Get
@@ -45,7 +45,7 @@ Public Class ValsDict : Inherits DictionaryBase
     ''' <summary>
     ''' checks whether the  collection key is present in the collection
     ''' </summary>
-    Public Function Contains(ByVal id_prop As Integer) As Boolean Implements SMAP6.Base.I_ValArray.Contains
+    Public Function Contains(ByVal id_prop As Integer) As Boolean
         Return Dictionary.Contains(id_prop.ToString)
     End Function
 
@@ -63,7 +63,7 @@ Public Class ValsDict : Inherits DictionaryBase
     Public Function getNew() As SMAP6.Base.I_Value Implements SMAP6.Base.I_ValArray.getNew
         Return New SMAP6.Document.ValueDef
     End Function
-    Public Overrides Function ToString() As String Implements SMAP6.Base.I_ValArray.ToString
+    Public Overrides Function ToString() As String
         Dim this As String = "{ PropertyValsDict : " & vbCrLf
         Dim Entry As DictionaryEntry
         Dim v As IDictionaryEnumerator = Me.GetEnumerator

@@ -50,7 +50,7 @@ Partial Class frmQuestion
         Me.btnNoall.DialogResult = System.Windows.Forms.DialogResult.Ignore
         Me.btnNoall.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.btnNoall.Location = New System.Drawing.Point(12, 124)
-        Me.lrQuestion.SetLRSable(Me.btnNoall, AlleVia.Common.LRSOption.Form)
+        Me.lrQuestion.SetLRSable(Me.btnNoall, AlleVia.Common.LRSOption.Yes)
         Me.btnNoall.Name = "btnNoall"
         Me.btnNoall.Size = New System.Drawing.Size(104, 28)
         Me.btnNoall.TabIndex = 2
@@ -62,7 +62,7 @@ Partial Class frmQuestion
         Me.btnNo.DialogResult = System.Windows.Forms.DialogResult.No
         Me.btnNo.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.btnNo.Location = New System.Drawing.Point(236, 124)
-        Me.lrQuestion.SetLRSable(Me.btnNo, AlleVia.Common.LRSOption.Form)
+        Me.lrQuestion.SetLRSable(Me.btnNo, AlleVia.Common.LRSOption.Yes)
         Me.btnNo.Name = "btnNo"
         Me.btnNo.Size = New System.Drawing.Size(104, 28)
         Me.btnNo.TabIndex = 4
@@ -74,7 +74,7 @@ Partial Class frmQuestion
         Me.btnYesAll.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.btnYesAll.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.btnYesAll.Location = New System.Drawing.Point(124, 124)
-        Me.lrQuestion.SetLRSable(Me.btnYesAll, AlleVia.Common.LRSOption.Form)
+        Me.lrQuestion.SetLRSable(Me.btnYesAll, AlleVia.Common.LRSOption.Yes)
         Me.btnYesAll.Name = "btnYesAll"
         Me.btnYesAll.Size = New System.Drawing.Size(104, 28)
         Me.btnYesAll.TabIndex = 3
@@ -86,7 +86,7 @@ Partial Class frmQuestion
         Me.btnYes.DialogResult = System.Windows.Forms.DialogResult.Yes
         Me.btnYes.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.btnYes.Location = New System.Drawing.Point(348, 124)
-        Me.lrQuestion.SetLRSable(Me.btnYes, AlleVia.Common.LRSOption.Form)
+        Me.lrQuestion.SetLRSable(Me.btnYes, AlleVia.Common.LRSOption.Yes)
         Me.btnYes.Name = "btnYes"
         Me.btnYes.Size = New System.Drawing.Size(104, 28)
         Me.btnYes.TabIndex = 5
@@ -100,7 +100,7 @@ Partial Class frmQuestion
         Me.grpWarn.Controls.Add(Me.lblText)
         Me.grpWarn.ForeColor = System.Drawing.Color.OrangeRed
         Me.grpWarn.Location = New System.Drawing.Point(8, 52)
-        Me.lrQuestion.SetLRSable(Me.grpWarn, AlleVia.Common.LRSOption.Form)
+        Me.lrQuestion.SetLRSable(Me.grpWarn, AlleVia.Common.LRSOption.Yes)
         Me.grpWarn.Name = "grpWarn"
         Me.grpWarn.Size = New System.Drawing.Size(448, 64)
         Me.grpWarn.TabIndex = 1
@@ -113,7 +113,7 @@ Partial Class frmQuestion
         Me.lblText.Dock = System.Windows.Forms.DockStyle.Fill
         Me.lblText.ForeColor = System.Drawing.SystemColors.ControlText
         Me.lblText.Location = New System.Drawing.Point(3, 17)
-        Me.lrQuestion.SetLRSable(Me.lblText, AlleVia.Common.LRSOption.Form)
+        Me.lrQuestion.SetLRSable(Me.lblText, AlleVia.Common.LRSOption.Yes)
         Me.lblText.Name = "lblText"
         Me.lblText.Size = New System.Drawing.Size(442, 44)
         Me.lblText.TabIndex = 0
@@ -128,7 +128,7 @@ Partial Class frmQuestion
         Me.grpFile.Controls.Add(Me.txtFile)
         Me.grpFile.ForeColor = System.Drawing.Color.OrangeRed
         Me.grpFile.Location = New System.Drawing.Point(8, 8)
-        Me.lrQuestion.SetLRSable(Me.grpFile, AlleVia.Common.LRSOption.Form)
+        Me.lrQuestion.SetLRSable(Me.grpFile, AlleVia.Common.LRSOption.Yes)
         Me.grpFile.Name = "grpFile"
         Me.grpFile.Size = New System.Drawing.Size(448, 40)
         Me.grpFile.TabIndex = 0
@@ -141,7 +141,7 @@ Partial Class frmQuestion
         Me.txtFile.BorderStyle = System.Windows.Forms.BorderStyle.None
         Me.txtFile.Dock = System.Windows.Forms.DockStyle.Fill
         Me.txtFile.Location = New System.Drawing.Point(3, 17)
-        Me.lrQuestion.SetLRSable(Me.txtFile, AlleVia.Common.LRSOption.Parent)
+        Me.lrQuestion.SetLRSable(Me.txtFile, AlleVia.Common.LRSOption.Break)
         Me.txtFile.Name = "txtFile"
         Me.txtFile.ReadOnly = True
         Me.txtFile.Size = New System.Drawing.Size(442, 14)
@@ -149,7 +149,7 @@ Partial Class frmQuestion
         '
         'ToolTip1
         '
-        Me.lrQuestion.SetLRSable(Me.ToolTip1, AlleVia.Common.LRSOption.Form)
+        Me.lrQuestion.SetLRSable(Me.ToolTip1, AlleVia.Common.LRSOption.Yes)
         '
         'lrQuestion
         '
@@ -172,7 +172,7 @@ Partial Class frmQuestion
         Me.Controls.Add(Me.btnYes)
         Me.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedSingle
-        Me.lrQuestion.SetLRSable(Me, AlleVia.Common.LRSOption.Form)
+        Me.lrQuestion.SetLRSable(Me, AlleVia.Common.LRSOption.Yes)
         Me.MaximizeBox = False
         Me.MinimizeBox = False
         Me.Name = "frmQuestion"

@@ -48,7 +48,10 @@ namespace BranoRen
             XElement stored = new XElement("settings");
             foreach (SettingsPropertyValue value in values)
             {
-                stored.Add(new XElement(value.Name, value.SerializedValue));
+                if (value.SerializedValue != null)
+                {
+                    stored.Add(new XElement(value.Name, value.SerializedValue));
+                }
             }
             Directory.CreateDirectory(Path.GetDirectoryName(Path.GetFullPath(file)));
             stored.Save(file);

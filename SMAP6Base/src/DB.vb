@@ -25,12 +25,6 @@ Namespace DB
         End Sub
     End Class
 
-    Public Class DBCreator
-        Public Shared Sub ConnectDB(ByVal server As String, ByVal dbName As String, ByVal user As String, ByVal pwd As String, ByVal stdProps As I_PropArray, ByVal platform As Settings.eTargetPlatform, ByVal bCreate As Boolean)
-            Throw New NotImplementedException
-        End Sub
-    End Class
-
     Public Class Administrative
         Public Shared Event NewDBInfo()
         Public Shared Event NewDatabase()
@@ -240,9 +234,9 @@ Namespace DB
         Public Shared Sub LoadCatDefaults(ByVal id_cat As Integer, ByVal defaults As ValueList, ByVal cat As I_Category)
             Throw New NotImplementedException
         End Sub
-        Public Shared Sub AddCatDefault(ByVal val As I_Value, ByVal id_cat As Integer)
+        Public Shared Function AddCatDefault(ByVal val As I_Value, ByVal id_cat As Integer) As Boolean
             Throw New NotImplementedException
-        End Sub
+        End Function
         Public Shared Sub DeleteCatDefault(ByVal id_doc As Integer, ByVal id_cat As Integer)
             Throw New NotImplementedException
         End Sub
@@ -275,9 +269,9 @@ Namespace DB
         Public Shared Function ReadDocProps(ByVal id_doc As Integer, ByVal vals As I_ValArray) As Boolean
             Throw New NotImplementedException
         End Function
-        Public Shared Sub Synchronize(ByVal p As I_Property)
+        Public Shared Function Synchronize(ByVal p As I_Property) As SYNCHRONIZE_CMD
             Throw New NotImplementedException
-        End Sub
+        End Function
         Public Shared Sub WriteVal(ByVal id_doc As Integer, ByVal val As PropValTwin)
             Throw New NotImplementedException
         End Sub
@@ -293,6 +287,13 @@ Namespace DB
     End Class
 
 End Namespace
+
+''' <summary>Connects to the SMAP data base, creating it when it does not exist.</summary>
+Public Class DBCreator
+    Public Shared Sub ConnectDB(ByVal server As String, ByVal dbName As String, ByVal user As String, ByVal pwd As String, ByVal stdProps As I_PropArray, ByVal platform As Settings.eTargetPlatform, ByVal bCreate As Boolean)
+        Throw New NotImplementedException
+    End Sub
+End Class
 
 ''' <summary>Writes the parts of the categories to the data base of the UGS application.</summary>
 Public Class UGS

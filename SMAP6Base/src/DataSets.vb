@@ -1,4 +1,5 @@
-' Typed data sets of the SMAP data base that its callers read by column name.
+' Typed data sets of the SMAP data base that its callers read by column name (a text column
+' without a value reads as "").
 
 ''' <summary>A document record; the column index of each attribute is its DOCATTRIB value.</summary>
 Partial Public Class dsDoc
@@ -49,6 +50,11 @@ Partial Public Class dsDoc
                 Return CType(Rows(index), DocRow)
             End Get
         End Property
+        Public ReadOnly Property Count() As Integer
+            Get
+                Return Rows.Count
+            End Get
+        End Property
         Public Function NewDocRow() As DocRow
             Return CType(NewRow(), DocRow)
         End Function
@@ -70,6 +76,7 @@ Partial Public Class dsDoc
         End Sub
         Public Property Filepath() As String
             Get
+                If IsNull("Filepath") Then Return ""
                 Return CType(Me("Filepath"), String)
             End Get
             Set(ByVal value As String)
@@ -78,6 +85,7 @@ Partial Public Class dsDoc
         End Property
         Public Property PartName() As String
             Get
+                If IsNull("PartName") Then Return ""
                 Return CType(Me("PartName"), String)
             End Get
             Set(ByVal value As String)
@@ -86,6 +94,7 @@ Partial Public Class dsDoc
         End Property
         Public Property aGUID() As String
             Get
+                If IsNull("aGUID") Then Return ""
                 Return CType(Me("aGUID"), String)
             End Get
             Set(ByVal value As String)
@@ -94,6 +103,7 @@ Partial Public Class dsDoc
         End Property
         Public Property SourceFilepath() As String
             Get
+                If IsNull("SourceFilepath") Then Return ""
                 Return CType(Me("SourceFilepath"), String)
             End Get
             Set(ByVal value As String)
@@ -158,6 +168,7 @@ Partial Public Class dsDoc
         End Property
         Public Property origDoc() As String
             Get
+                If IsNull("origDoc") Then Return ""
                 Return CType(Me("origDoc"), String)
             End Get
             Set(ByVal value As String)
@@ -166,6 +177,7 @@ Partial Public Class dsDoc
         End Property
         Public Property parentDoc() As String
             Get
+                If IsNull("parentDoc") Then Return ""
                 Return CType(Me("parentDoc"), String)
             End Get
             Set(ByVal value As String)
@@ -174,6 +186,7 @@ Partial Public Class dsDoc
         End Property
         Public Property LinkFN() As String
             Get
+                If IsNull("LinkFN") Then Return ""
                 Return CType(Me("LinkFN"), String)
             End Get
             Set(ByVal value As String)
@@ -239,6 +252,11 @@ Partial Public Class dsPrior
                 Return CType(Rows(index), PriorityRow)
             End Get
         End Property
+        Public ReadOnly Property Count() As Integer
+            Get
+                Return Rows.Count
+            End Get
+        End Property
         Public Function NewPriorityRow() As PriorityRow
             Return CType(NewRow(), PriorityRow)
         End Function
@@ -279,6 +297,7 @@ Partial Public Class dsPrior
         End Property
         Public Property priority() As String
             Get
+                If IsNull("priority") Then Return ""
                 Return CType(Me("priority"), String)
             End Get
             Set(ByVal value As String)

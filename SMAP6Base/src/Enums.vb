@@ -142,6 +142,7 @@ Public Enum VAL_FORMAT
     RANGE = 5
     vfBIN = 6
     str = 30
+    [STRING] = 30
     string_ = 30
     IS_STR_VAL = 30
 End Enum

@@ -98,3 +98,22 @@ Public Class AccessDeniedException
         MyBase.New(path)
     End Sub
 End Class
+
+Namespace Global.SMAP6
+    ''' <summary>
+    ''' The multi-language exceptions of the SMAP6 parts, with the severity a log manager shows
+    ''' them with (message box style; 0 means critical).
+    ''' </summary>
+    Public MustInherit Class MultiLangException
+        Inherits AlleVia.Common.MultiLangException
+
+        Public Severity As MsgBoxStyle
+
+        Public Sub New()
+        End Sub
+
+        Public Sub New(ByVal details As String)
+            MyBase.New(details)
+        End Sub
+    End Class
+End Namespace

@@ -125,6 +125,27 @@ Public Module FileServer
         End If
     End Sub
 
+    ''' <summary>
+    ''' True when every folder and file name of the path passes ValidatePathPart (the drive, a
+    ''' server share or the address of the store are not checked); else False with the reason in
+    ''' errText.
+    ''' </summary>
+    Public Function IsValidPath(ByVal p As String, ByVal lang As Language, ByRef errText As String, ByVal maxLen As Integer, ByVal minLen As Integer) As Boolean
+        Dim s As String = If(p, "")
+        Dim i As Integer = s.IndexOf("://")
+        If i >= 0 Then s = s.Substring(s.IndexOf("/"c, i + 3) + 1)
+        If s.Length > 1 AndAlso s(1) = ":"c Then s = s.Substring(2)
+        For Each part As String In s.Split(Separators, StringSplitOptions.RemoveEmptyEntries)
+            Try
+                ValidatePathPart(part, lang, maxLen, minLen, False)
+            Catch ex As ArgumentException
+                errText = ex.Message
+                Return False
+            End Try
+        Next
+        Return True
+    End Function
+
     ''' <summary>True for a path inside folder (or the folder itself), ignoring case and separators.</summary>
     Friend Function IsInFolder(ByVal p As String, ByVal folder As String) As Boolean
         Dim a As String = RepairPath(TrimSlashRight(p)).ToUpperInvariant & "\"

@@ -1,12 +1,12 @@
 Imports System.Text.RegularExpressions
 
 ''' <summary>The codes of the standard parts: norms.</summary>
-Public Class StdCodeHelper
+Public Module StdCodeHelper
     ''' <summary>The name of a norm, its translation when the language has one.</summary>
-    Public Shared Function NormToString(ByVal norm As NORM_ID) As String
+    Public Function NormToString(ByVal norm As NORM_ID) As String
         Return Singleton(Of LRS).Instance("norm" & CInt(norm), norm.ToString)
     End Function
-End Class
+End Module
 
 ''' <summary>
 ''' The visual navigation: a tree of nodes whose codes (VNC) are their numbers from the root,

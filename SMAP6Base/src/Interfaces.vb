@@ -32,7 +32,7 @@ End Interface
 
 ''' <summary>A source of table data that takes edited tables back.</summary>
 Public Interface I_ReportableUpdate
-    Event DataChange()
+    Inherits I_Reportable
     Sub Upload(ByVal DT As DataTable)
     Sub BeginUpdate()
     Sub EndUpdate()
@@ -45,6 +45,7 @@ Public Interface I_Document
 End Interface
 
 Public Interface I_DocArray
+    Inherits IEnumerable
     Sub Add(ByVal value As I_Document)
     Sub Clear()
     Function getNew() As I_Document
@@ -55,17 +56,17 @@ Public Interface I_DocArray
     Function Contains(ByVal Id As Integer) As Boolean
     Function Contains(ByVal FilePath As String) As Boolean
     ReadOnly Property Count() As Integer
-    Function GetEnumerator() As IEnumerator
 End Interface
 
 Public Interface I_DocEnumerable
+    Inherits IEnumerable
     Default ReadOnly Property Item(ByVal id As Integer) As I_Document
     Default ReadOnly Property Item(ByVal Filepath As String) As I_Document
-    Function GetEnumerator() As IEnumerator
+    Shadows Function GetEnumerator() As IEnumerator
 End Interface
 
 Public Interface I_SMAPDocument
-    Event ID_Changed(ByVal oldID As Integer, ByVal newID As Integer)
+    Event ID_Changed(ByVal oldID As Integer)
     Property Lang() As Language
     Sub AddLang(ByVal aPartname As String, ByVal id_lang As Language)
     ReadOnly Property DB_Loaded() As Boolean
@@ -89,19 +90,18 @@ Public Interface I_SMAPDocument
 End Interface
 
 Public Interface I_SMAPDocArray
-    Function getNew(ByVal id_cat As Integer) As I_SMAPDocument
+    Inherits I_DocArray, I_Reportable
+    Overloads Function getNew(ByVal id_cat As Integer) As I_SMAPDocument
     Function GetISmapDoc(ByVal ID As Integer) As I_SMAPDocument
     Function GetISmapDoc(ByVal Filepath As String) As I_SMAPDocument
     Property UseViewIndex() As Boolean
     Property HideInvisibleChars() As Boolean
-    Sub Fill(ByRef T As DataTable, ByVal Pfilter As PropertyIDList, ByVal Dfilter As DocAttribList, ByVal FilterChanged As Boolean, ByVal units As Boolean, ByVal RemoveC As Boolean, ByVal SortCOl As Integer)
 End Interface
 
 Public Interface I_LinkArray
-    Sub Add(ByVal value As I_Document)
-    Default Property Item(ByVal index As Integer) As I_Document
-    ReadOnly Property Count() As Integer
-    Sub Clear()
+    Inherits IList
+    Shadows Sub Add(ByVal value As I_Document)
+    Default Shadows Property Item(ByVal index As Integer) As I_Document
 End Interface
 
 Public Interface I_SmapLinkArray
@@ -136,7 +136,6 @@ Public Interface I_Property
     Function DBLoaded() As Boolean
     Function Loaded() As Boolean
     Property UnitClass() As UNIT_CLASS
-    Sub Synchronize()
 End Interface
 
 Public Interface I_SMAPProperty
@@ -173,7 +172,6 @@ Public Interface I_SMAPPropArray
     Function getNew() As I_SMAPProperty
     Sub Add(ByVal value As I_SMAPProperty)
     Sub Delete(ByVal ID_cat As Integer, ByVal ID_prop As Integer)
-    Sub Clear()
 End Interface
 
 Public Interface I_ValArray
@@ -182,10 +180,6 @@ Public Interface I_ValArray
     Sub Delete(ByVal id_prop As Integer)
     Function getNew() As I_Value
     Default ReadOnly Property Item(ByVal id_prop As Integer) As I_Value
-    ReadOnly Property Keys() As ICollection
-    ReadOnly Property Values() As ICollection
-    Function Contains(ByVal id_prop As Integer) As Boolean
-    Function ToString() As String
 End Interface
 
 Public Interface I_PropMan
@@ -225,6 +219,7 @@ End Interface
 #Region " Categories "
 
 Public Interface I_Category
+    Inherits I_FDCategory
     Property Lang() As Language
     ReadOnly Property Defaults() As ValueList
     Function DisplayVersion() As String
@@ -232,12 +227,13 @@ Public Interface I_Category
     Property Branch() As String
     Property Catalog() As Integer
     Property GUIDCat() As String
-    Property ID() As Integer
+    Shadows Property ID() As Integer
     Property Norma() As Integer
     Property Specification() As String
     ReadOnly Property CSData() As CSSet
     Property Navigation() As String
     Property DXFcode() As String
+    Property GUIDVer() As GUIDVer
 End Interface
 
 Public Interface I_FDCategory
@@ -251,14 +247,11 @@ End Interface
 ''' <summary>A source of rows for a report grid.</summary>
 Public Interface I_Reportable
     Event DataChange()
-    Sub onDataChange()
-    ReadOnly Property Data() As I_SMAPDocArray
-    Sub EventRememberStart()
-    Sub EventRememberEnd()
     Sub Fill(ByRef DT As DataTable, ByVal Pfilter As PropertyIDList, ByVal Dfilter As DocAttribList, ByVal FilterChanged As Boolean, ByVal units As Boolean, ByVal RemoveC As Boolean, ByVal SortCOl As Integer)
 End Interface
 
 Public Interface I_CatArray
+    Inherits I_Reportable, IEnumerable
     Sub Add(ByVal value As I_Category)
     Sub Clear()
     Function Contains(ByVal id As Integer) As Boolean
@@ -268,7 +261,6 @@ Public Interface I_CatArray
     ReadOnly Property Count() As Integer
     Property UseWizSettings() As Boolean
     Property LoadDocCounts() As Boolean
-    Sub Fill(ByRef DT As DataTable, ByVal Pfilter As PropertyIDList, ByVal Dfilter As DocAttribList, ByVal FilterChanged As Boolean, ByVal units As Boolean, ByVal RemoveC As Boolean, ByVal SortCOl As Integer)
     ReadOnly Property LoadedLang() As Language
     Sub DB_Load(ByVal lngDisplay As Language)
 End Interface
@@ -281,9 +273,6 @@ Public Interface I_Report
     ReadOnly Property Pfilter() As PropertyIDList
     Property DataSource() As I_Reportable
     Sub Rebind()
-    Sub LoadFromFile()
-    Function CreateFilterTerm() As FilterTerm
-    Sub onRepFilterChanged()
 End Interface
 
 Public Interface I_DynamicReport
@@ -294,7 +283,6 @@ End Interface
 Public Interface I_Filtrable
     Property Filter() As DBFilter
     Sub DB_LoadWithFilter()
-    Sub onFilterChanged()
 End Interface
 
 Public Interface I_Pager

@@ -37,7 +37,7 @@ Public Class LogMan
                                     Optional ByVal lmFilter As LOG_MODE = LOG_MODE.ALL Or LOG_MODE.NL, _
                                     Optional ByVal txtLong As String = vbNullString) As MsgBoxResult
         If Accepts(lmFilter) Then
-            Trace.WriteLine(strApp & ": " & txt & If(String.IsNullOrEmpty(txtLong), "", vbCrLf & txtLong))
+            System.Diagnostics.Trace.WriteLine(strApp & ": " & txt & If(String.IsNullOrEmpty(txtLong), "", vbCrLf & txtLong))
         End If
         Return FirstButton(ls)
     End Function
@@ -155,7 +155,16 @@ End Class
 ''' one of SharedLogBase.
 ''' </summary>
 Public Class LogBase
-    Public lm As LogMan
+    Private m_lm As LogMan
+
+    Public Property lm() As LogMan
+        Get
+            Return m_lm
+        End Get
+        Set(ByVal value As LogMan)
+            m_lm = value
+        End Set
+    End Property
 
     Public Function Log(ByVal txt As String, Optional ByVal ls As MsgBoxStyle = MsgBoxStyle.OkOnly, _
                         Optional ByVal lmFilter As LogMan.LOG_MODE = LogMan.LOG_MODE.ALL Or LogMan.LOG_MODE.NL, _

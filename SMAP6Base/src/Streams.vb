@@ -147,6 +147,9 @@ Public Class Serialization50
     Public Sub SkipDataTable(ByVal dt As DataTable, ByVal sm As StreamMan)
         Throw New NotImplementedException
     End Sub
+    Public Sub SkipDataTable(ByVal sm As StreamMan)
+        Throw New NotImplementedException
+    End Sub
 End Class
 
 ''' <summary>The table layout of the streams of version 5.5.</summary>

@@ -28,15 +28,22 @@ static class Program
             return 1;
         if (args.Length > 1)
             logFile = Path.Combine(args[1].TrimEnd('"', '\\', '/'), "SERecordWrapperLog_" + System.Diagnostics.Process.GetCurrentProcess().Id + ".txt");
+        // The recorder ends with the host that started it, also where the host dies without sending exit.
+        int host = int.Parse(File.ReadAllText("/proc/self/stat").Split(')')[1].Split(' ')[2]);
+        new Thread(() => { while (Directory.Exists("/proc/" + host)) Thread.Sleep(1000); Environment.Exit(0); }) { IsBackground = true }.Start();
         Recorder recorder = null;
-        while (true)
+        // One listening pipe for all commands, so that a command sent while the last is answered waits its turn.
+        using (NamedPipeServerStream pipe = new NamedPipeServerStream(args[0], PipeDirection.InOut))
         {
-            using (NamedPipeServerStream pipe = new NamedPipeServerStream(args[0], PipeDirection.InOut))
+            while (true)
             {
                 pipe.WaitForConnection();
                 string line = new StreamReader(pipe).ReadLine();
                 if (line == null)
+                {
+                    pipe.Disconnect();
                     continue;
+                }
                 Log(line);
                 string[] f = line.Split('|');
                 string reply = null;
@@ -76,6 +83,7 @@ static class Program
                     pipe.Write(bytes, 0, bytes.Length);
                     pipe.Flush();
                 }
+                pipe.Disconnect();
                 if (f[0] == "exit")
                 {
                     recorder?.Stop();

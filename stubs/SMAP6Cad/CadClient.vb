@@ -188,10 +188,13 @@ Namespace SMAP6.Base.Cad
 
     Public Class CadServer
         ''' <summary>The CAD client the documents use.</summary>
-        Public Shared ReadOnly Property CADMan() As CADClient
+        Public Shared Property CADMan() As CADClient
             Get
                 Throw New NotImplementedException
             End Get
+            Set(ByVal value As CADClient)
+                Throw New NotImplementedException
+            End Set
         End Property
 
         Public Shared Function CadToString(ByVal t As CAD_TYPE) As String

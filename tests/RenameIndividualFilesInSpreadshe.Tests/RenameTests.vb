@@ -147,6 +147,16 @@ Public Class RenameTests
         End Using
     End Sub
 
+    <Test>
+    Public Sub PropVariant_OleDate_IsReadAsThatDate()
+        Dim t = GetType(Form1).Assembly.GetType("RenameIndividualFilesInSpreadsheet.PropVariant")
+        Dim value As ValueType = DirectCast(Activator.CreateInstance(t), ValueType)
+        Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        t.GetField("variantType", flags).SetValue(value, Runtime.InteropServices.VarEnum.VT_DATE)
+        t.GetField("doubleValue", flags).SetValue(value, 45000.5)
+        Assert.That(t.GetMethod("ToObject", flags).Invoke(value, {True}), [Is].EqualTo(DateTime.FromOADate(45000.5)))
+    End Sub
+
     Private Shared Function CommandLine(p As Diagnostics.Process) As String
         Try
             Return File.ReadAllText("/proc/" & p.Id & "/cmdline").Replace(ChrW(0), " ")

@@ -145,7 +145,7 @@ Namespace Global.SMAP6.GUIDS
                         Case GUID_DB.SQLITE : str &= " " & GUIDDBName
                     End Select
                 Case GUID_AUTHORITY.SMAPDB
-                    Select Case DBType
+                    Select Case Settings.DBType
                         Case DB.Executive.DBType.MSSQL, DB.Executive.DBType.ORACLE : str &= " " & DBName & "@" & DBServer
                         Case DB.Executive.DBType.SQLITE : str &= " " & DBName
                     End Select
