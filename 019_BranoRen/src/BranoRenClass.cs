@@ -1184,7 +1184,7 @@ namespace BranoRen
                         m_Query.OrderBy += ", ";
                     }
 
-                    m_Query.OrderBy = "rating";
+                    m_Query.OrderBy += "rating";
                 }
 
                 if (bViewCount)
@@ -1194,7 +1194,7 @@ namespace BranoRen
                         m_Query.OrderBy += ", ";
                     }
 
-                    m_Query.OrderBy = "viewCount";
+                    m_Query.OrderBy += "viewCount";
                 }
             }
             else    // search within/ filtered only for the featured/leader vid tags
