@@ -32,7 +32,7 @@ Partial Public Class PropertyDataSet
     End Function
 
     Partial Public Class TypeDataTable
-        Inherits TypedTableBase(Of TypeRow)
+        Inherits TypedTable(Of TypeRow)
 
         Public Sub New()
             TableName = "Type"
@@ -49,16 +49,6 @@ Partial Public Class PropertyDataSet
             PrimaryKey = New DataColumn() {Columns("iProp")}
         End Sub
 
-        Default Public ReadOnly Property Item(ByVal index As Integer) As TypeRow
-            Get
-                Return CType(Rows(index), TypeRow)
-            End Get
-        End Property
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Rows.Count
-            End Get
-        End Property
         Public Function NewTypeRow() As TypeRow
             Return CType(NewRow(), TypeRow)
         End Function
@@ -85,9 +75,6 @@ Partial Public Class PropertyDataSet
         End Function
         Protected Overrides Function NewRowFromBuilder(ByVal builder As DataRowBuilder) As DataRow
             Return New TypeRow(builder)
-        End Function
-        Protected Overrides Function GetRowType() As Type
-            Return GetType(TypeRow)
         End Function
     End Class
 
@@ -183,7 +170,7 @@ Partial Public Class PropertyDataSet
     End Class
 
     Partial Public Class LangDataTable
-        Inherits TypedTableBase(Of LangRow)
+        Inherits TypedTable(Of LangRow)
 
         Public Sub New()
             TableName = "Lang"
@@ -193,16 +180,6 @@ Partial Public Class PropertyDataSet
             PrimaryKey = New DataColumn() {Columns("iProp"), Columns("iLangID")}
         End Sub
 
-        Default Public ReadOnly Property Item(ByVal index As Integer) As LangRow
-            Get
-                Return CType(Rows(index), LangRow)
-            End Get
-        End Property
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Rows.Count
-            End Get
-        End Property
         Public Function NewLangRow() As LangRow
             Return CType(NewRow(), LangRow)
         End Function
@@ -222,9 +199,6 @@ Partial Public Class PropertyDataSet
         End Function
         Protected Overrides Function NewRowFromBuilder(ByVal builder As DataRowBuilder) As DataRow
             Return New LangRow(builder)
-        End Function
-        Protected Overrides Function GetRowType() As Type
-            Return GetType(LangRow)
         End Function
     End Class
 
@@ -261,7 +235,7 @@ Partial Public Class PropertyDataSet
     End Class
 
     Partial Public Class PartDataTable
-        Inherits TypedTableBase(Of PartRow)
+        Inherits TypedTable(Of PartRow)
 
         Public Sub New()
             TableName = "Part"
@@ -274,16 +248,6 @@ Partial Public Class PropertyDataSet
             PrimaryKey = New DataColumn() {Columns("iProp"), Columns("iPart")}
         End Sub
 
-        Default Public ReadOnly Property Item(ByVal index As Integer) As PartRow
-            Get
-                Return CType(Rows(index), PartRow)
-            End Get
-        End Property
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Rows.Count
-            End Get
-        End Property
         Public Function NewPartRow() As PartRow
             Return CType(NewRow(), PartRow)
         End Function
@@ -306,9 +270,6 @@ Partial Public Class PropertyDataSet
         End Function
         Protected Overrides Function NewRowFromBuilder(ByVal builder As DataRowBuilder) As DataRow
             Return New PartRow(builder)
-        End Function
-        Protected Overrides Function GetRowType() As Type
-            Return GetType(PartRow)
         End Function
     End Class
 
@@ -369,7 +330,7 @@ Partial Public Class PropertyDataSet
     End Class
 
     Partial Public Class ValDataTable
-        Inherits TypedTableBase(Of ValRow)
+        Inherits TypedTable(Of ValRow)
 
         Public Sub New()
             TableName = "Val"
@@ -382,16 +343,6 @@ Partial Public Class PropertyDataSet
             PrimaryKey = New DataColumn() {Columns("iProp"), Columns("iPart"), Columns("iVal")}
         End Sub
 
-        Default Public ReadOnly Property Item(ByVal index As Integer) As ValRow
-            Get
-                Return CType(Rows(index), ValRow)
-            End Get
-        End Property
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Rows.Count
-            End Get
-        End Property
         Public Function NewValRow() As ValRow
             Return CType(NewRow(), ValRow)
         End Function
@@ -414,9 +365,6 @@ Partial Public Class PropertyDataSet
         End Function
         Protected Overrides Function NewRowFromBuilder(ByVal builder As DataRowBuilder) As DataRow
             Return New ValRow(builder)
-        End Function
-        Protected Overrides Function GetRowType() As Type
-            Return GetType(ValRow)
         End Function
     End Class
 
@@ -508,7 +456,7 @@ Partial Public Class PropertyDataSet50
     End Function
 
     Partial Public Class TypeDataTable
-        Inherits TypedTableBase(Of TypeRow)
+        Inherits TypedTable(Of TypeRow)
 
         Public Sub New()
             TableName = "Type"
@@ -518,16 +466,6 @@ Partial Public Class PropertyDataSet50
             PrimaryKey = New DataColumn() {Columns("iProp")}
         End Sub
 
-        Default Public ReadOnly Property Item(ByVal index As Integer) As TypeRow
-            Get
-                Return CType(Rows(index), TypeRow)
-            End Get
-        End Property
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Rows.Count
-            End Get
-        End Property
         Public Function NewTypeRow() As TypeRow
             Return CType(NewRow(), TypeRow)
         End Function
@@ -539,9 +477,6 @@ Partial Public Class PropertyDataSet50
         End Function
         Protected Overrides Function NewRowFromBuilder(ByVal builder As DataRowBuilder) As DataRow
             Return New TypeRow(builder)
-        End Function
-        Protected Overrides Function GetRowType() As Type
-            Return GetType(TypeRow)
         End Function
     End Class
 
@@ -578,7 +513,7 @@ Partial Public Class PropertyDataSet50
     End Class
 
     Partial Public Class LangDataTable
-        Inherits TypedTableBase(Of LangRow)
+        Inherits TypedTable(Of LangRow)
 
         Public Sub New()
             TableName = "Lang"
@@ -588,16 +523,6 @@ Partial Public Class PropertyDataSet50
             PrimaryKey = New DataColumn() {Columns("iProp"), Columns("iLangID")}
         End Sub
 
-        Default Public ReadOnly Property Item(ByVal index As Integer) As LangRow
-            Get
-                Return CType(Rows(index), LangRow)
-            End Get
-        End Property
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Rows.Count
-            End Get
-        End Property
         Public Function NewLangRow() As LangRow
             Return CType(NewRow(), LangRow)
         End Function
@@ -609,9 +534,6 @@ Partial Public Class PropertyDataSet50
         End Function
         Protected Overrides Function NewRowFromBuilder(ByVal builder As DataRowBuilder) As DataRow
             Return New LangRow(builder)
-        End Function
-        Protected Overrides Function GetRowType() As Type
-            Return GetType(LangRow)
         End Function
     End Class
 
@@ -648,7 +570,7 @@ Partial Public Class PropertyDataSet50
     End Class
 
     Partial Public Class UnitDataTable
-        Inherits TypedTableBase(Of UnitRow)
+        Inherits TypedTable(Of UnitRow)
 
         Public Sub New()
             TableName = "Unit"
@@ -658,30 +580,11 @@ Partial Public Class PropertyDataSet50
             PrimaryKey = New DataColumn() {Columns("iUnitClass")}
         End Sub
 
-        Default Public ReadOnly Property Item(ByVal index As Integer) As UnitRow
-            Get
-                Return CType(Rows(index), UnitRow)
-            End Get
-        End Property
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Rows.Count
-            End Get
-        End Property
-        Public Function NewUnitRow() As UnitRow
-            Return CType(NewRow(), UnitRow)
-        End Function
-        Public Sub AddUnitRow(ByVal row As UnitRow)
-            Rows.Add(row)
-        End Sub
         Public Function FindByiUnitClass(ByVal iUnitClass As Integer) As UnitRow
             Return CType(Rows.Find(New Object() {iUnitClass}), UnitRow)
         End Function
         Protected Overrides Function NewRowFromBuilder(ByVal builder As DataRowBuilder) As DataRow
             Return New UnitRow(builder)
-        End Function
-        Protected Overrides Function GetRowType() As Type
-            Return GetType(UnitRow)
         End Function
     End Class
 
@@ -718,7 +621,7 @@ Partial Public Class PropertyDataSet50
     End Class
 
     Partial Public Class PartDataTable
-        Inherits TypedTableBase(Of PartRow)
+        Inherits TypedTable(Of PartRow)
 
         Public Sub New()
             TableName = "Part"
@@ -731,16 +634,6 @@ Partial Public Class PropertyDataSet50
             PrimaryKey = New DataColumn() {Columns("iProp"), Columns("iPart")}
         End Sub
 
-        Default Public ReadOnly Property Item(ByVal index As Integer) As PartRow
-            Get
-                Return CType(Rows(index), PartRow)
-            End Get
-        End Property
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Rows.Count
-            End Get
-        End Property
         Public Function NewPartRow() As PartRow
             Return CType(NewRow(), PartRow)
         End Function
@@ -752,9 +645,6 @@ Partial Public Class PropertyDataSet50
         End Function
         Protected Overrides Function NewRowFromBuilder(ByVal builder As DataRowBuilder) As DataRow
             Return New PartRow(builder)
-        End Function
-        Protected Overrides Function GetRowType() As Type
-            Return GetType(PartRow)
         End Function
     End Class
 
@@ -843,7 +733,7 @@ Partial Public Class InfoDataSet
     End Function
 
     Partial Public Class PartInfoDataTable
-        Inherits TypedTableBase(Of PartInfoRow)
+        Inherits TypedTable(Of PartInfoRow)
 
         Public Sub New()
             TableName = "PartInfo"
@@ -853,16 +743,6 @@ Partial Public Class InfoDataSet
             PrimaryKey = New DataColumn() {Columns("iPart")}
         End Sub
 
-        Default Public ReadOnly Property Item(ByVal index As Integer) As PartInfoRow
-            Get
-                Return CType(Rows(index), PartInfoRow)
-            End Get
-        End Property
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Rows.Count
-            End Get
-        End Property
         Public Function NewPartInfoRow() As PartInfoRow
             Return CType(NewRow(), PartInfoRow)
         End Function
@@ -882,9 +762,6 @@ Partial Public Class InfoDataSet
         End Function
         Protected Overrides Function NewRowFromBuilder(ByVal builder As DataRowBuilder) As DataRow
             Return New PartInfoRow(builder)
-        End Function
-        Protected Overrides Function GetRowType() As Type
-            Return GetType(PartInfoRow)
         End Function
     End Class
 
@@ -921,7 +798,7 @@ Partial Public Class InfoDataSet
     End Class
 
     Partial Public Class LangInfoDataTable
-        Inherits TypedTableBase(Of LangInfoRow)
+        Inherits TypedTable(Of LangInfoRow)
 
         Public Sub New()
             TableName = "LangInfo"
@@ -931,16 +808,6 @@ Partial Public Class InfoDataSet
             PrimaryKey = New DataColumn() {Columns("iLangID")}
         End Sub
 
-        Default Public ReadOnly Property Item(ByVal index As Integer) As LangInfoRow
-            Get
-                Return CType(Rows(index), LangInfoRow)
-            End Get
-        End Property
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Rows.Count
-            End Get
-        End Property
         Public Function NewLangInfoRow() As LangInfoRow
             Return CType(NewRow(), LangInfoRow)
         End Function
@@ -960,9 +827,6 @@ Partial Public Class InfoDataSet
         End Function
         Protected Overrides Function NewRowFromBuilder(ByVal builder As DataRowBuilder) As DataRow
             Return New LangInfoRow(builder)
-        End Function
-        Protected Overrides Function GetRowType() As Type
-            Return GetType(LangInfoRow)
         End Function
     End Class
 
@@ -1000,7 +864,7 @@ Partial Public Class InfoDataSet
     End Class
 
     Partial Public Class PartLangInfoDataTable
-        Inherits TypedTableBase(Of PartLangInfoRow)
+        Inherits TypedTable(Of PartLangInfoRow)
 
         Public Sub New()
             TableName = "PartLangInfo"
@@ -1012,16 +876,6 @@ Partial Public Class InfoDataSet
             PrimaryKey = New DataColumn() {Columns("iPart"), Columns("iLangID")}
         End Sub
 
-        Default Public ReadOnly Property Item(ByVal index As Integer) As PartLangInfoRow
-            Get
-                Return CType(Rows(index), PartLangInfoRow)
-            End Get
-        End Property
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Rows.Count
-            End Get
-        End Property
         Public Function NewPartLangInfoRow() As PartLangInfoRow
             Return CType(NewRow(), PartLangInfoRow)
         End Function
@@ -1043,9 +897,6 @@ Partial Public Class InfoDataSet
         End Function
         Protected Overrides Function NewRowFromBuilder(ByVal builder As DataRowBuilder) As DataRow
             Return New PartLangInfoRow(builder)
-        End Function
-        Protected Overrides Function GetRowType() As Type
-            Return GetType(PartLangInfoRow)
         End Function
     End Class
 
@@ -1128,7 +979,7 @@ Partial Public Class InfoDataSet50
     End Function
 
     Partial Public Class PartInfoDataTable
-        Inherits TypedTableBase(Of PartInfoRow)
+        Inherits TypedTable(Of PartInfoRow)
 
         Public Sub New()
             TableName = "PartInfo"
@@ -1138,16 +989,6 @@ Partial Public Class InfoDataSet50
             PrimaryKey = New DataColumn() {Columns("iPart")}
         End Sub
 
-        Default Public ReadOnly Property Item(ByVal index As Integer) As PartInfoRow
-            Get
-                Return CType(Rows(index), PartInfoRow)
-            End Get
-        End Property
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Rows.Count
-            End Get
-        End Property
         Public Function NewPartInfoRow() As PartInfoRow
             Return CType(NewRow(), PartInfoRow)
         End Function
@@ -1159,9 +1000,6 @@ Partial Public Class InfoDataSet50
         End Function
         Protected Overrides Function NewRowFromBuilder(ByVal builder As DataRowBuilder) As DataRow
             Return New PartInfoRow(builder)
-        End Function
-        Protected Overrides Function GetRowType() As Type
-            Return GetType(PartInfoRow)
         End Function
     End Class
 
@@ -1198,7 +1036,7 @@ Partial Public Class InfoDataSet50
     End Class
 
     Partial Public Class LangInfoDataTable
-        Inherits TypedTableBase(Of LangInfoRow)
+        Inherits TypedTable(Of LangInfoRow)
 
         Public Sub New()
             TableName = "LangInfo"
@@ -1209,16 +1047,6 @@ Partial Public Class InfoDataSet50
             PrimaryKey = New DataColumn() {Columns("iLangID")}
         End Sub
 
-        Default Public ReadOnly Property Item(ByVal index As Integer) As LangInfoRow
-            Get
-                Return CType(Rows(index), LangInfoRow)
-            End Get
-        End Property
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Rows.Count
-            End Get
-        End Property
         Public Function NewLangInfoRow() As LangInfoRow
             Return CType(NewRow(), LangInfoRow)
         End Function
@@ -1230,9 +1058,6 @@ Partial Public Class InfoDataSet50
         End Function
         Protected Overrides Function NewRowFromBuilder(ByVal builder As DataRowBuilder) As DataRow
             Return New LangInfoRow(builder)
-        End Function
-        Protected Overrides Function GetRowType() As Type
-            Return GetType(LangInfoRow)
         End Function
     End Class
 
@@ -1279,7 +1104,7 @@ Partial Public Class InfoDataSet50
     End Class
 
     Partial Public Class PartLangInfoDataTable
-        Inherits TypedTableBase(Of PartLangInfoRow)
+        Inherits TypedTable(Of PartLangInfoRow)
 
         Public Sub New()
             TableName = "PartLangInfo"
@@ -1291,16 +1116,6 @@ Partial Public Class InfoDataSet50
             PrimaryKey = New DataColumn() {Columns("iPart"), Columns("iLangID")}
         End Sub
 
-        Default Public ReadOnly Property Item(ByVal index As Integer) As PartLangInfoRow
-            Get
-                Return CType(Rows(index), PartLangInfoRow)
-            End Get
-        End Property
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Rows.Count
-            End Get
-        End Property
         Public Function NewPartLangInfoRow() As PartLangInfoRow
             Return CType(NewRow(), PartLangInfoRow)
         End Function
@@ -1312,9 +1127,6 @@ Partial Public Class InfoDataSet50
         End Function
         Protected Overrides Function NewRowFromBuilder(ByVal builder As DataRowBuilder) As DataRow
             Return New PartLangInfoRow(builder)
-        End Function
-        Protected Overrides Function GetRowType() As Type
-            Return GetType(PartLangInfoRow)
         End Function
     End Class
 
@@ -1403,7 +1215,7 @@ Partial Public Class GenStreamSet
     End Function
 
     Partial Public Class VarsDataTable
-        Inherits TypedTableBase(Of VarsRow)
+        Inherits TypedTable(Of VarsRow)
 
         Public Sub New()
             TableName = "Vars"
@@ -1413,27 +1225,8 @@ Partial Public Class GenStreamSet
             Columns.Add("strUnit", GetType(String)).DefaultValue = ""
         End Sub
 
-        Default Public ReadOnly Property Item(ByVal index As Integer) As VarsRow
-            Get
-                Return CType(Rows(index), VarsRow)
-            End Get
-        End Property
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Rows.Count
-            End Get
-        End Property
-        Public Function NewVarsRow() As VarsRow
-            Return CType(NewRow(), VarsRow)
-        End Function
-        Public Sub AddVarsRow(ByVal row As VarsRow)
-            Rows.Add(row)
-        End Sub
         Protected Overrides Function NewRowFromBuilder(ByVal builder As DataRowBuilder) As DataRow
             Return New VarsRow(builder)
-        End Function
-        Protected Overrides Function GetRowType() As Type
-            Return GetType(VarsRow)
         End Function
     End Class
 
@@ -1479,7 +1272,7 @@ Partial Public Class GenStreamSet
     End Class
 
     Partial Public Class ThreadsDataTable
-        Inherits TypedTableBase(Of ThreadsRow)
+        Inherits TypedTable(Of ThreadsRow)
 
         Public Sub New()
             TableName = "Threads"
@@ -1488,27 +1281,8 @@ Partial Public Class GenStreamSet
             Columns.Add("strValue", GetType(String)).DefaultValue = ""
         End Sub
 
-        Default Public ReadOnly Property Item(ByVal index As Integer) As ThreadsRow
-            Get
-                Return CType(Rows(index), ThreadsRow)
-            End Get
-        End Property
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Rows.Count
-            End Get
-        End Property
-        Public Function NewThreadsRow() As ThreadsRow
-            Return CType(NewRow(), ThreadsRow)
-        End Function
-        Public Sub AddThreadsRow(ByVal row As ThreadsRow)
-            Rows.Add(row)
-        End Sub
         Protected Overrides Function NewRowFromBuilder(ByVal builder As DataRowBuilder) As DataRow
             Return New ThreadsRow(builder)
-        End Function
-        Protected Overrides Function GetRowType() As Type
-            Return GetType(ThreadsRow)
         End Function
     End Class
 
@@ -1546,7 +1320,7 @@ Partial Public Class GenStreamSet
     End Class
 
     Partial Public Class DASDataTable
-        Inherits TypedTableBase(Of DASRow)
+        Inherits TypedTable(Of DASRow)
 
         Public Sub New()
             TableName = "DAS"
@@ -1555,27 +1329,8 @@ Partial Public Class GenStreamSet
             Columns.Add("strName", GetType(String)).DefaultValue = ""
         End Sub
 
-        Default Public ReadOnly Property Item(ByVal index As Integer) As DASRow
-            Get
-                Return CType(Rows(index), DASRow)
-            End Get
-        End Property
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Rows.Count
-            End Get
-        End Property
-        Public Function NewDASRow() As DASRow
-            Return CType(NewRow(), DASRow)
-        End Function
-        Public Sub AddDASRow(ByVal row As DASRow)
-            Rows.Add(row)
-        End Sub
         Protected Overrides Function NewRowFromBuilder(ByVal builder As DataRowBuilder) As DataRow
             Return New DASRow(builder)
-        End Function
-        Protected Overrides Function GetRowType() As Type
-            Return GetType(DASRow)
         End Function
     End Class
 
@@ -1613,7 +1368,7 @@ Partial Public Class GenStreamSet
     End Class
 
     Partial Public Class DynamicsDataTable
-        Inherits TypedTableBase(Of DynamicsRow)
+        Inherits TypedTable(Of DynamicsRow)
 
         Public Sub New()
             TableName = "Dynamics"
@@ -1622,27 +1377,8 @@ Partial Public Class GenStreamSet
             Columns.Add("strValue", GetType(String)).DefaultValue = ""
         End Sub
 
-        Default Public ReadOnly Property Item(ByVal index As Integer) As DynamicsRow
-            Get
-                Return CType(Rows(index), DynamicsRow)
-            End Get
-        End Property
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Rows.Count
-            End Get
-        End Property
-        Public Function NewDynamicsRow() As DynamicsRow
-            Return CType(NewRow(), DynamicsRow)
-        End Function
-        Public Sub AddDynamicsRow(ByVal row As DynamicsRow)
-            Rows.Add(row)
-        End Sub
         Protected Overrides Function NewRowFromBuilder(ByVal builder As DataRowBuilder) As DataRow
             Return New DynamicsRow(builder)
-        End Function
-        Protected Overrides Function GetRowType() As Type
-            Return GetType(DynamicsRow)
         End Function
     End Class
 
@@ -1680,7 +1416,7 @@ Partial Public Class GenStreamSet
     End Class
 
     Partial Public Class PropsDataTable
-        Inherits TypedTableBase(Of PropsRow)
+        Inherits TypedTable(Of PropsRow)
 
         Public Sub New()
             TableName = "Props"
@@ -1692,16 +1428,6 @@ Partial Public Class GenStreamSet
             Columns.Add("strValue", GetType(String)).DefaultValue = ""
         End Sub
 
-        Default Public ReadOnly Property Item(ByVal index As Integer) As PropsRow
-            Get
-                Return CType(Rows(index), PropsRow)
-            End Get
-        End Property
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Rows.Count
-            End Get
-        End Property
         Public Function NewPropsRow() As PropsRow
             Return CType(NewRow(), PropsRow)
         End Function
@@ -1721,9 +1447,6 @@ Partial Public Class GenStreamSet
         End Function
         Protected Overrides Function NewRowFromBuilder(ByVal builder As DataRowBuilder) As DataRow
             Return New PropsRow(builder)
-        End Function
-        Protected Overrides Function GetRowType() As Type
-            Return GetType(PropsRow)
         End Function
     End Class
 
@@ -1819,7 +1542,7 @@ Partial Public Class GenStreamSet55
     End Function
 
     Partial Public Class VarsDataTable
-        Inherits TypedTableBase(Of VarsRow)
+        Inherits TypedTable(Of VarsRow)
 
         Public Sub New()
             TableName = "Vars"
@@ -1829,27 +1552,8 @@ Partial Public Class GenStreamSet55
             Columns.Add("strUnit", GetType(String)).DefaultValue = ""
         End Sub
 
-        Default Public ReadOnly Property Item(ByVal index As Integer) As VarsRow
-            Get
-                Return CType(Rows(index), VarsRow)
-            End Get
-        End Property
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Rows.Count
-            End Get
-        End Property
-        Public Function NewVarsRow() As VarsRow
-            Return CType(NewRow(), VarsRow)
-        End Function
-        Public Sub AddVarsRow(ByVal row As VarsRow)
-            Rows.Add(row)
-        End Sub
         Protected Overrides Function NewRowFromBuilder(ByVal builder As DataRowBuilder) As DataRow
             Return New VarsRow(builder)
-        End Function
-        Protected Overrides Function GetRowType() As Type
-            Return GetType(VarsRow)
         End Function
     End Class
 
@@ -1895,7 +1599,7 @@ Partial Public Class GenStreamSet55
     End Class
 
     Partial Public Class ThreadsDataTable
-        Inherits TypedTableBase(Of ThreadsRow)
+        Inherits TypedTable(Of ThreadsRow)
 
         Public Sub New()
             TableName = "Threads"
@@ -1904,27 +1608,8 @@ Partial Public Class GenStreamSet55
             Columns.Add("strValue", GetType(String)).DefaultValue = ""
         End Sub
 
-        Default Public ReadOnly Property Item(ByVal index As Integer) As ThreadsRow
-            Get
-                Return CType(Rows(index), ThreadsRow)
-            End Get
-        End Property
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Rows.Count
-            End Get
-        End Property
-        Public Function NewThreadsRow() As ThreadsRow
-            Return CType(NewRow(), ThreadsRow)
-        End Function
-        Public Sub AddThreadsRow(ByVal row As ThreadsRow)
-            Rows.Add(row)
-        End Sub
         Protected Overrides Function NewRowFromBuilder(ByVal builder As DataRowBuilder) As DataRow
             Return New ThreadsRow(builder)
-        End Function
-        Protected Overrides Function GetRowType() As Type
-            Return GetType(ThreadsRow)
         End Function
     End Class
 
@@ -1962,7 +1647,7 @@ Partial Public Class GenStreamSet55
     End Class
 
     Partial Public Class DASDataTable
-        Inherits TypedTableBase(Of DASRow)
+        Inherits TypedTable(Of DASRow)
 
         Public Sub New()
             TableName = "DAS"
@@ -1971,27 +1656,8 @@ Partial Public Class GenStreamSet55
             Columns.Add("strName", GetType(String)).DefaultValue = ""
         End Sub
 
-        Default Public ReadOnly Property Item(ByVal index As Integer) As DASRow
-            Get
-                Return CType(Rows(index), DASRow)
-            End Get
-        End Property
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Rows.Count
-            End Get
-        End Property
-        Public Function NewDASRow() As DASRow
-            Return CType(NewRow(), DASRow)
-        End Function
-        Public Sub AddDASRow(ByVal row As DASRow)
-            Rows.Add(row)
-        End Sub
         Protected Overrides Function NewRowFromBuilder(ByVal builder As DataRowBuilder) As DataRow
             Return New DASRow(builder)
-        End Function
-        Protected Overrides Function GetRowType() As Type
-            Return GetType(DASRow)
         End Function
     End Class
 
@@ -2029,7 +1695,7 @@ Partial Public Class GenStreamSet55
     End Class
 
     Partial Public Class DynamicsDataTable
-        Inherits TypedTableBase(Of DynamicsRow)
+        Inherits TypedTable(Of DynamicsRow)
 
         Public Sub New()
             TableName = "Dynamics"
@@ -2038,27 +1704,8 @@ Partial Public Class GenStreamSet55
             Columns.Add("strValue", GetType(String)).DefaultValue = ""
         End Sub
 
-        Default Public ReadOnly Property Item(ByVal index As Integer) As DynamicsRow
-            Get
-                Return CType(Rows(index), DynamicsRow)
-            End Get
-        End Property
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Rows.Count
-            End Get
-        End Property
-        Public Function NewDynamicsRow() As DynamicsRow
-            Return CType(NewRow(), DynamicsRow)
-        End Function
-        Public Sub AddDynamicsRow(ByVal row As DynamicsRow)
-            Rows.Add(row)
-        End Sub
         Protected Overrides Function NewRowFromBuilder(ByVal builder As DataRowBuilder) As DataRow
             Return New DynamicsRow(builder)
-        End Function
-        Protected Overrides Function GetRowType() As Type
-            Return GetType(DynamicsRow)
         End Function
     End Class
 
@@ -2096,7 +1743,7 @@ Partial Public Class GenStreamSet55
     End Class
 
     Partial Public Class PropsDataTable
-        Inherits TypedTableBase(Of PropsRow)
+        Inherits TypedTable(Of PropsRow)
 
         Public Sub New()
             TableName = "Props"
@@ -2107,16 +1754,6 @@ Partial Public Class GenStreamSet55
             Columns.Add("strValue", GetType(String)).DefaultValue = ""
         End Sub
 
-        Default Public ReadOnly Property Item(ByVal index As Integer) As PropsRow
-            Get
-                Return CType(Rows(index), PropsRow)
-            End Get
-        End Property
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Rows.Count
-            End Get
-        End Property
         Public Function NewPropsRow() As PropsRow
             Return CType(NewRow(), PropsRow)
         End Function
@@ -2125,9 +1762,6 @@ Partial Public Class GenStreamSet55
         End Sub
         Protected Overrides Function NewRowFromBuilder(ByVal builder As DataRowBuilder) As DataRow
             Return New PropsRow(builder)
-        End Function
-        Protected Overrides Function GetRowType() As Type
-            Return GetType(PropsRow)
         End Function
     End Class
 
@@ -2203,7 +1837,7 @@ Partial Public Class BCDataSet
     End Function
 
     Partial Public Class VarDataTable
-        Inherits TypedTableBase(Of VarRow)
+        Inherits TypedTable(Of VarRow)
 
         Public Sub New()
             TableName = "Var"
@@ -2216,16 +1850,6 @@ Partial Public Class BCDataSet
             PrimaryKey = New DataColumn() {Columns("idVariant"), Columns("idAttr")}
         End Sub
 
-        Default Public ReadOnly Property Item(ByVal index As Integer) As VarRow
-            Get
-                Return CType(Rows(index), VarRow)
-            End Get
-        End Property
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Rows.Count
-            End Get
-        End Property
         Public Function NewVarRow() As VarRow
             Return CType(NewRow(), VarRow)
         End Function
@@ -2248,9 +1872,6 @@ Partial Public Class BCDataSet
         End Function
         Protected Overrides Function NewRowFromBuilder(ByVal builder As DataRowBuilder) As DataRow
             Return New VarRow(builder)
-        End Function
-        Protected Overrides Function GetRowType() As Type
-            Return GetType(VarRow)
         End Function
     End Class
 
@@ -2339,7 +1960,7 @@ Partial Public Class PipingStreamSet
     End Function
 
     Partial Public Class AttrDataTable
-        Inherits TypedTableBase(Of AttrRow)
+        Inherits TypedTable(Of AttrRow)
 
         Public Sub New()
             TableName = "Attr"
@@ -2351,16 +1972,6 @@ Partial Public Class PipingStreamSet
             PrimaryKey = New DataColumn() {Columns("strAttr")}
         End Sub
 
-        Default Public ReadOnly Property Item(ByVal index As Integer) As AttrRow
-            Get
-                Return CType(Rows(index), AttrRow)
-            End Get
-        End Property
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Rows.Count
-            End Get
-        End Property
         Public Function NewAttrRow() As AttrRow
             Return CType(NewRow(), AttrRow)
         End Function
@@ -2382,9 +1993,6 @@ Partial Public Class PipingStreamSet
         End Function
         Protected Overrides Function NewRowFromBuilder(ByVal builder As DataRowBuilder) As DataRow
             Return New AttrRow(builder)
-        End Function
-        Protected Overrides Function GetRowType() As Type
-            Return GetType(AttrRow)
         End Function
     End Class
 
@@ -2438,7 +2046,7 @@ Partial Public Class PipingStreamSet
     End Class
 
     Partial Public Class VarDataTable
-        Inherits TypedTableBase(Of VarRow)
+        Inherits TypedTable(Of VarRow)
 
         Public Sub New()
             TableName = "Var"
@@ -2451,16 +2059,6 @@ Partial Public Class PipingStreamSet
             PrimaryKey = New DataColumn() {Columns("iVar"), Columns("iCS"), Columns("strAttr")}
         End Sub
 
-        Default Public ReadOnly Property Item(ByVal index As Integer) As VarRow
-            Get
-                Return CType(Rows(index), VarRow)
-            End Get
-        End Property
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Rows.Count
-            End Get
-        End Property
         Public Function NewVarRow() As VarRow
             Return CType(NewRow(), VarRow)
         End Function
@@ -2483,9 +2081,6 @@ Partial Public Class PipingStreamSet
         End Function
         Protected Overrides Function NewRowFromBuilder(ByVal builder As DataRowBuilder) As DataRow
             Return New VarRow(builder)
-        End Function
-        Protected Overrides Function GetRowType() As Type
-            Return GetType(VarRow)
         End Function
     End Class
 
@@ -2547,7 +2142,7 @@ Partial Public Class PipingStreamSet
     End Class
 
     Partial Public Class CSDataTable
-        Inherits TypedTableBase(Of CSRow)
+        Inherits TypedTable(Of CSRow)
 
         Public Sub New()
             TableName = "CS"
@@ -2556,16 +2151,6 @@ Partial Public Class PipingStreamSet
             PrimaryKey = New DataColumn() {Columns("iCS")}
         End Sub
 
-        Default Public ReadOnly Property Item(ByVal index As Integer) As CSRow
-            Get
-                Return CType(Rows(index), CSRow)
-            End Get
-        End Property
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Rows.Count
-            End Get
-        End Property
         Public Function NewCSRow() As CSRow
             Return CType(NewRow(), CSRow)
         End Function
@@ -2584,9 +2169,6 @@ Partial Public Class PipingStreamSet
         End Function
         Protected Overrides Function NewRowFromBuilder(ByVal builder As DataRowBuilder) As DataRow
             Return New CSRow(builder)
-        End Function
-        Protected Overrides Function GetRowType() As Type
-            Return GetType(CSRow)
         End Function
     End Class
 
@@ -2664,7 +2246,7 @@ Partial Public Class OrgConfig
     End Function
 
     Partial Public Class DrawingHeaderDataTable
-        Inherits TypedTableBase(Of DrawingHeaderRow)
+        Inherits TypedTable(Of DrawingHeaderRow)
 
         Public Sub New()
             TableName = "DrawingHeader"
@@ -2683,16 +2265,6 @@ Partial Public Class OrgConfig
             PrimaryKey = New DataColumn() {Columns("ID_DH")}
         End Sub
 
-        Default Public ReadOnly Property Item(ByVal index As Integer) As DrawingHeaderRow
-            Get
-                Return CType(Rows(index), DrawingHeaderRow)
-            End Get
-        End Property
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Rows.Count
-            End Get
-        End Property
         Public Function NewDrawingHeaderRow() As DrawingHeaderRow
             Return CType(NewRow(), DrawingHeaderRow)
         End Function
@@ -2713,14 +2285,8 @@ Partial Public Class OrgConfig
             Rows.Add(r)
             Return r
         End Function
-        Public Function FindByID_DH(ByVal ID_DH As Integer) As DrawingHeaderRow
-            Return CType(Rows.Find(New Object() {ID_DH}), DrawingHeaderRow)
-        End Function
         Protected Overrides Function NewRowFromBuilder(ByVal builder As DataRowBuilder) As DataRow
             Return New DrawingHeaderRow(builder)
-        End Function
-        Protected Overrides Function GetRowType() As Type
-            Return GetType(DrawingHeaderRow)
         End Function
     End Class
 
@@ -2729,14 +2295,6 @@ Partial Public Class OrgConfig
         Friend Sub New(ByVal builder As DataRowBuilder)
             MyBase.New(builder)
         End Sub
-        Public Property ID_DH() As Integer
-            Get
-                Return CType(Me("ID_DH"), Integer)
-            End Get
-            Set(ByVal value As Integer)
-                Me("ID_DH") = value
-            End Set
-        End Property
         Public Property Name() As String
             Get
                 If IsNull("Name") Then Return ""
@@ -2816,7 +2374,7 @@ Partial Public Class OrgConfig
     End Class
 
     Partial Public Class ListBoxesDataTable
-        Inherits TypedTableBase(Of ListBoxesRow)
+        Inherits TypedTable(Of ListBoxesRow)
 
         Public Sub New()
             TableName = "ListBoxes"
@@ -2824,16 +2382,6 @@ Partial Public Class OrgConfig
             Columns.Add("LBItem", GetType(String)).DefaultValue = ""
         End Sub
 
-        Default Public ReadOnly Property Item(ByVal index As Integer) As ListBoxesRow
-            Get
-                Return CType(Rows(index), ListBoxesRow)
-            End Get
-        End Property
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Rows.Count
-            End Get
-        End Property
         Public Function NewListBoxesRow() As ListBoxesRow
             Return CType(NewRow(), ListBoxesRow)
         End Function
@@ -2850,9 +2398,6 @@ Partial Public Class OrgConfig
         Protected Overrides Function NewRowFromBuilder(ByVal builder As DataRowBuilder) As DataRow
             Return New ListBoxesRow(builder)
         End Function
-        Protected Overrides Function GetRowType() As Type
-            Return GetType(ListBoxesRow)
-        End Function
     End Class
 
     Partial Public Class ListBoxesRow
@@ -2860,14 +2405,6 @@ Partial Public Class OrgConfig
         Friend Sub New(ByVal builder As DataRowBuilder)
             MyBase.New(builder)
         End Sub
-        Public Property ID_DH() As Integer
-            Get
-                Return CType(Me("ID_DH"), Integer)
-            End Get
-            Set(ByVal value As Integer)
-                Me("ID_DH") = value
-            End Set
-        End Property
         Public Property LBItem() As String
             Get
                 If IsNull("LBItem") Then Return ""
@@ -2880,7 +2417,7 @@ Partial Public Class OrgConfig
     End Class
 
     Partial Public Class ListBoxesDefaultsDataTable
-        Inherits TypedTableBase(Of ListBoxesDefaultsRow)
+        Inherits TypedTable(Of ListBoxesDefaultsRow)
 
         Public Sub New()
             TableName = "ListBoxesDefaults"
@@ -2888,16 +2425,6 @@ Partial Public Class OrgConfig
             Columns.Add("Default", GetType(String)).DefaultValue = ""
         End Sub
 
-        Default Public ReadOnly Property Item(ByVal index As Integer) As ListBoxesDefaultsRow
-            Get
-                Return CType(Rows(index), ListBoxesDefaultsRow)
-            End Get
-        End Property
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Rows.Count
-            End Get
-        End Property
         Public Function NewListBoxesDefaultsRow() As ListBoxesDefaultsRow
             Return CType(NewRow(), ListBoxesDefaultsRow)
         End Function
@@ -2914,9 +2441,6 @@ Partial Public Class OrgConfig
         Protected Overrides Function NewRowFromBuilder(ByVal builder As DataRowBuilder) As DataRow
             Return New ListBoxesDefaultsRow(builder)
         End Function
-        Protected Overrides Function GetRowType() As Type
-            Return GetType(ListBoxesDefaultsRow)
-        End Function
     End Class
 
     Partial Public Class ListBoxesDefaultsRow
@@ -2924,14 +2448,6 @@ Partial Public Class OrgConfig
         Friend Sub New(ByVal builder As DataRowBuilder)
             MyBase.New(builder)
         End Sub
-        Public Property ID_DH() As Integer
-            Get
-                Return CType(Me("ID_DH"), Integer)
-            End Get
-            Set(ByVal value As Integer)
-                Me("ID_DH") = value
-            End Set
-        End Property
         Public Property [Default]() As String
             Get
                 If IsNull("Default") Then Return ""
@@ -2944,7 +2460,7 @@ Partial Public Class OrgConfig
     End Class
 
     Partial Public Class ArchiveHeaderDataTable
-        Inherits TypedTableBase(Of ArchiveHeaderRow)
+        Inherits TypedTable(Of ArchiveHeaderRow)
 
         Public Sub New()
             TableName = "ArchiveHeader"
@@ -2956,16 +2472,6 @@ Partial Public Class OrgConfig
             PrimaryKey = New DataColumn() {Columns("ID_AH")}
         End Sub
 
-        Default Public ReadOnly Property Item(ByVal index As Integer) As ArchiveHeaderRow
-            Get
-                Return CType(Rows(index), ArchiveHeaderRow)
-            End Get
-        End Property
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Rows.Count
-            End Get
-        End Property
         Public Function NewArchiveHeaderRow() As ArchiveHeaderRow
             Return CType(NewRow(), ArchiveHeaderRow)
         End Function
@@ -2979,14 +2485,8 @@ Partial Public Class OrgConfig
             Rows.Add(r)
             Return r
         End Function
-        Public Function FindByID_AH(ByVal ID_AH As Integer) As ArchiveHeaderRow
-            Return CType(Rows.Find(New Object() {ID_AH}), ArchiveHeaderRow)
-        End Function
         Protected Overrides Function NewRowFromBuilder(ByVal builder As DataRowBuilder) As DataRow
             Return New ArchiveHeaderRow(builder)
-        End Function
-        Protected Overrides Function GetRowType() As Type
-            Return GetType(ArchiveHeaderRow)
         End Function
     End Class
 
@@ -2995,14 +2495,6 @@ Partial Public Class OrgConfig
         Friend Sub New(ByVal builder As DataRowBuilder)
             MyBase.New(builder)
         End Sub
-        Public Property ID_AH() As Integer
-            Get
-                Return CType(Me("ID_AH"), Integer)
-            End Get
-            Set(ByVal value As Integer)
-                Me("ID_AH") = value
-            End Set
-        End Property
         Public Property Name() As String
             Get
                 If IsNull("Name") Then Return ""
@@ -3023,7 +2515,7 @@ Partial Public Class OrgConfig
     End Class
 
     Partial Public Class ArchiveDataTable
-        Inherits TypedTableBase(Of ArchiveRow)
+        Inherits TypedTable(Of ArchiveRow)
 
         Public Sub New()
             TableName = "Archive"
@@ -3032,16 +2524,6 @@ Partial Public Class OrgConfig
             Columns.Add("Content", GetType(String)).DefaultValue = ""
         End Sub
 
-        Default Public ReadOnly Property Item(ByVal index As Integer) As ArchiveRow
-            Get
-                Return CType(Rows(index), ArchiveRow)
-            End Get
-        End Property
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Rows.Count
-            End Get
-        End Property
         Public Function NewArchiveRow() As ArchiveRow
             Return CType(NewRow(), ArchiveRow)
         End Function
@@ -3059,9 +2541,6 @@ Partial Public Class OrgConfig
         Protected Overrides Function NewRowFromBuilder(ByVal builder As DataRowBuilder) As DataRow
             Return New ArchiveRow(builder)
         End Function
-        Protected Overrides Function GetRowType() As Type
-            Return GetType(ArchiveRow)
-        End Function
     End Class
 
     Partial Public Class ArchiveRow
@@ -3069,14 +2548,6 @@ Partial Public Class OrgConfig
         Friend Sub New(ByVal builder As DataRowBuilder)
             MyBase.New(builder)
         End Sub
-        Public Property ID_AH() As Integer
-            Get
-                Return CType(Me("ID_AH"), Integer)
-            End Get
-            Set(ByVal value As Integer)
-                Me("ID_AH") = value
-            End Set
-        End Property
         Public Property ID_Row() As Short
             Get
                 Return CType(Me("ID_Row"), Short)
@@ -3097,7 +2568,7 @@ Partial Public Class OrgConfig
     End Class
 
     Partial Public Class ArchiveOptionsDataTable
-        Inherits TypedTableBase(Of ArchiveOptionsRow)
+        Inherits TypedTable(Of ArchiveOptionsRow)
 
         Public Sub New()
             TableName = "ArchiveOptions"
@@ -3107,16 +2578,6 @@ Partial Public Class OrgConfig
             Columns.Add("ArchRevsCount", GetType(Short))
         End Sub
 
-        Default Public ReadOnly Property Item(ByVal index As Integer) As ArchiveOptionsRow
-            Get
-                Return CType(Rows(index), ArchiveOptionsRow)
-            End Get
-        End Property
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Rows.Count
-            End Get
-        End Property
         Public Function NewArchiveOptionsRow() As ArchiveOptionsRow
             Return CType(NewRow(), ArchiveOptionsRow)
         End Function
@@ -3134,9 +2595,6 @@ Partial Public Class OrgConfig
         End Function
         Protected Overrides Function NewRowFromBuilder(ByVal builder As DataRowBuilder) As DataRow
             Return New ArchiveOptionsRow(builder)
-        End Function
-        Protected Overrides Function GetRowType() As Type
-            Return GetType(ArchiveOptionsRow)
         End Function
     End Class
 
@@ -3180,7 +2638,7 @@ Partial Public Class OrgConfig
     End Class
 
     Partial Public Class GeneratorsDataTable
-        Inherits TypedTableBase(Of GeneratorsRow)
+        Inherits TypedTable(Of GeneratorsRow)
 
         Public Sub New()
             TableName = "Generators"
@@ -3190,16 +2648,6 @@ Partial Public Class OrgConfig
             Columns.Add("Folder", GetType(String))
         End Sub
 
-        Default Public ReadOnly Property Item(ByVal index As Integer) As GeneratorsRow
-            Get
-                Return CType(Rows(index), GeneratorsRow)
-            End Get
-        End Property
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Rows.Count
-            End Get
-        End Property
         Public Function NewGeneratorsRow() As GeneratorsRow
             Return CType(NewRow(), GeneratorsRow)
         End Function
@@ -3217,9 +2665,6 @@ Partial Public Class OrgConfig
         End Function
         Protected Overrides Function NewRowFromBuilder(ByVal builder As DataRowBuilder) As DataRow
             Return New GeneratorsRow(builder)
-        End Function
-        Protected Overrides Function GetRowType() As Type
-            Return GetType(GeneratorsRow)
         End Function
     End Class
 
@@ -3266,7 +2711,7 @@ Partial Public Class OrgConfig
     End Class
 
     Partial Public Class OptionsDataTable
-        Inherits TypedTableBase(Of OptionsRow)
+        Inherits TypedTable(Of OptionsRow)
 
         Public Sub New()
             TableName = "Options"
@@ -3281,16 +2726,6 @@ Partial Public Class OrgConfig
             Columns.Add("ExposeHistory", GetType(Boolean))
         End Sub
 
-        Default Public ReadOnly Property Item(ByVal index As Integer) As OptionsRow
-            Get
-                Return CType(Rows(index), OptionsRow)
-            End Get
-        End Property
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Rows.Count
-            End Get
-        End Property
         Public Function NewOptionsRow() As OptionsRow
             Return CType(NewRow(), OptionsRow)
         End Function
@@ -3313,9 +2748,6 @@ Partial Public Class OrgConfig
         End Function
         Protected Overrides Function NewRowFromBuilder(ByVal builder As DataRowBuilder) As DataRow
             Return New OptionsRow(builder)
-        End Function
-        Protected Overrides Function GetRowType() As Type
-            Return GetType(OptionsRow)
         End Function
     End Class
 
@@ -3399,7 +2831,7 @@ Partial Public Class OrgConfig
     End Class
 
     Partial Public Class VersionsDataTable
-        Inherits TypedTableBase(Of VersionsRow)
+        Inherits TypedTable(Of VersionsRow)
 
         Public Sub New()
             TableName = "Versions"
@@ -3407,16 +2839,6 @@ Partial Public Class OrgConfig
             Columns.Add("LastSaved", GetType(String))
         End Sub
 
-        Default Public ReadOnly Property Item(ByVal index As Integer) As VersionsRow
-            Get
-                Return CType(Rows(index), VersionsRow)
-            End Get
-        End Property
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Rows.Count
-            End Get
-        End Property
         Public Function NewVersionsRow() As VersionsRow
             Return CType(NewRow(), VersionsRow)
         End Function
@@ -3432,9 +2854,6 @@ Partial Public Class OrgConfig
         End Function
         Protected Overrides Function NewRowFromBuilder(ByVal builder As DataRowBuilder) As DataRow
             Return New VersionsRow(builder)
-        End Function
-        Protected Overrides Function GetRowType() As Type
-            Return GetType(VersionsRow)
         End Function
     End Class
 
@@ -3510,7 +2929,7 @@ Partial Public Class OrgTables
     End Function
 
     Partial Public Class DrawingHeaderDataTable
-        Inherits TypedTableBase(Of DrawingHeaderRow)
+        Inherits TypedTable(Of DrawingHeaderRow)
 
         Public Sub New()
             TableName = "DrawingHeader"
@@ -3525,16 +2944,6 @@ Partial Public Class OrgTables
             Columns.Add("Content", GetType(String))
         End Sub
 
-        Default Public ReadOnly Property Item(ByVal index As Integer) As DrawingHeaderRow
-            Get
-                Return CType(Rows(index), DrawingHeaderRow)
-            End Get
-        End Property
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Rows.Count
-            End Get
-        End Property
         Public Function NewDrawingHeaderRow() As DrawingHeaderRow
             Return CType(NewRow(), DrawingHeaderRow)
         End Function
@@ -3543,9 +2952,6 @@ Partial Public Class OrgTables
         End Sub
         Protected Overrides Function NewRowFromBuilder(ByVal builder As DataRowBuilder) As DataRow
             Return New DrawingHeaderRow(builder)
-        End Function
-        Protected Overrides Function GetRowType() As Type
-            Return GetType(DrawingHeaderRow)
         End Function
     End Class
 
@@ -3638,7 +3044,7 @@ Partial Public Class OrgTables
     End Class
 
     Partial Public Class DrawingHeaderSecondDataTable
-        Inherits TypedTableBase(Of DrawingHeaderSecondRow)
+        Inherits TypedTable(Of DrawingHeaderSecondRow)
 
         Public Sub New()
             TableName = "DrawingHeaderSecond"
@@ -3647,27 +3053,8 @@ Partial Public Class OrgTables
             Columns.Add("Content", GetType(String))
         End Sub
 
-        Default Public ReadOnly Property Item(ByVal index As Integer) As DrawingHeaderSecondRow
-            Get
-                Return CType(Rows(index), DrawingHeaderSecondRow)
-            End Get
-        End Property
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Rows.Count
-            End Get
-        End Property
-        Public Function NewDrawingHeaderSecondRow() As DrawingHeaderSecondRow
-            Return CType(NewRow(), DrawingHeaderSecondRow)
-        End Function
-        Public Sub AddDrawingHeaderSecondRow(ByVal row As DrawingHeaderSecondRow)
-            Rows.Add(row)
-        End Sub
         Protected Overrides Function NewRowFromBuilder(ByVal builder As DataRowBuilder) As DataRow
             Return New DrawingHeaderSecondRow(builder)
-        End Function
-        Protected Overrides Function GetRowType() As Type
-            Return GetType(DrawingHeaderSecondRow)
         End Function
     End Class
 
@@ -3706,23 +3093,13 @@ Partial Public Class OrgTables
     End Class
 
     Partial Public Class ListBoxesDataTable
-        Inherits TypedTableBase(Of ListBoxesRow)
+        Inherits TypedTable(Of ListBoxesRow)
 
         Public Sub New()
             TableName = "ListBoxes"
             Columns.Add("Number", GetType(String))
         End Sub
 
-        Default Public ReadOnly Property Item(ByVal index As Integer) As ListBoxesRow
-            Get
-                Return CType(Rows(index), ListBoxesRow)
-            End Get
-        End Property
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Rows.Count
-            End Get
-        End Property
         Public Function NewListBoxesRow() As ListBoxesRow
             Return CType(NewRow(), ListBoxesRow)
         End Function
@@ -3731,9 +3108,6 @@ Partial Public Class OrgTables
         End Sub
         Protected Overrides Function NewRowFromBuilder(ByVal builder As DataRowBuilder) As DataRow
             Return New ListBoxesRow(builder)
-        End Function
-        Protected Overrides Function GetRowType() As Type
-            Return GetType(ListBoxesRow)
         End Function
     End Class
 
@@ -3754,23 +3128,13 @@ Partial Public Class OrgTables
     End Class
 
     Partial Public Class ArchiveDataTable
-        Inherits TypedTableBase(Of ArchiveRow)
+        Inherits TypedTable(Of ArchiveRow)
 
         Public Sub New()
             TableName = "Archive"
             Columns.Add("Number", GetType(String))
         End Sub
 
-        Default Public ReadOnly Property Item(ByVal index As Integer) As ArchiveRow
-            Get
-                Return CType(Rows(index), ArchiveRow)
-            End Get
-        End Property
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Rows.Count
-            End Get
-        End Property
         Public Function NewArchiveRow() As ArchiveRow
             Return CType(NewRow(), ArchiveRow)
         End Function
@@ -3779,9 +3143,6 @@ Partial Public Class OrgTables
         End Sub
         Protected Overrides Function NewRowFromBuilder(ByVal builder As DataRowBuilder) As DataRow
             Return New ArchiveRow(builder)
-        End Function
-        Protected Overrides Function GetRowType() As Type
-            Return GetType(ArchiveRow)
         End Function
     End Class
 
@@ -3802,34 +3163,15 @@ Partial Public Class OrgTables
     End Class
 
     Partial Public Class ArchiveSecondDataTable
-        Inherits TypedTableBase(Of ArchiveSecondRow)
+        Inherits TypedTable(Of ArchiveSecondRow)
 
         Public Sub New()
             TableName = "ArchiveSecond"
             Columns.Add("Number", GetType(String))
         End Sub
 
-        Default Public ReadOnly Property Item(ByVal index As Integer) As ArchiveSecondRow
-            Get
-                Return CType(Rows(index), ArchiveSecondRow)
-            End Get
-        End Property
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Rows.Count
-            End Get
-        End Property
-        Public Function NewArchiveSecondRow() As ArchiveSecondRow
-            Return CType(NewRow(), ArchiveSecondRow)
-        End Function
-        Public Sub AddArchiveSecondRow(ByVal row As ArchiveSecondRow)
-            Rows.Add(row)
-        End Sub
         Protected Overrides Function NewRowFromBuilder(ByVal builder As DataRowBuilder) As DataRow
             Return New ArchiveSecondRow(builder)
-        End Function
-        Protected Overrides Function GetRowType() As Type
-            Return GetType(ArchiveSecondRow)
         End Function
     End Class
 
@@ -3850,7 +3192,7 @@ Partial Public Class OrgTables
     End Class
 
     Partial Public Class TextListsDataTable
-        Inherits TypedTableBase(Of TextListsRow)
+        Inherits TypedTable(Of TextListsRow)
 
         Public Sub New()
             TableName = "TextLists"
@@ -3861,16 +3203,6 @@ Partial Public Class OrgTables
             PrimaryKey = New DataColumn() {Columns("ID_TextList")}
         End Sub
 
-        Default Public ReadOnly Property Item(ByVal index As Integer) As TextListsRow
-            Get
-                Return CType(Rows(index), TextListsRow)
-            End Get
-        End Property
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Rows.Count
-            End Get
-        End Property
         Public Function NewTextListsRow() As TextListsRow
             Return CType(NewRow(), TextListsRow)
         End Function
@@ -3888,9 +3220,6 @@ Partial Public Class OrgTables
         End Function
         Protected Overrides Function NewRowFromBuilder(ByVal builder As DataRowBuilder) As DataRow
             Return New TextListsRow(builder)
-        End Function
-        Protected Overrides Function GetRowType() As Type
-            Return GetType(TextListsRow)
         End Function
     End Class
 
@@ -3919,7 +3248,7 @@ Partial Public Class OrgTables
     End Class
 
     Partial Public Class TypesDataTable
-        Inherits TypedTableBase(Of TypesRow)
+        Inherits TypedTable(Of TypesRow)
 
         Public Sub New()
             TableName = "Types"
@@ -3930,16 +3259,6 @@ Partial Public Class OrgTables
             PrimaryKey = New DataColumn() {Columns("ID_Type")}
         End Sub
 
-        Default Public ReadOnly Property Item(ByVal index As Integer) As TypesRow
-            Get
-                Return CType(Rows(index), TypesRow)
-            End Get
-        End Property
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Rows.Count
-            End Get
-        End Property
         Public Function NewTypesRow() As TypesRow
             Return CType(NewRow(), TypesRow)
         End Function
@@ -3957,9 +3276,6 @@ Partial Public Class OrgTables
         End Function
         Protected Overrides Function NewRowFromBuilder(ByVal builder As DataRowBuilder) As DataRow
             Return New TypesRow(builder)
-        End Function
-        Protected Overrides Function GetRowType() As Type
-            Return GetType(TypesRow)
         End Function
     End Class
 
@@ -3988,7 +3304,7 @@ Partial Public Class OrgTables
     End Class
 
     Partial Public Class OptionalsDataTable
-        Inherits TypedTableBase(Of OptionalsRow)
+        Inherits TypedTable(Of OptionalsRow)
 
         Public Sub New()
             TableName = "Optionals"
@@ -3999,16 +3315,6 @@ Partial Public Class OrgTables
             PrimaryKey = New DataColumn() {Columns("ID_Optional")}
         End Sub
 
-        Default Public ReadOnly Property Item(ByVal index As Integer) As OptionalsRow
-            Get
-                Return CType(Rows(index), OptionalsRow)
-            End Get
-        End Property
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Rows.Count
-            End Get
-        End Property
         Public Function NewOptionalsRow() As OptionalsRow
             Return CType(NewRow(), OptionalsRow)
         End Function
@@ -4026,9 +3332,6 @@ Partial Public Class OrgTables
         End Function
         Protected Overrides Function NewRowFromBuilder(ByVal builder As DataRowBuilder) As DataRow
             Return New OptionalsRow(builder)
-        End Function
-        Protected Overrides Function GetRowType() As Type
-            Return GetType(OptionalsRow)
         End Function
     End Class
 
@@ -4057,7 +3360,7 @@ Partial Public Class OrgTables
     End Class
 
     Partial Public Class PropertiesDataTable
-        Inherits TypedTableBase(Of PropertiesRow)
+        Inherits TypedTable(Of PropertiesRow)
 
         Public Sub New()
             TableName = "Properties"
@@ -4068,16 +3371,6 @@ Partial Public Class OrgTables
             PrimaryKey = New DataColumn() {Columns("ID_Prop")}
         End Sub
 
-        Default Public ReadOnly Property Item(ByVal index As Integer) As PropertiesRow
-            Get
-                Return CType(Rows(index), PropertiesRow)
-            End Get
-        End Property
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Rows.Count
-            End Get
-        End Property
         Public Function NewPropertiesRow() As PropertiesRow
             Return CType(NewRow(), PropertiesRow)
         End Function
@@ -4095,9 +3388,6 @@ Partial Public Class OrgTables
         End Function
         Protected Overrides Function NewRowFromBuilder(ByVal builder As DataRowBuilder) As DataRow
             Return New PropertiesRow(builder)
-        End Function
-        Protected Overrides Function GetRowType() As Type
-            Return GetType(PropertiesRow)
         End Function
     End Class
 
@@ -4151,7 +3441,7 @@ Partial Public Class MerkLng
     End Function
 
     Partial Public Class prpDataTable
-        Inherits TypedTableBase(Of prpRow)
+        Inherits TypedTable(Of prpRow)
 
         Public Sub New()
             TableName = "prp"
@@ -4163,30 +3453,11 @@ Partial Public Class MerkLng
             PrimaryKey = New DataColumn() {Columns("id_prop")}
         End Sub
 
-        Default Public ReadOnly Property Item(ByVal index As Integer) As prpRow
-            Get
-                Return CType(Rows(index), prpRow)
-            End Get
-        End Property
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Rows.Count
-            End Get
-        End Property
-        Public Function NewprpRow() As prpRow
-            Return CType(NewRow(), prpRow)
-        End Function
-        Public Sub AddprpRow(ByVal row As prpRow)
-            Rows.Add(row)
-        End Sub
         Public Function FindByid_prop(ByVal id_prop As Integer) As prpRow
             Return CType(Rows.Find(New Object() {id_prop}), prpRow)
         End Function
         Protected Overrides Function NewRowFromBuilder(ByVal builder As DataRowBuilder) As DataRow
             Return New prpRow(builder)
-        End Function
-        Protected Overrides Function GetRowType() As Type
-            Return GetType(prpRow)
         End Function
     End Class
 
@@ -4240,7 +3511,7 @@ Partial Public Class MerkLng
     End Class
 
     Partial Public Class lngDataTable
-        Inherits TypedTableBase(Of lngRow)
+        Inherits TypedTable(Of lngRow)
 
         Public Sub New()
             TableName = "lng"
@@ -4249,27 +3520,8 @@ Partial Public Class MerkLng
             Columns.Add("name", GetType(String)).DefaultValue = ""
         End Sub
 
-        Default Public ReadOnly Property Item(ByVal index As Integer) As lngRow
-            Get
-                Return CType(Rows(index), lngRow)
-            End Get
-        End Property
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Rows.Count
-            End Get
-        End Property
-        Public Function NewlngRow() As lngRow
-            Return CType(NewRow(), lngRow)
-        End Function
-        Public Sub AddlngRow(ByVal row As lngRow)
-            Rows.Add(row)
-        End Sub
         Protected Overrides Function NewRowFromBuilder(ByVal builder As DataRowBuilder) As DataRow
             Return New lngRow(builder)
-        End Function
-        Protected Overrides Function GetRowType() As Type
-            Return GetType(lngRow)
         End Function
     End Class
 
@@ -4331,7 +3583,7 @@ Partial Public Class OldStreamSet
     End Function
 
     Partial Public Class CharGuidConvDataTable
-        Inherits TypedTableBase(Of CharGuidConvRow)
+        Inherits TypedTable(Of CharGuidConvRow)
 
         Public Sub New()
             TableName = "CharGuidConv"
@@ -4340,30 +3592,11 @@ Partial Public Class OldStreamSet
             PrimaryKey = New DataColumn() {Columns("guidOld")}
         End Sub
 
-        Default Public ReadOnly Property Item(ByVal index As Integer) As CharGuidConvRow
-            Get
-                Return CType(Rows(index), CharGuidConvRow)
-            End Get
-        End Property
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Rows.Count
-            End Get
-        End Property
-        Public Function NewCharGuidConvRow() As CharGuidConvRow
-            Return CType(NewRow(), CharGuidConvRow)
-        End Function
-        Public Sub AddCharGuidConvRow(ByVal row As CharGuidConvRow)
-            Rows.Add(row)
-        End Sub
         Public Function FindByguidOld(ByVal guidOld As String) As CharGuidConvRow
             Return CType(Rows.Find(New Object() {guidOld}), CharGuidConvRow)
         End Function
         Protected Overrides Function NewRowFromBuilder(ByVal builder As DataRowBuilder) As DataRow
             Return New CharGuidConvRow(builder)
-        End Function
-        Protected Overrides Function GetRowType() As Type
-            Return GetType(CharGuidConvRow)
         End Function
     End Class
 
@@ -4393,7 +3626,7 @@ Partial Public Class OldStreamSet
     End Class
 
     Partial Public Class StdVersionsDataTable
-        Inherits TypedTableBase(Of StdVersionsRow)
+        Inherits TypedTable(Of StdVersionsRow)
 
         Public Sub New()
             TableName = "StdVersions"
@@ -4401,30 +3634,11 @@ Partial Public Class OldStreamSet
             PrimaryKey = New DataColumn() {Columns("strVersion")}
         End Sub
 
-        Default Public ReadOnly Property Item(ByVal index As Integer) As StdVersionsRow
-            Get
-                Return CType(Rows(index), StdVersionsRow)
-            End Get
-        End Property
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Rows.Count
-            End Get
-        End Property
-        Public Function NewStdVersionsRow() As StdVersionsRow
-            Return CType(NewRow(), StdVersionsRow)
-        End Function
-        Public Sub AddStdVersionsRow(ByVal row As StdVersionsRow)
-            Rows.Add(row)
-        End Sub
         Public Function FindBystrVersion(ByVal strVersion As String) As StdVersionsRow
             Return CType(Rows.Find(New Object() {strVersion}), StdVersionsRow)
         End Function
         Protected Overrides Function NewRowFromBuilder(ByVal builder As DataRowBuilder) As DataRow
             Return New StdVersionsRow(builder)
-        End Function
-        Protected Overrides Function GetRowType() As Type
-            Return GetType(StdVersionsRow)
         End Function
     End Class
 
@@ -4467,7 +3681,7 @@ Partial Public Class BookmarkSet
     End Function
 
     Partial Public Class BookmarkDataTable
-        Inherits TypedTableBase(Of BookmarkRow)
+        Inherits TypedTable(Of BookmarkRow)
 
         Public Sub New()
             TableName = "Bookmark"
@@ -4475,16 +3689,6 @@ Partial Public Class BookmarkSet
             PrimaryKey = New DataColumn() {Columns("FilePath")}
         End Sub
 
-        Default Public ReadOnly Property Item(ByVal index As Integer) As BookmarkRow
-            Get
-                Return CType(Rows(index), BookmarkRow)
-            End Get
-        End Property
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Rows.Count
-            End Get
-        End Property
         Public Function NewBookmarkRow() As BookmarkRow
             Return CType(NewRow(), BookmarkRow)
         End Function
@@ -4505,9 +3709,6 @@ Partial Public Class BookmarkSet
         End Function
         Protected Overrides Function NewRowFromBuilder(ByVal builder As DataRowBuilder) As DataRow
             Return New BookmarkRow(builder)
-        End Function
-        Protected Overrides Function GetRowType() As Type
-            Return GetType(BookmarkRow)
         End Function
     End Class
 
@@ -4550,7 +3751,7 @@ Partial Public Class PropertyStorageSet
     End Function
 
     Partial Public Class PropDataTable
-        Inherits TypedTableBase(Of PropRow)
+        Inherits TypedTable(Of PropRow)
 
         Public Sub New()
             TableName = "Prop"
@@ -4565,16 +3766,6 @@ Partial Public Class PropertyStorageSet
             PrimaryKey = New DataColumn() {Columns("GUID")}
         End Sub
 
-        Default Public ReadOnly Property Item(ByVal index As Integer) As PropRow
-            Get
-                Return CType(Rows(index), PropRow)
-            End Get
-        End Property
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Rows.Count
-            End Get
-        End Property
         Public ReadOnly Property SMAPTypeColumn() As DataColumn
             Get
                 Return Columns("SMAPType")
@@ -4614,9 +3805,6 @@ Partial Public Class PropertyStorageSet
         End Function
         Protected Overrides Function NewRowFromBuilder(ByVal builder As DataRowBuilder) As DataRow
             Return New PropRow(builder)
-        End Function
-        Protected Overrides Function GetRowType() As Type
-            Return GetType(PropRow)
         End Function
     End Class
 
@@ -4703,7 +3891,7 @@ Partial Public Class dsPropRep
     End Function
 
     Partial Public Class PropDataTable
-        Inherits TypedTableBase(Of PropRow)
+        Inherits TypedTable(Of PropRow)
 
         Public Sub New()
             TableName = "Prop"
@@ -4714,16 +3902,6 @@ Partial Public Class dsPropRep
             PrimaryKey = New DataColumn() {Columns("id_prop")}
         End Sub
 
-        Default Public ReadOnly Property Item(ByVal index As Integer) As PropRow
-            Get
-                Return CType(Rows(index), PropRow)
-            End Get
-        End Property
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Rows.Count
-            End Get
-        End Property
         Public ReadOnly Property id_propColumn() As DataColumn
             Get
                 Return Columns("id_prop")
@@ -4755,9 +3933,6 @@ Partial Public Class dsPropRep
         End Function
         Protected Overrides Function NewRowFromBuilder(ByVal builder As DataRowBuilder) As DataRow
             Return New PropRow(builder)
-        End Function
-        Protected Overrides Function GetRowType() As Type
-            Return GetType(PropRow)
         End Function
     End Class
 
@@ -4802,7 +3977,7 @@ Partial Public Class dsPropRep
     End Class
 
     Partial Public Class PropValDataTable
-        Inherits TypedTableBase(Of PropValRow)
+        Inherits TypedTable(Of PropValRow)
 
         Public Sub New()
             TableName = "PropVal"
@@ -4816,16 +3991,6 @@ Partial Public Class dsPropRep
             PrimaryKey = New DataColumn() {Columns("id_prop")}
         End Sub
 
-        Default Public ReadOnly Property Item(ByVal index As Integer) As PropValRow
-            Get
-                Return CType(Rows(index), PropValRow)
-            End Get
-        End Property
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Rows.Count
-            End Get
-        End Property
         Public ReadOnly Property id_propColumn() As DataColumn
             Get
                 Return Columns("id_prop")
@@ -4862,9 +4027,6 @@ Partial Public Class dsPropRep
         End Function
         Protected Overrides Function NewRowFromBuilder(ByVal builder As DataRowBuilder) As DataRow
             Return New PropValRow(builder)
-        End Function
-        Protected Overrides Function GetRowType() As Type
-            Return GetType(PropValRow)
         End Function
     End Class
 
@@ -4957,7 +4119,7 @@ Partial Public Class dsPropEditRep
     End Function
 
     Partial Public Class PropValDataTable
-        Inherits TypedTableBase(Of PropValRow)
+        Inherits TypedTable(Of PropValRow)
 
         Public Sub New()
             TableName = "PropVal"
@@ -4971,16 +4133,6 @@ Partial Public Class dsPropEditRep
             PrimaryKey = New DataColumn() {Columns("id_prop")}
         End Sub
 
-        Default Public ReadOnly Property Item(ByVal index As Integer) As PropValRow
-            Get
-                Return CType(Rows(index), PropValRow)
-            End Get
-        End Property
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Rows.Count
-            End Get
-        End Property
         Public ReadOnly Property id_propColumn() As DataColumn
             Get
                 Return Columns("id_prop")
@@ -5027,9 +4179,6 @@ Partial Public Class dsPropEditRep
         End Function
         Protected Overrides Function NewRowFromBuilder(ByVal builder As DataRowBuilder) As DataRow
             Return New PropValRow(builder)
-        End Function
-        Protected Overrides Function GetRowType() As Type
-            Return GetType(PropValRow)
         End Function
     End Class
 
@@ -5123,7 +4272,7 @@ Partial Public Class dsCatReo
     End Function
 
     Partial Public Class CatDataTable
-        Inherits TypedTableBase(Of CatRow)
+        Inherits TypedTable(Of CatRow)
 
         Public Sub New()
             TableName = "Cat"
@@ -5138,16 +4287,6 @@ Partial Public Class dsCatReo
             PrimaryKey = New DataColumn() {Columns("id_cat")}
         End Sub
 
-        Default Public ReadOnly Property Item(ByVal index As Integer) As CatRow
-            Get
-                Return CType(Rows(index), CatRow)
-            End Get
-        End Property
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Rows.Count
-            End Get
-        End Property
         Public ReadOnly Property id_catColumn() As DataColumn
             Get
                 Return Columns("id_cat")
@@ -5189,9 +4328,6 @@ Partial Public Class dsCatReo
         End Function
         Protected Overrides Function NewRowFromBuilder(ByVal builder As DataRowBuilder) As DataRow
             Return New CatRow(builder)
-        End Function
-        Protected Overrides Function GetRowType() As Type
-            Return GetType(CatRow)
         End Function
     End Class
 
@@ -5292,7 +4428,7 @@ Partial Public Class DSstatus
     End Function
 
     Partial Public Class StatusDataTable
-        Inherits TypedTableBase(Of StatusRow)
+        Inherits TypedTable(Of StatusRow)
 
         Public Sub New()
             TableName = "Status"
@@ -5301,16 +4437,6 @@ Partial Public Class DSstatus
             PrimaryKey = New DataColumn() {Columns("id")}
         End Sub
 
-        Default Public ReadOnly Property Item(ByVal index As Integer) As StatusRow
-            Get
-                Return CType(Rows(index), StatusRow)
-            End Get
-        End Property
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Rows.Count
-            End Get
-        End Property
         Public Function NewStatusRow() As StatusRow
             Return CType(NewRow(), StatusRow)
         End Function
@@ -5329,9 +4455,6 @@ Partial Public Class DSstatus
         End Function
         Protected Overrides Function NewRowFromBuilder(ByVal builder As DataRowBuilder) As DataRow
             Return New StatusRow(builder)
-        End Function
-        Protected Overrides Function GetRowType() As Type
-            Return GetType(StatusRow)
         End Function
     End Class
 

@@ -1,6 +1,25 @@
 ' Typed data sets of the SMAP data base that its callers read by column name (a text column
 ' without a value reads as "").
 
+''' <summary>The part every typed table of the SMAP data sets shares: its rows by index, their count and their type.</summary>
+Public MustInherit Class TypedTable(Of TRow As DataRow)
+    Inherits TypedTableBase(Of TRow)
+
+    Default Public ReadOnly Property Item(ByVal index As Integer) As TRow
+        Get
+            Return CType(Rows(index), TRow)
+        End Get
+    End Property
+    Public ReadOnly Property Count() As Integer
+        Get
+            Return Rows.Count
+        End Get
+    End Property
+    Protected Overrides Function GetRowType() As Type
+        Return GetType(TRow)
+    End Function
+End Class
+
 ''' <summary>A document record; the column index of each attribute is its DOCATTRIB value.</summary>
 Partial Public Class dsDoc
     Inherits DataSet
@@ -23,7 +42,7 @@ Partial Public Class dsDoc
     End Function
 
     Partial Public Class DocDataTable
-        Inherits TypedTableBase(Of DocRow)
+        Inherits TypedTable(Of DocRow)
 
         Public Sub New()
             TableName = "Doc"
@@ -45,27 +64,11 @@ Partial Public Class dsDoc
             Columns.Add("m_state", GetType(Integer)).DefaultValue = 0
         End Sub
 
-        Default Public ReadOnly Property Item(ByVal index As Integer) As DocRow
-            Get
-                Return CType(Rows(index), DocRow)
-            End Get
-        End Property
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Rows.Count
-            End Get
-        End Property
         Public Function NewDocRow() As DocRow
             Return CType(NewRow(), DocRow)
         End Function
-        Public Sub AddDocRow(ByVal row As DocRow)
-            Rows.Add(row)
-        End Sub
         Protected Overrides Function NewRowFromBuilder(ByVal builder As DataRowBuilder) As DataRow
             Return New DocRow(builder)
-        End Function
-        Protected Overrides Function GetRowType() As Type
-            Return GetType(DocRow)
         End Function
     End Class
 
@@ -237,7 +240,7 @@ Partial Public Class dsPrior
     End Function
 
     Partial Public Class PriorityDataTable
-        Inherits TypedTableBase(Of PriorityRow)
+        Inherits TypedTable(Of PriorityRow)
 
         Public Sub New()
             TableName = "Priority"
@@ -247,30 +250,11 @@ Partial Public Class dsPrior
             PrimaryKey = New DataColumn() {Columns("id"), Columns("id_lang")}
         End Sub
 
-        Default Public ReadOnly Property Item(ByVal index As Integer) As PriorityRow
-            Get
-                Return CType(Rows(index), PriorityRow)
-            End Get
-        End Property
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Rows.Count
-            End Get
-        End Property
-        Public Function NewPriorityRow() As PriorityRow
-            Return CType(NewRow(), PriorityRow)
-        End Function
-        Public Sub AddPriorityRow(ByVal row As PriorityRow)
-            Rows.Add(row)
-        End Sub
         Public Function FindByidid_lang(ByVal id As Integer, ByVal id_lang As Integer) As PriorityRow
             Return CType(Rows.Find(New Object() {id, id_lang}), PriorityRow)
         End Function
         Protected Overrides Function NewRowFromBuilder(ByVal builder As DataRowBuilder) As DataRow
             Return New PriorityRow(builder)
-        End Function
-        Protected Overrides Function GetRowType() As Type
-            Return GetType(PriorityRow)
         End Function
     End Class
 
