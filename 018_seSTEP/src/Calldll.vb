@@ -136,4 +136,9 @@ Module CallDLL
     End Sub
 
 
+    ' The translator folder is the folder holding this program. (Module Utils comes from 001's Utils.vb.)
+    Function Get_StepTrans_Path() As String
+        Get_StepTrans_Path = My.Application.Info.DirectoryPath
+    End Function
+
 End Module
