@@ -580,7 +580,7 @@ Public Class PropMan : Inherits SharedLogBase : Implements I_PropMan
         ' being enumerated. Custom names rejected by IsReportableProp keep their values.
         Dim list As New Collection
         For Each P As PropValTwin In Me
-            If P.SmapTyp = PROP_CLASS.CUSTOM And IsReportableProp(P.Name) Then
+            If P.SmapTyp = PROP_CLASS.CUSTOM And Document.IsReportableProp(P.Name) Then
                 list.Add(P.Id_prop)
             End If
         Next
@@ -642,7 +642,7 @@ Public Class PropMan : Inherits SharedLogBase : Implements I_PropMan
         If log Is Nothing Then log = New ExceptionLogMan
         ' A reserved name is reported as a user warning and gives False. It does not throw
         ' here.
-        If Not IsReportableProp(strName) Then
+        If Not Document.IsReportableProp(strName) Then
             log.Log(New ReservedCustomNameException(strName), LogMan.LOG_MODE.USER_WARNING)
         Else
             Result = True
@@ -737,7 +737,7 @@ Public Class PropMan : Inherits SharedLogBase : Implements I_PropMan
             If p_def.ID <= 0 Then
                 Dim oldid As Integer = p_def.ID
                 Dim flag As Boolean = True
-                If p_def.SmapType = PROP_CLASS.CUSTOM And Not IsReportableProp(p_def.Name) Then
+                If p_def.SmapType = PROP_CLASS.CUSTOM And Not Document.IsReportableProp(p_def.Name) Then
                     flag = False
                 End If
                 If flag Then

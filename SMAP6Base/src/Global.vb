@@ -75,19 +75,6 @@ Public Module [Global]
         Return sb.ToString
     End Function
 
-    ''' <summary>
-    ''' Custom properties that hold SMAP's own data are kept out of reports; the names are
-    ''' compared without case. An empty name counts as reportable.
-    ''' </summary>
-    Public Function IsReportableProp(ByVal propName As String) As Boolean
-        If Len(propName) = 0 Then Return True
-        Select Case propName.ToUpper
-            Case "ORGANIZER", "USERGUID", "KRONESMASTREAM", "ASMSTREAM", "CSSTREAM", "MASTREAM"
-                Return False
-        End Select
-        Return True
-    End Function
-
     ''' <summary>True for a path inside one of the SMAP folders of the settings.</summary>
     Public Function IsInSMAPflds(ByVal path As String) As Boolean
         For Each f As String In New String() {Settings.SMAPFolder, Settings.StandardFolder, Settings.GenFolder, Settings.WorkingFolder}

@@ -26,9 +26,7 @@ Public Class GlobalTests
     End Sub
 
     <Test>
-    Public Sub ReportablePropsAndSeparators()
-        Assert.That([Global].IsReportableProp("UserGuid"), [Is].False)
-        Assert.That([Global].IsReportableProp("Material"), [Is].True)
+    Public Sub Separators()
         Assert.That([Global].RemoveWhiteSpace("a b-c.d", " -."), [Is].EqualTo("abcd"))
         Dim c As PROP_CLASS, id As Integer
         [Global].OldFileToNew(3, c, id)

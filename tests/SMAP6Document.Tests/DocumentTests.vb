@@ -89,6 +89,12 @@ Public Class PropertyDefinitionTests
     End Sub
 
     <Test>
+    Public Sub CustomPropertiesHoldingSmapDataAreNotReportable()
+        Assert.That(Document.IsReportableProp("UserGuid"), [Is].False)
+        Assert.That(Document.IsReportableProp("Material"), [Is].True)
+    End Sub
+
+    <Test>
     Public Sub CharacteristicValueIsShownInItsUnit()
         Dim sd As New SMAPPropDef
         sd.SmapType = PROP_CLASS.konstant
