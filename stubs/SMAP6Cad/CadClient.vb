@@ -50,7 +50,7 @@ Namespace SMAP6.Base.Cad
         End Property
         Public ReadOnly Property nCadType() As CAD_TYPE
             Get
-                Throw New NotImplementedException
+                Return CAD_TYPE.SolidEdge
             End Get
         End Property
         Public Sub Connect(ByVal bVisible As Boolean)
@@ -119,12 +119,12 @@ Namespace SMAP6.Base.Cad
         ''' <summary>The file the link (.lnk) documents are made from.</summary>
         Public ReadOnly Property LNKTemplate() As String
             Get
-                Throw New NotImplementedException
+                Return "LnkTemplate.par"
             End Get
         End Property
         Public ReadOnly Property GetCAD_PropertyNames() As CAD_ID()
             Get
-                Throw New NotImplementedException
+                Return New CAD_ID() {CAD_ID.ITEM, CAD_ID.ITEMREV, CAD_ID.ITEMTITLE}
             End Get
         End Property
         Public ReadOnly Property GetAll_PropertyNames() As Collection
@@ -132,11 +132,13 @@ Namespace SMAP6.Base.Cad
                 Throw New NotImplementedException
             End Get
         End Property
+        ''' <summary>The model and drawing files of the CAD system.</summary>
         Public Function IsExtensionSupported(ByVal ext As String) As Boolean
-            Throw New NotImplementedException
+            Return Array.IndexOf(New String() {"PAR", "PSM", "ASM", "PWD", "DFT"}, UCase(ext).TrimStart("."c)) >= 0
         End Function
+        ''' <summary>Backup and lock files of the CAD system.</summary>
         Public Function IsExtNotToImport(ByVal ext As String) As Boolean
-            Throw New NotImplementedException
+            Return Array.IndexOf(New String() {"BAK", "LCK", "TMP"}, UCase(ext).TrimStart("."c)) >= 0
         End Function
         Public Sub InheritFileStatus(ByVal path As String)
             Throw New NotImplementedException
@@ -188,13 +190,15 @@ Namespace SMAP6.Base.Cad
 
     Public Class CadServer
         ''' <summary>The CAD client the documents use.</summary>
+        Private Shared m_CADMan As New CADClient
         Public Shared Property CADMan() As CADClient
             Get
-                Throw New NotImplementedException
+                Return m_CADMan
             End Get
             Set(ByVal value As CADClient)
-                Throw New NotImplementedException
+                m_CADMan = value
             End Set
+
         End Property
 
         Public Shared Function CadToString(ByVal t As CAD_TYPE) As String
