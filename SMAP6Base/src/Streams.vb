@@ -4,7 +4,7 @@
 '   Integer 4 bytes, Byte 1, Boolean 1 (0 or 1), Date 8 (DateTime.ToBinary), Version 4 Integers
 '   (major, minor, build, revision; -1 where not set), String an Integer byte count and the bytes in
 '   the stream's character set, all little-endian; StartTypeStore..EndTypeStore an Integer byte
-'   count and the record.
+'   count and the record; an item of the 4.6 layout its text ended by a zero character.
 
 ''' <summary>Opens, closes and deletes the named streams of a file.</summary>
 Public Class StreamLib
@@ -129,27 +129,30 @@ Public Class StreamMan
         End Get
     End Property
 
+    ''' <summary>Bytes of one character: 2 in UTF-16, else 1.</summary>
+    Private ReadOnly Property CharSize() As Integer
+        Get
+            Return If(m_nCharSet = CHAR_SET.aUNIC, 2, 1)
+        End Get
+    End Property
+
     Private Function ReadBytes(ByVal count As Integer) As Byte()
         If count < 0 OrElse count > m_data.Length - m_data.Position Then Throw New EndOfStreamException
         Return m_r.ReadBytes(count)
     End Function
 
-    Private Sub AccessText(ByRef value As String, ByVal enc As System.Text.Encoding)
+    Public Sub Access(ByRef value As String)
         If bStore Then
-            Dim b() As Byte = enc.GetBytes(If(value, ""))
+            Dim b() As Byte = TextEncoding.GetBytes(If(value, ""))
             m_w.Write(b.Length)
             m_w.Write(b)
         Else
-            value = enc.GetString(ReadBytes(m_r.ReadInt32()))
+            value = TextEncoding.GetString(ReadBytes(m_r.ReadInt32()))
         End If
-    End Sub
-
-    Public Sub Access(ByRef value As String)
-        AccessText(value, TextEncoding)
     End Sub
     ''' <summary>A string of a fixed length, without a byte count; padded with zero characters.</summary>
     Public Sub Access(ByRef value As String, ByVal length As Integer)
-        Dim size As Integer = length * If(m_nCharSet = CHAR_SET.aUNIC, 2, 1)
+        Dim size As Integer = length * CharSize
         If bStore Then
             Dim b(size - 1) As Byte
             Dim t() As Byte = TextEncoding.GetBytes(Left(value, length))
@@ -159,9 +162,22 @@ Public Class StreamMan
             value = TextEncoding.GetString(ReadBytes(size)).TrimEnd(ChrW(0))
         End If
     End Sub
-    ''' <summary>A string, in the wide form (UTF-16) when bWide: one item of the 4.6 layout.</summary>
-    Public Sub Access(ByRef value As String, ByVal bWide As Boolean)
-        AccessText(value, If(bWide, System.Text.Encoding.Unicode, TextEncoding))
+    ''' <summary>With bItem one item of the 4.6 layout: the text ended by a zero character, without a
+    ''' byte count (that layout's version text is read at a fixed place, SMAPInfo.IsOld).</summary>
+    Public Sub Access(ByRef value As String, ByVal bItem As Boolean)
+        If Not bItem Then
+            Access(value)
+        ElseIf bStore Then
+            m_w.Write(TextEncoding.GetBytes(If(value, "") & ChrW(0)))
+        Else
+            Dim text As New MemoryStream
+            Dim c() As Byte = ReadBytes(CharSize)
+            Do Until Array.TrueForAll(c, Function(x) x = 0)
+                text.Write(c, 0, c.Length)
+                c = ReadBytes(CharSize)
+            Loop
+            value = TextEncoding.GetString(text.ToArray())
+        End If
     End Sub
     Public Sub Access(ByRef value As Integer)
         If bStore Then m_w.Write(value) Else value = m_r.ReadInt32()
@@ -227,7 +243,7 @@ Public Class StreamMan
     End Function
 
     ''' <summary>Passes over count bytes (a writer writes zero bytes); with bItems over that many
-    ''' items (wide strings) instead.</summary>
+    ''' items of the 4.6 layout instead.</summary>
     Public Sub Skip(ByVal count As Integer, Optional ByVal bItems As Boolean = False)
         If bItems Then
             Dim s As String = ""

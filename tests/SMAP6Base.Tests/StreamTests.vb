@@ -20,11 +20,12 @@ Public Class StreamTests
     <Test>
     Public Sub FieldsSkipsAndRecords()
         StreamLib.nCharSet = CHAR_SET.aRus
-        Dim v As New Version(6, 0), n As Integer = 7, s As String = "Жук", fixedText As String = "BETA"
-        Dim item As String = "x", b As Boolean = True, zero As Integer
+        Dim n As Integer = 7, old As String = "BETA8.1", item As String = "x", v As New Version(6, 0)
+        Dim s As String = "Жук", zero As Integer, b As Boolean = True
         Dim w As StreamMan = New SMAP6.Base.StreamWriter(file, "S")
-        w.Access(v) : w.Access(n) : w.Skip(3) : w.Access(s) : w.Access(fixedText, 6)
-        w.Access(item, True) : w.Access(item, True)
+        ' A 4.6 beginning (4 bytes, then items), then fields of the current layouts.
+        w.Access(n) : w.Access(old, True) : w.Access(item, True)
+        w.Access(v) : w.Access(s)
         ' A newer writer put two fields in the record.
         w.StartTypeStore() : w.Access(n) : w.Access(zero) : w.EndTypeStore()
         w.Access(b)
@@ -32,24 +33,21 @@ Public Class StreamTests
         Assert.That(StreamLib.Open(file, "S"), [Is].EqualTo(0))
         StreamLib.Close()
         Using root = OpenMcdf.RootStorage.OpenRead(file, OpenMcdf.StorageModeFlags.None)
-            ' version 16, Integer 4, skip 3, counted Windows-1251 text 4+3, fixed text 6, two wide items 2x(4+2), record 4+8, Boolean 1
-            Assert.That(root.OpenStream("S").Length, [Is].EqualTo(61))
+            ' 4, items 8 + 2, version 16, counted Windows-1251 text 4 + 3, record 4 + 8, Boolean 1
+            Assert.That(root.OpenStream("S").Length, [Is].EqualTo(50))
         End Using
 
         Dim r As StreamMan = New SMAP6.Base.StreamReader(file, "S")
-        v = Nothing : n = 0 : s = Nothing : fixedText = Nothing : item = Nothing : b = False
-        r.Access(v) : r.Access(n) : r.Skip(3) : r.Access(s) : r.Access(fixedText, 6)
-        Assert.That(r.StreamVersion, [Is].EqualTo(New Version(6, 0)))
-        Assert.That(New Object() {n, s, fixedText}, [Is].EqualTo(New Object() {7, "Жук", "BETA"}))
-        r.Skip(1, True) : r.Access(item, True)
+        old = Nothing : item = Nothing : v = Nothing : s = Nothing : b = False
+        r.Skip(4) : r.Access(old, 7)
+        Assert.That(old, [Is].EqualTo("BETA8.1"))
+        r.Reset()
+        r.Skip(4) : r.Skip(1, True) : r.Access(item, True)
+        r.Access(v) : r.Access(s)
         r.StartTypeStore() : r.Access(n) : r.EndTypeStore()
         r.Access(b)
-        Assert.That(item, [Is].EqualTo("x"))
-        Assert.That(b, [Is].True)
+        Assert.That(New Object() {item, r.StreamVersion, s, b}, [Is].EqualTo(New Object() {"x", New Version(6, 0), "Жук", True}))
         Assert.Throws(Of EndOfStreamException)(Sub() r.Access(n))
-        r.Reset()
-        r.Access(v)
-        Assert.That(v, [Is].EqualTo(New Version(6, 0)))
         r.Dispose()
 
         Assert.Throws(Of StreamAccessException)(Sub() r = New SMAP6.Base.StreamReader(file, "T"))
