@@ -129,10 +129,10 @@ namespace AlleVia.Common
             // try, and subscribers receive null.
             Exception ex = e.ExceptionObject as Exception;
 
-            // Zero when no native exception is being dispatched. Only the subscribers run then.
-            IntPtr ptr = Marshal.GetExceptionPointers();
             try
             {
+                // Zero when no native exception is being dispatched. Only the subscribers run then.
+                IntPtr ptr = Marshal.GetExceptionPointers();
                 if (ptr != IntPtr.Zero)
                 {
                     EXCEPTION_POINTERS poiners = (EXCEPTION_POINTERS)

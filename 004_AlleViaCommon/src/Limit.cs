@@ -22,6 +22,8 @@ namespace AlleVia.Common
         private Limit.DirectionEnum _direction;
         public virtual Limit.DirectionEnum Direction { get { return _direction; } protected set { _direction = value; } }
 
+        public override string ToString() { return Value.ToString(); }
+
         public override bool Equals(object obj)
         {
             var limit = obj as Limit<T>;

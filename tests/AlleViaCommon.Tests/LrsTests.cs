@@ -32,7 +32,7 @@ namespace AlleViaCommon.Tests
             Dir = Path.Combine(Path.GetTempPath(), "alleviatests_" + Guid.NewGuid().ToString("N"));
             string src = Path.Combine(Dir, "pack");
             Directory.CreateDirectory(src);
-            Item(src, "Test-STRINGS_EN", "EN", "greeting", "Hello", "twoLines", "one$N$two");
+            Item(src, "Test-STRINGS_EN", "EN", "greeting", "Hello", "twoLines", "one$N$two", "saveFailed", "Could not save {0}");
             Item(src, "Test-STRINGS_DE", "DE", "greeting", "Hallo", "twoLines", "eins$N$zwei");
             Item(src, "Exceptions-STRINGS_EN", "EN", "TestFailed", "The test failed");
             Item(src, "TestForms_EN", "EN", "FormX", "Form X", "FormX.label1", "Name:", "FormX.button1", "OK!",

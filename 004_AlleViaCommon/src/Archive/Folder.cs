@@ -50,10 +50,10 @@ namespace AlleVia.Common.Archive
 		/// Returns files of the folder matching given filters.
 		/// </summary>
 		/// <param name="filters">File filters.</param>
-		/// <returns>Paths of the matching files.</returns>
+		/// <returns>Paths of the matching files, relative to the folder.</returns>
 		public string[] GetFiles( IEnumerable<string> filters )
 		{
-			return IOC.GetDirFiles( _name, filters, true );
+			return Array.ConvertAll( IOC.GetDirFiles( _name, filters, true ), f => f.Substring( IOC.Build( _name, "" ).Length ) );
 		}
 
 		/// <summary>

@@ -33,7 +33,7 @@ namespace AlleVia.Common.Asynchronous
 
         public TResult RunAsync<TResult>(IAsyncExecution<TResult> asyncExecution)
         {
-            return (TResult)RunAsync(asyncExecution);
+            return (TResult)RunAsync((IAsyncExecution)asyncExecution);
         }
 
         private void WaitDialog_Shown(object sender, EventArgs e)

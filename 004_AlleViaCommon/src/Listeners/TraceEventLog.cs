@@ -56,7 +56,7 @@ namespace AlleVia.Common.Listeners
                 string activityKey=activityInfo.HasValue?activityInfo.Value.key:"General";
                 string message = "";
                 message += eventCache.DateTime.ToString() + " { " + activityKey + " } - ";
-                message += ti.defaultMessageOrFormat;
+                message += ti.ToString();
                 message += ti.detail != null ? Environment.NewLine + Environment.NewLine + "Details: " + ti.detail.ToString() : "";
 
                 // Critical and any unmapped level go to Error; Verbose is written as Information.

@@ -209,21 +209,20 @@ namespace AlleVia.Common.Persistence
 				}
 				else
 				{
-					//this reads the XML content inside the <value> node, and then uses the XmlSerializer to deserialize and return.
+					//this reads the XML content inside the <value> node, checks it with the XmlSerializer and returns it as text.
 					//only StringCollection is handled
 					string propertyTypeName = setProp.PropertyType.ToString();
 					string valueString = XMLConfig.SelectSingleNode("//setting[@name='" + setProp.Name + "']").FirstChild.InnerXml;
 
-					// <value> content is read as a serialized string[]. Only StringCollection
-					// properties get a value, and every other type gets "".
+					// <value> content must read as a serialized string[]. Only StringCollection
+					// properties get the text, which SettingsPropertyValue deserialises; every other
+					// type gets "".
 					XmlSerializer serializer = new XmlSerializer(typeof(string[]));
 					string[] ret2 = (string[])serializer.Deserialize(new XmlTextReader(valueString, XmlNodeType.Element, null) { DtdProcessing = DtdProcessing.Prohibit, XmlResolver = null });
 					switch (propertyTypeName)
 					{
 						case "System.Collections.Specialized.StringCollection":
-							var strings = new StringCollection();
-							strings.AddRange(ret2);
-							ret = strings;
+							ret = valueString;
 							break;
 						default:
 							ret = "";
