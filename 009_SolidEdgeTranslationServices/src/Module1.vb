@@ -240,36 +240,36 @@ Module Module1
                 ' on locale. On failure the string is cleared so the defaults below apply.
                 dblWidth = CDbl(strWidth)
             Catch ex As Exception
-                strWidth = ""
                 Console.WriteLine("Error input width MUST be numeric : " & strWidth)
                 LogFiletxtStream.WriteLine("Error input width MUST be numeric : " & strWidth)
+                strWidth = ""
             End Try
         End If
         If strHeight <> "" Then
             Try
                 dblHeight = CDbl(strHeight)
             Catch ex As Exception
-                strHeight = ""
                 Console.WriteLine("Error input height MUST be numeric : " & strHeight)
                 LogFiletxtStream.WriteLine("Error input height MUST be numeric : " & strHeight)
+                strHeight = ""
             End Try
         End If
         If strResolution <> "" Then
             Try
                 lngResolution = CInt(strResolution)
             Catch ex As Exception
-                strResolution = ""
                 Console.WriteLine("Error input resolution MUST be numeric : " & strResolution)
                 LogFiletxtStream.WriteLine("Error input resolution MUST be numeric : " & strResolution)
+                strResolution = ""
             End Try
         End If
         If strColorDepth <> "" Then
             Try
                 intColorDepth = CInt(strColorDepth)
             Catch ex As Exception
-                strColorDepth = ""
                 Console.WriteLine("Error input color depth MUST be numeric : " & strColorDepth)
                 LogFiletxtStream.WriteLine("Error input color depth MUST be numeric : " & strColorDepth)
+                strColorDepth = ""
             End Try
         End If
         If strImageQuality <> "" Then

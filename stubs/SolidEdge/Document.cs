@@ -230,7 +230,8 @@ namespace SolidEdge.StandIn
 
         /// <summary>
         /// Width and Height in inches, Resolution in dots per inch, ColorDepth 24 or 32 bits;
-        /// ImageQuality sets the JPEG quality. WRL writes a VRML text node; EMF is not written.
+        /// ImageQuality sets the JPEG quality. WRL writes a VRML text node; EMF takes the size of a
+        /// draft's active sheet (a model's: 11 x 8.5 inches) and no other argument.
         /// </summary>
         public virtual void SaveAsImage(string Filename, object Width = null, object Height = null, object Resolution = null, object ColorDepth = null, object ImageQuality = null)
         {
@@ -238,7 +239,11 @@ namespace SolidEdge.StandIn
             if (format == "WRL")
                 Output.WriteWrl(Filename, document.Title, document.Lines);
             else if (format == "EMF")
-                throw new NotImplementedException("The stand-in writes no EMF images.");
+            {
+                SheetItem sheet = (document as DraftDocumentItem)?.ActiveItem;
+                Output.WriteEmf(Filename, document.Title, document.Lines, Fitted,
+                    sheet == null ? 11 : sheet.SheetWidth / 0.0254, sheet == null ? 8.5 : sheet.SheetHeight / 0.0254);
+            }
             else
                 Output.WriteImage(Filename, format, document.Title, document.Lines, Fitted,
                     Convert.ToDouble(Width), Convert.ToDouble(Height), Convert.ToInt32(Resolution),

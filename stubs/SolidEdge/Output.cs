@@ -1,7 +1,8 @@
 // Stands in for the CAD application's translators and image export: each writes its file from the
 // open document's title and content lines. PDF (text pages), DXF (TEXT entities), VRML (a text
-// node) and BMP/JPG/TIF (text drawn on a white image) are real files of their format; any other
-// format gets a plain text file whose first line names the format and the source.
+// node), BMP/JPG/TIF (text drawn on a white image) and EMF (a frame and text records) are real
+// files of their format; any other format gets a plain text file whose first line names the
+// format and the source.
 using System;
 using System.Collections.Generic;
 using System.Drawing;
@@ -122,6 +123,53 @@ namespace SolidEdge.StandIn
                     else
                         image.Save(file, format == "TIF" ? ImageFormat.Tiff : ImageFormat.Bmp);
                 }
+            }
+        }
+
+        /// <summary>
+        /// An enhanced metafile of width x height inches at 96 dots per inch, its records written one
+        /// by one (Mono's Metafile records nothing): header, a framed white rectangle, a font of the
+        /// text size WriteImage uses, a text record a line, end of file.
+        /// </summary>
+        internal static void WriteEmf(string path, string title, IList<string> lines, bool fitted, double width, double height)
+        {
+            const int dpi = 96;
+            int w = (int)Math.Round(width * dpi), h = (int)Math.Round(height * dpi), count = 0;
+            string[] all = new[] { title }.Concat(lines).ToArray();
+            float size = fitted ? Math.Min(h / (all.Length + 1f), 1.6f * w / (all.Max(s => s.Length) + 2)) : dpi / 6f;
+            int fontHeight = Math.Max((int)(size * 0.75f), 1);
+            var body = new BinaryWriter(new MemoryStream());
+            void Record(int type, int bytes, params int[] values)
+            {
+                body.Write(type);
+                body.Write(bytes);
+                foreach (int v in values) body.Write(v);
+                count++;
+            }
+            Record(43, 24, 0, 0, w - 1, h - 1);                      // EMR_RECTANGLE, default black pen and white brush
+            Record(82, 104, 1, -fontHeight, 0, 0, 0, 400, 0x01000000, 0);   // EMR_EXTCREATEFONTINDIRECTW: LOGFONTW as handle 1
+            body.Write(Encoding.Unicode.GetBytes("Arial".PadRight(32, '\0')));
+            Record(37, 12, 1);                                        // EMR_SELECTOBJECT
+            for (int i = 0; i < all.Length; i++)
+            {
+                // EMR_EXTTEXTOUTW: bounds, GM_COMPATIBLE, scales, then the text's reference point, characters
+                // (padded to 4 bytes) and their advances.
+                int chars = all[i].Length, padded = (chars * 2 + 3) / 4 * 4;
+                Record(84, 76 + padded + chars * 4, 0, 0, -1, -1, 1, BitConverter.ToInt32(BitConverter.GetBytes(2540f / dpi), 0),
+                    BitConverter.ToInt32(BitConverter.GetBytes(2540f / dpi), 0), (int)(size / 2), (int)(size * (i + 0.5f)), chars, 76, 0, 0, 0, -1, -1, 76 + padded);
+                body.Write(Encoding.Unicode.GetBytes(all[i].PadRight(padded / 2, '\0')));
+                for (int c = 0; c < chars; c++) body.Write(fontHeight * 11 / 20);
+            }
+            Record(14, 20, 0, 16, 20);                               // EMR_EOF, no palette
+            using (var emf = new BinaryWriter(new FileStream(path, FileMode.Create)))
+            {
+                // EMR_HEADER: bounds in pixels, frame in 0.01 mm, " EMF", version, bytes, records, handles,
+                // no description or palette, the reference device in pixels and millimetres.
+                foreach (int v in new[] { 1, 88, 0, 0, w - 1, h - 1, 0, 0, (int)Math.Round(width * 2540), (int)Math.Round(height * 2540), 0x464D4520,
+                    0x10000, 88 + (int)body.BaseStream.Length, count + 1, 2, 0, 0, 0, w, h, (int)Math.Round(width * 25.4), (int)Math.Round(height * 25.4) })
+                    emf.Write(v);
+                body.BaseStream.Position = 0;
+                body.BaseStream.CopyTo(emf.BaseStream);
             }
         }
 

@@ -132,6 +132,27 @@ Public Class TranslationTests
     End Sub
 
     <Test>
+    Public Sub EmfOfADraftIsAMetafileOfTheActiveSheet()
+        Dim dft = Input("plan.dft", Draft)
+        Run("-i=" & dft, "-o=" & Path.Combine(dir, "plan.emf"), "-t=emf")
+        Dim emf = File.ReadAllBytes(Path.Combine(dir, "plan.emf"))
+        ' Header: type, bounds (11 x 8.5 inches at 96 dpi), signature, size.
+        Assert.That({0, 16, 20, 40, 48}.Select(Function(i) BitConverter.ToInt32(emf, i)), [Is].EqualTo({1, 1055, 815, &H464D4520, emf.Length}))
+        Assert.That(BitConverter.ToInt32(emf, emf.Length - 20), [Is].EqualTo(14), "EMR_EOF last")
+        Assert.That(System.Text.Encoding.Unicode.GetString(emf), Does.Contain("Bracket, front view").And.Not.Contain("section A-A"))
+        Using emfImage = Image.FromStream(New MemoryStream(emf))
+            Assert.That(emfImage.RawFormat, [Is].EqualTo(Imaging.ImageFormat.Emf))
+        End Using
+    End Sub
+
+    <Test>
+    Public Sub NonNumericImageSizeIsNamedInTheError()
+        Dim part = Input("bracket.par", "base plate" & vbLf)
+        Dim output = Run("-i=" & part, "-o=" & Path.Combine(dir, "bracket.bmp"), "-t=bmp", "-w=wide", "-h=tall", "-r=high", "-c=deep")
+        Assert.That(output, Does.Contain("Error input width MUST be numeric : wide").And.Contain("Error input height MUST be numeric : tall").And.Contain("Error input resolution MUST be numeric : high").And.Contain("Error input color depth MUST be numeric : deep"))
+    End Sub
+
+    <Test>
     Public Sub TypeNotAllowedForTheInputIsRefused()
         Dim part = Input("bracket.par", "base plate" & vbLf)
         Dim output = Run("-i=" & part, "-o=" & Path.Combine(dir, "bracket.dxf"), "-t=dxf")
