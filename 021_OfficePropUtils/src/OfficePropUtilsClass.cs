@@ -138,7 +138,7 @@ namespace OfficePropUtils
                 {
                     // document contains summary properties
                     status = JSetSummaryCoreProperties(sFilename, ref PropNameArray, ref pValueArray); //set the summary core properties
-                    status = JSetSummaryDocProperties(sFilename, ref PropNameArray, ref pValueArray); //set the summary Doc properties
+                    status |= JSetSummaryDocProperties(sFilename, ref PropNameArray, ref pValueArray); //set the summary Doc properties
                 }
                 else if (OfficePropType == "OfficeCustomProperty")
                 {
@@ -368,7 +368,7 @@ namespace OfficePropUtils
                                             propertyName.Add("Author");
                                             isFound = true;
                                         }
-                                        else if (childnode.Name == "cp:keywords")
+                                        else if (childnode.LocalName == "keywords")
                                         {
                                             propertyName.Add("Keywords");
                                             isFound = true;
@@ -378,12 +378,12 @@ namespace OfficePropUtils
                                             propertyName.Add("Comments");
                                             isFound = true;
                                         }
-                                        else if (childnode.Name == "cp:category")
+                                        else if (childnode.LocalName == "category")
                                         {
                                             propertyName.Add("Category");
                                             isFound = true;
                                         }
-                                        else if (childnode.Name == "cp:contentStatus")
+                                        else if (childnode.LocalName == "contentStatus")
                                         {
                                             propertyName.Add("Status");
                                             isFound = true;

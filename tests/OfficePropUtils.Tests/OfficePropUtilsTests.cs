@@ -1,6 +1,7 @@
 using System;
 using System.IO;
 using System.IO.Compression;
+using System.Linq;
 using NUnit.Framework;
 using OfficePropUtils;
 
@@ -81,6 +82,18 @@ namespace OfficePropUtils.Tests
             object[] values = { "Flange", "Pipes", "cast", "Initech" };
             Assert.That(props.SetPropertiesofOffice2007andHigherfile(file, ref names, ref values, "OfficeSummaryProperty"), Is.True);
             Assert.That(Get("OfficeSummaryProperty", "title", "subject", "keywords", "Company")[1], Is.EqualTo(new object[] { "Flange", "Pipes", "cast", "Initech" }));
+        }
+
+        [Test]
+        public void SetCorePropertiesAlone_ReturnsTrueAndTheListingAfterTheWriteNamesThem()
+        {
+            MakeDocx(file, false);
+            object[] names = { "title", "category", "contentStatus" };
+            object[] values = { "Flange", "Pipes", "Draft" };
+            Assert.That(props.SetPropertiesofOffice2007andHigherfile(file, ref names, ref values, "OfficeSummaryProperty"), Is.True);
+            // Mono rewrites the core part on close (without the cp: prefix, in an order of its own).
+            object[] r = Get("OfficeSummaryProperty");
+            Assert.That(((object[])r[0]).Select((n, i) => n + "=" + ((object[])r[1])[i]), Is.EquivalentTo(new[] { "Title=Flange", "Author=Ann", "Keywords=steel", "Category=Pipes", "Status=Draft", "Manager=Bob", "Company=Acme" }));
         }
 
         [Test]
