@@ -101,6 +101,9 @@ Friend Class frmIGESIn
 
         'Initialise the blanked surface import indicator
         Options.importConvertBlankSurfaces = chkConvertBlankSurfaces.CheckState
+        If Me.optImportOption.Item(0).Checked = True Then Options.importProcessOption = 3
+        If Me.optImportOption.Item(1).Checked = True Then Options.importProcessOption = 4
+        If Me.optImportOption.Item(2).Checked = True Then Options.importProcessOption = 7
         Options.lpStatusControl = lblStatus
         Options.lpWorkingControl = lblWorking
 

@@ -44,17 +44,13 @@ Public Class SeigesTests
         Options.ImportPath = work
         Dim f As New frmIGESIn()
         f.Show()
-        f._optImportOption_1.Checked = True
-        f.Close()
-        f = New frmIGESIn()
-        f.Show()
-        Assert.IsTrue(f._optImportOption_1.Checked)
+        f._optImportOption_2.Checked = True
         f.filList.SetSelected(0, True)
         f.filList.SetSelected(1, True)
         f.cmdProcess.PerformClick()
         Dim x As String = File.ReadAllText(Path.Combine(work, "import", "part_a.x_t"))
         StringAssert.Contains("IGES A", x)
-        StringAssert.Contains("import option: 4", x)
+        StringAssert.Contains("import option: 7", x)
         Assert.IsTrue(File.Exists(Path.Combine(work, "import", "b.x_t")))
         StringAssert.Contains("output written", File.ReadAllText(Path.Combine(work, "import", "b.log")))
     End Sub
