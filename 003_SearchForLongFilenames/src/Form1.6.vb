@@ -237,7 +237,7 @@ Partial Public Class Form1
     Public Function KillProcess(ByVal Name As String) As Long
         ' Returns 0 if at least one matching process was killed, 1 as soon as a kill fails, and -2
         ' if no process matched. ProcessName has no ".exe", and the comparison ignores case.
-        Dim Procs() As Process = Process.GetProcesses()
+        Dim Procs() As Process = Process.GetProcessesByName(Name)
         Dim proc As Process
         Dim KilledProc As Boolean = False
 

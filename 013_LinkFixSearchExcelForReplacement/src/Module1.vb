@@ -80,7 +80,7 @@ Module Module1
     Public Function KillProcess(ByVal Name As String) As Long
         Dim i As Long
         Dim blnFound As Boolean
-        Dim AllProcesses As Process() = System.Diagnostics.Process.GetProcesses
+        Dim AllProcesses As Process() = System.Diagnostics.Process.GetProcessesByName(Name)
         i = 0
         blnFound = False
         For Each RunningProcess As Process In AllProcesses

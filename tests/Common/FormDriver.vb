@@ -41,6 +41,23 @@ Public Module FormDriver
         Next
     End Sub
 
+    ''' <summary>Runs action while short-lived processes start and end, as they do on a busy machine.</summary>
+    Public Sub WhileProcessesEnd(action As Action)
+        Dim done = False
+        Dim churn As New Threading.Thread(Sub()
+                                              While Not done
+                                                  Process.Start("true").WaitForExit()
+                                              End While
+                                          End Sub)
+        churn.Start()
+        Try
+            action()
+        Finally
+            done = True
+            churn.Join()
+        End Try
+    End Sub
+
     Public Function NewFolder() As String
         Dim d = Path.Combine(Path.GetTempPath(), "dataprep-" & Guid.NewGuid().ToString("N").Substring(0, 8))
         Directory.CreateDirectory(d)

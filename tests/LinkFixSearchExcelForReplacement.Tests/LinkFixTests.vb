@@ -53,7 +53,7 @@ Public Class LinkFixTests
             New Object() {Path.Combine(d, "parts", "old"), "bracket.par", Path.Combine(d, "parts", "new"), "bracket2.par"}})
         Pick("OpenFileDialog1", "Button1_Click", Path.Combine(d, "rename.xlsx"))
         Pick("FolderBrowserDialog1", "Button3_Click", Path.Combine(d, "asm"))
-        FormDriver.Handler(form, "Button2_Click")
+        WhileProcessesEnd(Sub() FormDriver.Handler(form, "Button2_Click"))
         Assert.That(LinksOf(Path.Combine(d, "asm", "top.asm")), [Is].EqualTo(Expected()))
         Assert.That(dialogs.Messages, [Is].Empty)
     End Sub

@@ -121,12 +121,12 @@ Public Class AnalyzeTests
     <Test>
     Public Sub WorkbookColumn_ListsTheFilesToAnalyze()
         Start()
-        MakePart(Path.Combine(d, "cad", "a.par"), {"Document Number", "A-1"})
-        MakePart(Path.Combine(d, "cad", "b.par"), {"Document Number", "B-1"})
         Dim book As New NPOI.HSSF.UserModel.HSSFWorkbook()
         Dim list = book.CreateSheet("Files")
-        list.CreateRow(0).CreateCell(0).SetCellValue(Path.Combine(d, "cad", "a.par"))
-        list.CreateRow(1).CreateCell(0).SetCellValue(Path.Combine(d, "cad", "b.par"))
+        For i = 0 To 5
+            MakePart(Path.Combine(d, "cad", i & ".par"), {"Document Number", "N-" & i})
+            list.CreateRow(i).CreateCell(0).SetCellValue(Path.Combine(d, "cad", i & ".par"))
+        Next
         Using out = File.Create(Path.Combine(d, "list.xls"))
             book.Write(out)
         End Using
@@ -137,9 +137,9 @@ Public Class AnalyzeTests
         Ctl(Of RadioButton)("RBStartWithFile").AutoCheck = False
         Ctl(Of RadioButton)("RBStartWithFile").Checked = True
         Pick("OpenFileDialog1", "Button7_Click_1", Path.Combine(d, "list.xls"))
-        FormDriver.Handler(form, "Button2_Click")
-        Assert.That(Report(), Does.Contain("Total Files Processed: 2"))
-        Assert.That(CInt(Member(form, "intFileNameCount")), [Is].EqualTo(2))
+        WhileProcessesEnd(Sub() FormDriver.Handler(form, "Button2_Click"))
+        Assert.That(Report(), Does.Contain("Total Files Processed: 6"))
+        Assert.That(CInt(Member(form, "intFileNameCount")), [Is].EqualTo(6))
     End Sub
 
     <Test>
