@@ -63,6 +63,13 @@ Partial Public Class Form1
     End Sub
 
     ''' <summary>
+    ''' The old group's folder is also the folder that the broken-link analysis searches (TxtFolder1).
+    ''' </summary>
+    Private Sub TxtFolder_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtFolder.TextChanged
+        TxtFolder1.Text = TxtFolder.Text
+    End Sub
+
+    ''' <summary>
     ''' Adds the file's value of each spreadsheet property (names from index 5 on) to
     ''' PropertyValuesInOrder, trimmed; a Revision column reads the "Revision Number" property, as Modify
     ''' Files writes it. Returns False only when the file does not exist.

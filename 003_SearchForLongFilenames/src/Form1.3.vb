@@ -107,7 +107,7 @@ Partial Public Class Form1
                 Exit Sub
             End If
         End If
-        If RBSpecifyFolderNewAtT.Checked = True Then
+        If blnNewAtT And RBSpecifyFolderNewAtT.Checked = True Then
             If TxtFolder1.Text = "" Then
                 MsgBoxCustom("Please specify folder containing Solid Edge files to analyze.", MsgBoxStyle.OkOnly + _
                       MsgBoxStyle.OkOnly, "Analyze Solid Edge files for " & strPreMsg & " import")
@@ -243,7 +243,7 @@ Partial Public Class Form1
                     ReadFileNamesFromDirectory(TxtFolder.Text, True, "*.dxf", strFileNames)
                 End If
                 Me.Refresh()
-            ElseIf RBSpecifyFolderNewAtT.Checked = True Then
+            ElseIf blnNewAtT And RBSpecifyFolderNewAtT.Checked = True Then
                 ReadFileNamesFromDirectory(TxtFolder1.Text, True, "*.asm", strFileNames)
                 ReadFileNamesFromDirectory(TxtFolder1.Text, True, "*.par", strFileNames)
                 ReadFileNamesFromDirectory(TxtFolder1.Text, True, "*.psm", strFileNames)

@@ -7,21 +7,21 @@ Imports SolidEdge.SolidEdgeFileProperties.Interop
 
 <TestFixture, Apartment(Threading.ApartmentState.STA)>
 Public Class AnalyzeTests
-    Const Key As String = "Software\Unigraphics Solutions\Solid Edge\Version 110"
     Private d As String, form As Form1, dialogs As Dialogs
 
-    Private Sub Start(Optional keepSettings As Boolean = False)
+    Private Sub Start(Optional keepSettings As Boolean = False, Optional version As String = "110")
+        Dim key = "Software\Unigraphics Solutions\Solid Edge\Version " & version
         d = NewFolder()
         Environment.CurrentDirectory = d
         Environment.SetEnvironmentVariable("windir", AppDomain.CurrentDomain.BaseDirectory)
-        Environment.SetEnvironmentVariable("SEINSTALL_VERSION", "110.0.2.1")
+        Environment.SetEnvironmentVariable("SEINSTALL_VERSION", version & ".0.2.1")
         Environment.SetEnvironmentVariable("SEINSTALL_PATH", d)
         Environment.SetEnvironmentVariable("SEINSTALL_PARASOLID_MINOR", "1")
         ' The program reads its template from beside the running executable, here the test runner.
         Dim template = Path.Combine(Path.GetDirectoryName(Application.ExecutablePath), "DataPrepUtilitiesTemplate.xlsm")
         If Not File.Exists(template) Then File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "DataPrepUtilitiesTemplate.xlsm"), template)
-        If Not keepSettings Then Registry.CurrentUser.DeleteSubKeyTree(Key & "\DataPrep", False)
-        Registry.CurrentUser.CreateSubKey(Key & "\Global").SetValue("LogFileDir", Path.Combine(d, "logs"))
+        If Not keepSettings Then Registry.CurrentUser.DeleteSubKeyTree(key & "\DataPrep", False)
+        Registry.CurrentUser.CreateSubKey(key & "\Global").SetValue("LogFileDir", Path.Combine(d, "logs"))
         dialogs = New Dialogs()
         form = New Form1()
         form.Show()
@@ -185,6 +185,26 @@ Public Class AnalyzeTests
         Assert.That(shown, Has.Some.Contains("BrokenLinkDetails_"))
         Assert.That(shown, Has.Some.Contains("BrokenLinkFiles_"))
         Assert.That(shown, Has.Some.Contains("AnalysisOfSolidEdgefiles.txt"))
+    End Sub
+
+    <Test>
+    Public Sub OldUI_FolderWithBrokenLinkAnalysis_ThenDryRunList()
+        Start(version:="20")
+        Dim cad = Path.Combine(d, "cad"), listed = Path.Combine(d, "list", "listed.par")
+        MakePart(Path.Combine(cad, "top.asm"), {"Document Number", "T-1"}, Path.Combine(d, "libDir", "gone.par"))
+        MakePart(listed, {"Document Number", "L-1"})
+        Ctl(Of RadioButton)("RBSpecifyFolder").Checked = True
+        Pick("FolderBrowserDialog2", "Button1_Click_1", cad)
+        Ctl(Of CheckBox)("CHKBXBrokenLink").Checked = True
+        FormDriver.Handler(form, "Button2_Click")
+        Assert.That(Report(), Does.Contain("Total Files Processed: 1").And.Contain("Total Files With Broken Link 1" & vbCrLf & Path.Combine(cad, "top.asm")))
+        File.WriteAllText(Path.Combine(d, "SEECATL.xml"), "<ATLFiles><File ProcessState=""ToBeProcessed""><Source>" & listed & "</Source></File></ATLFiles>")
+        Ctl(Of RadioButton)("RBListFromDryRun").Checked = True
+        Pick("OpenFileDialog1", "Button9_Click", Path.Combine(d, "SEECATL.xml"))
+        Ctl(Of CheckBox)("CHKBXBrokenLink").Checked = False
+        FormDriver.Handler(form, "Button2_Click")
+        Assert.That(Rows(Sheet("Unmanaged|Insight")), [Is].EqualTo({Path.Combine(d, "list") & "|listed.par||||L-1|||"}))
+        Assert.That(dialogs.Messages, [Is].Empty)
     End Sub
 
     <Test>
