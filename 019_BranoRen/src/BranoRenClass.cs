@@ -941,7 +941,7 @@ namespace BranoRen
                     }
 
                     // This means: there is comment data left to read off
-                    if (nCmtNumber == feed.PageSize)
+                    if (feed.AtomFeed.NextChunk != null)
                     {
                         YouTubeRequestSettings ytSettings = new YouTubeRequestSettings(m_application, m_YTDevKey);
                         YouTubeRequest yourequest = new YouTubeRequest(ytSettings);
@@ -969,7 +969,7 @@ namespace BranoRen
 
             pCommentsData = Comments.ToArray();
             
-            if (feed.TotalResults <= nCmtNumber)    // no more comments left
+            if (nFeedCmtIndex >= feed.Entries.Count())    // no more comments left: the feed kept is read to its end
             {
                 return (1);
             }
@@ -992,7 +992,7 @@ namespace BranoRen
             
             pVidData = Videos.ToArray();
 
-            if (videoFeed.TotalResults > (m_Query.StartIndex + m_iPageSize))
+            if (videoFeed.TotalResults >= (m_Query.StartIndex + m_iPageSize))
             {
                 bHasMore = true;
             }
@@ -1161,6 +1161,7 @@ namespace BranoRen
         {
             string tags = "";
             m_Query = new YouTubeQuery("https://gdata.youtube.com/feeds/api/videos");
+            m_Query.StartIndex = 1;     // the service counts from 1
 
             // when user hits search button in a featured video tag tab, don't set additional
             // criteria in the YouTubeQuery; because doing so ensures that search results will have
@@ -1270,7 +1271,7 @@ namespace BranoRen
 
             GetResults(ref videoFeed, ref Videos);
 
-            if (videoFeed.TotalResults > (m_Query.StartIndex + m_iPageSize))
+            if (videoFeed.TotalResults >= (m_Query.StartIndex + m_iPageSize))
             {
                 bHasMore = true;
             }
@@ -1466,6 +1467,14 @@ namespace BranoRen
             try
             {
                 StartRecordingExe();
+                if (IsRecordingProcRunning())
+                {
+                    m_isRecInProgress = true;
+                    // The whole screen, at its own size.
+                    System.Drawing.Rectangle screen = Screen.PrimaryScreen.Bounds;
+                    SendMessageToRecordingExe("STR|" + videoFileName + "|" + screen.Left + "|" + screen.Top + "|" +
+                        screen.Right + "|" + screen.Bottom + "|0|0||");
+                }
 
                 return (Error_NoError);
             }

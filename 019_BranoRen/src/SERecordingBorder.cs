@@ -11,6 +11,8 @@ namespace BranoRen
 		public SERecordingBorder()
 		{
 			InitializeComponent();
+			// Set before the window exists: changed later, it makes the window anew.
+			ShowInTaskbar = false;
 		}
 		
 		private void SERecordingBorder_Load(object sender, EventArgs e)
@@ -27,7 +29,6 @@ namespace BranoRen
 			FormBorderStyle = FormBorderStyle.Fixed3D;
 			TopMost = true;
 			StartPosition = FormStartPosition.Manual;
-			ShowInTaskbar = false;
 		}
 		
 		private void SERecordingBorder_FormClosed(object sender, FormClosedEventArgs e)

@@ -1,5 +1,6 @@
 // Stand-in for the GData client library (Google.GData.Client), only the members that 019_BranoRen calls. Sign-in is
-// not rebuilt: an access code names the account and gives a token; a refresh needs a token the store issued.
+// not rebuilt: an access code names an account of accounts.txt and gives a token (a code that names none is refused);
+// a refresh needs a token the store issued.
 // Requests never go to a host: they read and write the local store (Store.cs).
 using System;
 using System.Collections.Generic;
@@ -94,8 +95,8 @@ namespace Google.GData.Client
 
         public static void GetAccessToken(OAuth2Parameters p)
         {
-            if (string.IsNullOrEmpty(p.AccessCode))
-                throw new GDataRequestException("invalid_grant: no access code");
+            if (string.IsNullOrEmpty(p.AccessCode) || Store.AccountNames(p.AccessCode) == null)
+                throw new GDataRequestException("invalid_grant: the access code names no account");
             p.AccessToken = Store.NewToken(p.AccessCode);
             p.RefreshToken = Store.NewToken(p.AccessCode);
             p.TokenExpiry = DateTime.Now.AddHours(1);

@@ -1,7 +1,7 @@
 // Stand-in for the video service behind the GData YouTube client library (the service is gone): a local store in
 // the folder that the environment variable GDATA_STORE names (default: GDataStore in the temp folder).
 //   tokens.txt          one issued sign-in token a line: token|account
-//   accounts.txt        optional, one linked account a line: account|first name|last name
+//   accounts.txt        the linked accounts, one a line: account|first name|last name (a sign-in code names one)
 //   videos/<id>/        the uploaded video file and entry.xml (title, description, keywords, categories, privacy,
 //                       author, upload time, views, ratings, comments, complaints)
 using System;

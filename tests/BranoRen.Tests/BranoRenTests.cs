@@ -97,34 +97,42 @@ namespace BranoRen.Tests
         }
 
         [Test]
-        public void InitialiseAndLog_RegionPickedWithTheMouseIsReturnedAndLogged()
+        public void InitialiseAndLog_RegionPickedTwiceWithTheMouse_IsReturnedLoggedAndBordered()
         {
             ISERecord record = NewAddIn();
             string logs = Path.Combine(Root, "logs");
             Directory.CreateDirectory(logs);
             record.EnableLogging(logs);
 
-            // The user drags from (50, 40) to (250, 200) on the region selector.
-            System.Windows.Forms.Timer drag = new System.Windows.Forms.Timer { Interval = 100 };
-            drag.Tick += (s, e) =>
+            // The user drags on the region selector, from (50, 40) to (250, 200), then chooses again.
+            object[] Choose(int x1, int y1, int x2, int y2)
             {
-                Form selector = Application.OpenForms.OfType<RegionSelector>().FirstOrDefault();
-                if (selector == null)
-                    return;
-                drag.Stop();
-                foreach (var step in new[] { Tuple.Create("OnMouseDown", 50, 40), Tuple.Create("OnMouseMove", 250, 200), Tuple.Create("OnMouseUp", 250, 200) })
+                System.Windows.Forms.Timer drag = new System.Windows.Forms.Timer { Interval = 100 };
+                drag.Tick += (s, e) =>
                 {
-                    Cursor.Position = new Point(step.Item2, step.Item3);
-                    typeof(Control).GetMethod(step.Item1, BindingFlags.NonPublic | BindingFlags.Instance)
-                        .Invoke(selector, new object[] { new MouseEventArgs(MouseButtons.Left, 1, step.Item2, step.Item3, 0) });
-                }
-            };
-            drag.Start();
-            object[] area = null;
-            Assert.AreEqual(4, record.GetRecordArea(ref area));
+                    Form selector = Application.OpenForms.OfType<RegionSelector>().FirstOrDefault();
+                    if (selector == null)
+                        return;
+                    drag.Stop();
+                    foreach (var step in new[] { Tuple.Create("OnMouseDown", x1, y1), Tuple.Create("OnMouseMove", x2, y2), Tuple.Create("OnMouseUp", x2, y2) })
+                    {
+                        Cursor.Position = new Point(step.Item2, step.Item3);
+                        typeof(Control).GetMethod(step.Item1, BindingFlags.NonPublic | BindingFlags.Instance)
+                            .Invoke(selector, new object[] { new MouseEventArgs(MouseButtons.Left, 1, step.Item2, step.Item3, 0) });
+                    }
+                };
+                drag.Start();
+                object[] area = null;
+                Assert.AreEqual(4, record.GetRecordArea(ref area));
+                Pump(500);
+                return area;
+            }
+            CollectionAssert.AreEqual(new[] { "50", "40", "250", "200" }, Choose(50, 40, 250, 200));
+            CollectionAssert.AreEqual(new[] { "100", "80", "300", "240" }, Choose(100, 80, 300, 240));
+            Form border = (Form)typeof(BranoRenClass).GetField("recordingBorder", BindingFlags.NonPublic | BindingFlags.Instance).GetValue(record);
+            Assert.IsTrue(border.Visible && !border.IsDisposed, "the border of the second area");
             record.ClearBorderIfDrawn();
 
-            CollectionAssert.AreEqual(new[] { "50", "40", "250", "200" }, area);
             string log = File.ReadAllText(Path.Combine(logs, "BranoRenLog_" + System.Diagnostics.Process.GetCurrentProcess().Id + ".txt"));
             StringAssert.Contains("ClickPoint.X: 50 ClickPoint.Y: 40", log);
             StringAssert.Contains("CurrentBottomRight.X: 250 CurrentBottomRight.Y: 200", log);
@@ -142,6 +150,14 @@ namespace BranoRen.Tests
             object url = null;
             Assert.AreEqual(0, videos.GetAuthURL(false, ref url));
             StringAssert.Contains("client_id=YOUR_CLIENT_ID", (string)url);
+            // A code that names no account is refused; the add-in shows the service's message.
+            System.Windows.Forms.Timer close = new System.Windows.Forms.Timer { Interval = 200 };
+            close.Tick += (s, e) => Application.OpenForms.OfType<Form>().FirstOrDefault(f => f.GetType().Name == "MessageBoxForm")?.Close();
+            close.Start();
+            Assert.AreEqual(1, videos.SetAccessCode("mallory"));
+            close.Stop();
+            videos.IsLoggedIn(ref loggedIn, ref user, ref fullName);
+            Assert.IsFalse(loggedIn);
             Assert.AreEqual(0, videos.SetAccessCode("alice"));
             videos.IsLoggedIn(ref loggedIn, ref user, ref fullName);
             Assert.IsTrue(loggedIn);
@@ -219,19 +235,40 @@ namespace BranoRen.Tests
         }
 
         [Test]
-        public void PostAndReadComments_NewestFirst()
+        public void PostAndReadComments_NewestFirstInPagesOf25()
         {
             ISEPublishAndSearchVideos videos = SignedIn();
             string token = Token();
             Upload(videos, VideoFile("c.avi", 1000), token, "");
             string id = (string)Search(videos, token)[0][1];
-            Assert.AreEqual(0, videos.PostComment(id, "first"));
-            Assert.AreEqual(0, videos.PostComment(id, "second"));
+            for (int i = 0; i < 27; i++)
+                Assert.AreEqual(0, videos.PostComment(id, "c" + i));
 
             object[] comments = null;
-            Assert.AreEqual(1, videos.GetComments(id, true, ref comments), "no more comments");
-            Assert.AreEqual(new[] { "second", "first" }, comments.Select(c => ((object[])c)[0]));
-            Assert.AreEqual("alice", ((object[])comments[0])[1]);
+            Assert.AreEqual(0, videos.GetComments(id, true, ref comments), "more comments");
+            Assert.AreEqual(25, comments.Length);
+            Assert.AreEqual(new[] { "c26", "alice" }, ((object[])comments[0]).Take(2));
+            Assert.AreEqual(1, videos.GetComments(id, false, ref comments), "no more comments");
+            Assert.AreEqual(new[] { "c1", "c0" }, comments.Select(c => ((object[])c)[0]));
+        }
+
+        [Test]
+        public void SearchInPages_NextAndPreviousGiveEachResultOnce()
+        {
+            ISEPublishAndSearchVideos videos = SignedIn();
+            string token = Token();
+            for (int i = 0; i < 21; i++)
+                Upload(videos, VideoFile("p.avi", 100), token + " " + i, "");
+            object[] first = null, page = null;
+            bool more = false;
+            Assert.AreEqual(0, videos.SearchVideos(token, ref first, ref more, "", false, false, false, false, false, false, false));
+            Assert.IsTrue(more);
+            Assert.AreEqual(0, videos.GetNext(ref page, ref more));
+            Assert.IsFalse(more);
+            Assert.AreEqual(21, first.Concat(page).Select(v => ((object[])v)[1]).Distinct().Count());
+            Assert.AreEqual(1, page.Length);
+            Assert.AreEqual(1, videos.GetPrev(ref page), "back on the first page");
+            Assert.AreEqual(first.Select(v => ((object[])v)[1]), page.Select(v => ((object[])v)[1]));
         }
 
         [Test]
@@ -277,6 +314,18 @@ namespace BranoRen.Tests
             object[] size = null;
             record.GetFileSize(file, ref size);
             Assert.AreEqual(avi.Length.ToString(), size[0]);
+        }
+
+        [Test]
+        public void RecordWholeScreen_WritesTheVideoFile()
+        {
+            ISERecord record = NewAddIn();
+            string file = Path.Combine(Root, "screen.avi");
+            Assert.AreEqual(0, record.StartRecording(file));
+            Pump(1000);
+            record.StopRecording();
+            byte[] avi = File.ReadAllBytes(file);
+            Assert.AreEqual(Screen.PrimaryScreen.Bounds.Size, new Size(BitConverter.ToInt32(avi, 64), BitConverter.ToInt32(avi, 68)));
         }
 
         [Test]
