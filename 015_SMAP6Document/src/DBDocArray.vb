@@ -116,7 +116,7 @@ End Sub
 
 Public Overridable Shadows Sub Synchronize()
   Dim temp As DictionaryEntry
-  For Each temp In Me
+  For Each temp In New ArrayList(DocbyID) ' a copy: a new id re-keys DocbyID (OnDocIDChanged)
     CType(temp.Value, DBDocument).Synchronize()
   Next
 End Sub
@@ -129,7 +129,7 @@ Public Overridable Shadows Sub Synchronize(ByRef ABORT As Boolean)
   RaiseEvent DBMaxSynchroCount(Me.Count)
   Dim temp As DictionaryEntry
   Dim index As Integer = 1
-  For Each temp In Me
+  For Each temp In New ArrayList(DocbyID)
     CType(temp.Value, DBDocument).Synchronize()
     RaiseEvent DBSynchroDone(CType(temp.Value, DBDocument).PartName, ABORT, index)
     If ABORT = True Then Exit Sub
@@ -143,7 +143,7 @@ Public Overridable Shadows Sub Synchronize(ByRef ABORT As Boolean, guids As Dict
   Dim temp As DictionaryEntry
   Dim currentdoc As DBDocument
   Dim index As Integer = 1
-  For Each temp In Me
+  For Each temp In New ArrayList(DocbyID)
     currentdoc = CType(temp.Value, DBDocument)
     If guids.ContainsKey(currentdoc.GUIDVer.GUID) Then
       currentdoc.Synchronize()

@@ -184,8 +184,11 @@ End Enum
     NONE = 0
 End Enum
 
+''' <summary>What DBProp.Synchronize did: nothing, added the property, or found it stored.</summary>
 Public Enum SYNCHRONIZE_CMD
     NONE = 0
+    ADDED = 1
+    FOUND = 2
 End Enum
 
 ''' <summary>

@@ -6,8 +6,8 @@ Public Module [Global]
     ''' <summary>GUIDs are kept as 32 lower-case hex digits without braces or dashes.</summary>
     Public Const EMPTY_GUID As String = "00000000000000000000000000000000"
 
-    ''' <summary>A character no file name can hold; marks a missing file name.</summary>
-    Public Const INVALID_FILENAME_CHAR As String = "|"
+    ''' <summary>Marks a missing file name, as the document rows keep it ("#").</summary>
+    Public Const INVALID_FILENAME_CHAR As String = "#"
 
     ''' <summary>Separates the levels of a category path.</summary>
     Public Const CATEGORY_SEPARATOR As String = "\"
