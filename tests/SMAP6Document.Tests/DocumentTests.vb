@@ -205,8 +205,9 @@ Public Class QueryReportTests
         Dim back As New CategoryQuery(New CatListID)
         back.LoadFromFile(file)
         Assert.That(back.Term(0).StatusID, [Is].EqualTo(3))
-        Assert.That(back.Clause(0).StrVal, [Is].EqualTo("5"))
-        Assert.That(back.Clause(0).TermRow.LastRV, [Is].True)
+        Assert.That(back.Term(0).LastRV, [Is].True)
+        ' Width is no property of the (no) categories of the query in the data base: its clause goes.
+        Assert.That(back.Clause.Count, [Is].EqualTo(0))
         IO.File.Delete(file)
     End Sub
 End Class
