@@ -317,18 +317,18 @@ Namespace DB
             RaiseEvent NewDBInfo()
         End Sub
         ''' <summary>
-        ''' The settings were loaded again: from now on they name the data base. When that is another
-        ''' file than the open one, the connection is closed and NewDBInfo raised.
+        ''' The settings were loaded again: from now on they name the data base (unless they name none).
+        ''' When that is another file than the open one, the connection is closed and NewDBInfo raised.
         ''' </summary>
         Public Shared Sub OnNewSACLoaded()
-            DBInfo.Given = False
-            If m_Conn Is Nothing Then Exit Sub
-            Dim f As String = ""
+            Dim f As String
             Try
-                f = DBInfo.DBFile
+                f = Executive.FileOf(Settings.DBServer, Settings.DBName, Settings.DBType)
             Catch ex As DBCannotConnectException
+                Exit Sub
             End Try
-            If String.Compare(f, m_ConnFile, True) = 0 Then Exit Sub
+            DBInfo.Given = False
+            If m_Conn Is Nothing OrElse String.Compare(f, m_ConnFile, True) = 0 Then Exit Sub
             CloseConn()
             RaiseEvent NewDBInfo()
         End Sub
