@@ -453,7 +453,7 @@ Public Class Category
                 ' Single-stream documents carry VariantID -1, which is mapped to variant 0 of the
                 ' stream.
                 xsmap.pm.Var = CInt(IIf(xtd.VariantID < 0, 0, xtd.VariantID))
-                xcpr = CType(xsmap.pm(CInt(smpe.Key)), ValueDef)
+                xcpr = CType(CType(xsmap.pm, I_ValArray)(CInt(smpe.Key)), ValueDef)
                 xcpr.ID_Doc = CType(xtd, DBDocument).ID
 
                 xcpr.ID_Prop = CType(smpe.Value, Integer)

@@ -1,4 +1,5 @@
 Imports System.IO
+Imports AlleVia.Common
 Imports SMAP6.Base.Cad
 Imports SolidEdge.SolidEdgeFileProperties.Interop
 
@@ -16,6 +17,7 @@ Public Class CadTests
     <TearDown>
     Public Sub RemoveDir()
         CadServer.CADMan.Quit()
+        DBCache.UseDB = False
         Directory.Delete(dir, True)
     End Sub
 
@@ -27,6 +29,53 @@ Public Class CadTests
         End Using
         Return f
     End Function
+
+    ''' <summary>
+    ''' A registered family template (two sizes; its characteristic Length, CAD variable L) generates the
+    ''' part of a size, as the COM server does: the part from the data base, generated on a CAD client.
+    ''' </summary>
+    <Test>
+    Public Sub AStandardPartIsGeneratedFromItsTemplate()
+        DBCreator.ConnectDB(dir, "smap.db", "", "", Cache.StdProperties, Settings.eTargetPlatform.Standard, True)
+        DBCache.UseDB = True
+        Settings.StandardFolder = Path.Combine(dir, "std")
+        Settings.GenFolder = Path.Combine(dir, "gen")
+        ' Made with the stream library's package: it cannot read an empty compound file that NPOI wrote.
+        Dim template As String = Path.Combine(Settings.StandardFolder, "Screws", "ISO 4017", "iso4017.par")
+        Directory.CreateDirectory(Path.GetDirectoryName(template))
+        OpenMcdf.RootStorage.Create(template, OpenMcdf.Version.V3, OpenMcdf.StorageModeFlags.None).Dispose()
+        Dim si As New SMAPInfo(SMAPInfo.STREAM_TYPE.MULTISTREAM)
+        si.stream.SH.strPartVersion = "1.0"
+        si.ids.LangInfo.AddLangInfoRow(Language.English, "Screws\ISO 4017", "ISO 4017")
+        si.pm.pds.Type.AddTypeRow(0, UNIT_CLASS.LENGTH, UNIT.MILLIMETER, "", "L", Guid.NewGuid.ToString("N"), 1, 1, 0, "")
+        si.pm.pds.Lang.AddLangRow(0, Language.English, "Length")
+        si.gs = New GenStream
+        For i = 0 To 1
+            si.ids.PartInfo.AddPartInfoRow(i, 1, Guid.NewGuid.ToString("N"))
+            si.ids.PartLangInfo.AddPartLangInfoRow(i, Language.English, "M12x" & (40 + 10 * i), "m12x" & (40 + 10 * i) & ".par", "")
+            si.pm.pds.Part.AddPartRow(0, i, 0.04 + 0.01 * i, "", 1, False)
+            si.gs.gds.Vars.Rows.Add(i, "L", 40 + 10 * i, "mm")
+        Next
+        si.Write(template, False, True)
+        Dim cat As New Category
+        Assert.That(cat.ReadSmapInfo(template, False), [Is].True)
+        cat.Synchronize()
+        Dim id As Integer = cat.Cast(Of DictionaryEntry).Select(Function(e) CType(e.Value, StdDocument)).First(Function(d) d.VariantID = 1).ID
+
+        Dim part As New StdDocument(id)
+        part.Generate(CadServer.CADMan, False, False)
+        Assert.That(part.FilePath.Replace("\", "/"), [Is].EqualTo(Path.Combine(Settings.GenFolder, "Screws", "ISO 4017", "m12x50.par")))
+        Assert.That(File.Exists(part.FilePath), [Is].True)
+        Dim gen As New SMAPInfo
+        gen.Read(part.FilePath, False, False, True)
+        Assert.That(gen.nStreamType, [Is].EqualTo(SMAPInfo.STREAM_TYPE.SINGLESTREAM))
+        Assert.That(gen.ss.strAnyPartName, [Is].EqualTo("M12x50"))
+        Assert.That(gen.pm.pds.Lang(0).strName, [Is].EqualTo("Length"))
+        Assert.That(New StdDocument(id).StatusID, [Is].EqualTo(STATUS.OK))
+        Dim pm As New PropMan
+        CadServer.CADMan.ReadAllProps(pm, part.FilePath, True)
+        Assert.That(pm.Custom("L"), [Is].EqualTo("50 mm"))
+    End Sub
 
     <Test>
     Public Sub PropertiesOfAPartFileAreRead()
