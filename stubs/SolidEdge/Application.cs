@@ -1,7 +1,8 @@
 // Stands in for the CAD application's COM server (ProgId "SolidEdge.Application"): an Application
 // with its Documents, as the framework interop (016) declares them. Documents open from files in
 // the plain form that Document.cs describes; saving and image output write files from the open
-// document. The file dialogs are Windows Forms dialogs. Members that no caller uses throw
+// document. The file dialogs are Windows Forms dialogs. Version is the one the install data
+// (stubs/SEInstall) reports. Members that no caller uses throw
 // NotImplementedException.
 using System;
 using System.Collections.Generic;
@@ -30,6 +31,8 @@ namespace SolidEdge.StandIn
         public virtual object ActiveDocument => documents.Active;
         public virtual DocumentTypeConstants ActiveDocumentType => Active().Type;
         public virtual object ActiveWindow => documents.Active == null ? null : documents.Active.Window;
+        /// <summary>The installed version, as the install data reports it.</summary>
+        public virtual string Version => new SolidEdge.SEInstall.Interop.SEInstallDataClass().GetVersion();
 
         /// <summary>Closes every open document; the application object is not used afterwards.</summary>
         public virtual void Quit()
@@ -134,7 +137,6 @@ namespace SolidEdge.StandIn
         public virtual int UsableWidth { get => throw new NotImplementedException(); }
         public virtual string UserName { get => throw new NotImplementedException(); set => throw new NotImplementedException(); }
         public virtual string Value { get => throw new NotImplementedException(); }
-        public virtual string Version { get => throw new NotImplementedException(); }
         public virtual int Width { get => throw new NotImplementedException(); set => throw new NotImplementedException(); }
         public virtual Windows Windows { get => throw new NotImplementedException(); }
         public virtual int WindowState { get => throw new NotImplementedException(); set => throw new NotImplementedException(); }
