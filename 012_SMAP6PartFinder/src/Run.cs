@@ -1,4 +1,5 @@
 using System;
+using System.Linq;
 using Microsoft.VisualBasic;
 using Microsoft.VisualBasic.CompilerServices;
 
@@ -52,8 +53,10 @@ namespace SMAP6.PartFinder
                     else
                     {
                         // Only the first running instance opens the search window; a second copy
-                        // skips straight to releasing the licence.
-                        if (System.Diagnostics.Process.GetProcessesByName(System.Diagnostics.Process.GetCurrentProcess().ProcessName).Length == 1)
+                        // skips straight to releasing the licence. Under Mono other programs run in processes
+                        // named mono: of those, the ones that have this program's file loaded count.
+                        string exe = System.IO.Path.GetFileName(typeof(Run).Assembly.Location), own = System.Diagnostics.Process.GetCurrentProcess().ProcessName;
+                        if (System.Diagnostics.Process.GetProcesses().Count(p => { try { return p.ProcessName == own || p.ProcessName.StartsWith("mono") && p.Modules.Cast<System.Diagnostics.ProcessModule>().Any(m => m.ModuleName == exe); } catch (Exception) { return false; } }) == 1)
                         {
                             if (!Utilities.AppStarter.StartCheck(license, true, true, System.Windows.Forms.Application.ProductName))
                                 return;
