@@ -30,6 +30,8 @@ Public Class PFCore
 
     Public Sub New()
         Parts.DAfilter.Add(DOCATTRIB.PARTNAME)
+        ' An empty list has the columns too.
+        ShowCategory(0)
     End Sub
 
     Friend Property DocGUIDFilter() As String()
@@ -60,7 +62,7 @@ Public Class PFCore
         Return True
     End Function
 
-    ''' <summary>Lists the parts of a category (0: none) with the values of every property the category uses.</summary>
+    ''' <summary>Lists the parts of a category (0: none) with the values of its characteristics.</summary>
     Friend Sub ShowCategory(ByVal id_cat As Integer)
         m_Cat = New Category
         m_CatList = New CatListID
@@ -68,7 +70,7 @@ Public Class PFCore
         Parts.Pfilter.Clear()
         If id_cat > 0 Then
             m_Cat.DB_Load(id_cat)
-            Parts.Pfilter.AddFrom(DB.DBCat.getAllCatProps(m_CatList))
+            Parts.Pfilter.AddFrom(DBCache.CatProp.FindByID_CAT(id_cat))
         End If
         Parts.DataSource = m_Cat
     End Sub
