@@ -162,9 +162,10 @@ Public Class UnitMan
         End Select
     End Function
 
-    ''' <summary>The localised name of a data type, the enum name without a translation.</summary>
+    ''' <summary>The localised name of a data type, the enum name without a translation. As in
+    ''' 015's PropItem, the text under "dt" plus the name starts with "dt", which is cut off.</summary>
     Public Shared Function TypeToString(ByVal t As VAR_TYPE) As String
-        Return Singleton(Of LRS).Instance("dt" & t.ToString, t.ToString)
+        Return Singleton(Of LRS).Instance("dt" & t.ToString, "dt" & t.ToString).Substring(2)
     End Function
 #End Region
 
