@@ -126,9 +126,9 @@ Public Class EditReport
         Select Case si.nStreamType
             Case SMAPInfo.STREAM_TYPE.EMPTY
                 ss = Nothing
-            Case SMAPInfo.STREAM_TYPE.SINGLE
+            Case SMAPInfo.STREAM_TYPE.SINGLESTREAM
                 ss = si.ss
-            Case SMAPInfo.STREAM_TYPE.MULTI
+            Case SMAPInfo.STREAM_TYPE.MULTISTREAM
                 ' Aktuelle Variante sicherstellen
                 If nVariant >= si.ms.nPartCount Then nVariant = 0
                 ' A variant at or beyond nPartCount falls back to the first variant.
@@ -376,7 +376,7 @@ Public Class EditReport
         End If
 
         ' If there are no smap data for the given langauge create it
-        If nLangID = Language.NONE Then Exit Sub
+        If nLangID = Language.Empty Then Exit Sub
         ' A missing language is filled from the default language, or from any language present if
         ' the default is missing too.
         If Not ss.HasLang(nLangID) Then
@@ -584,7 +584,7 @@ Public Class EditReport
     Public Sub CreateStream()
         Try
             Dim si As New SMAPInfo(pm)
-            si.nStreamType = SMAPInfo.STREAM_TYPE.SINGLE
+            si.nStreamType = SMAPInfo.STREAM_TYPE.SINGLESTREAM
             si.lm = lm
             ss = si.ss
             ss.SH.dtPartDate = Date.Now

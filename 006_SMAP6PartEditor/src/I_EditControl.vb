@@ -28,10 +28,24 @@ Public Enum EDIT_MODE
     EDIT_SMAP_NOCHAR = 15
 
     ''' <summary>
+    ''' Lies between EDIT_FILEPROPS and EDIT_SMAP_NOCHAR: the stream header may be edited (and the
+    ''' SMAP data is written) from here on.
+    ''' </summary>
+    EDIT_SMAP_CHAR_LD = 12
+
+    ''' <summary>
     ''' After completion of part identification -> more control, e.g. changing characteristics possible
     ''' </summary>
     EDIT_ALL = 20
 
+    ' The names the controls use for the modes above.
+    PROPERTIES = EDIT_FILEPROPS
+    INFO = EDIT_SMAP_CHAR_LD
+    EDIT = EDIT_SMAP_CHAR_LD
+    EDIT_CHARS = EDIT_SMAP_NOCHAR
+    SURFACES = EDIT_ALL
+    FULL = EDIT_ALL
+    emEditNativePart = EDIT_ALL
 End Enum
 
 

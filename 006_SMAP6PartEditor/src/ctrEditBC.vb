@@ -123,7 +123,7 @@ Public Class ctrEditBC
 
         If Not er Is Nothing AndAlso Not er.bc Is Nothing Then
             Select Case BCStream.AllClasses(cmbBCType.SelectedIndex)
-                Case BCStream.BC_CLASS.BC_1AB
+                Case BCStream.BC_CLASS.BOLT
                     ' Update the partType combos.
                     Dim ts As String() = er.PartType.Split(".")
                     ' Example: a part type "11.x.y.z" selects the node texts of "A.x", "B.y" and
@@ -145,7 +145,7 @@ Public Class ctrEditBC
                         cmbPT2.SelectedIndex = -1
                         cmbPT3.SelectedIndex = -1
                     End If
-                Case BCStream.BC_CLASS.BC_2ABC
+                Case BCStream.BC_CLASS.SCREW
                     ' Update the partType combos.
                     Dim ts As String() = er.PartType.Split(".")
                     If ts.Length = 4 AndAlso ts(0) = "12" Then
@@ -164,7 +164,7 @@ Public Class ctrEditBC
                         cmbPT2.SelectedIndex = -1
                         cmbPT3.SelectedIndex = -1
                     End If
-                Case BCStream.BC_CLASS.BC_6MN
+                Case BCStream.BC_CLASS.WASHER
                     ' Update the partType combos.
                     cmbPT3.SelectedIndex = -1
                     Dim ts As String() = er.PartType.Split(".")
@@ -181,7 +181,7 @@ Public Class ctrEditBC
                         cmbPT1.SelectedIndex = -1
                         cmbPT2.SelectedIndex = -1
                     End If
-                Case BCStream.BC_CLASS.BC_14
+                Case BCStream.BC_CLASS.NUT
                     ' Update the partType combos.
                     Dim sItemText As String = StdCodeHelper.GetNodeText(er.PartType, False)
                     ' A text is selected only when it is one of the listed items. Otherwise the
@@ -266,13 +266,13 @@ Public Class ctrEditBC
                 er.bc = New BCStream
                 ' Index 0 must be BC_1AB in AllClasses for the combo to match the stream loaded
                 ' here.
-                er.LoadBC(BCStream.BC_CLASS.BC_1AB)
+                er.LoadBC(BCStream.BC_CLASS.BOLT)
                 ' Set the index before view updates.
                 bBCSelecting = True
                 cmbBCType.SelectedIndex = 0
                 bBCSelecting = False
                 ' Now update the display.
-                UpdatePTView(BCStream.BC_CLASS.BC_1AB)
+                UpdatePTView(BCStream.BC_CLASS.BOLT)
                 LoadHelp(True)
             End If
         Else
@@ -291,7 +291,7 @@ Public Class ctrEditBC
                     Return
                 End If
                 er.bc = Nothing
-                er.LoadBC(BCStream.BC_CLASS.NONE)
+                er.LoadBC(BCStream.BC_CLASS.EMPTY)
                 ' Set the index before view updates.
                 bBCSelecting = True
                 ' The type is cleared before the part-type combos. UpdatePTs then exits early and
@@ -360,7 +360,7 @@ Public Class ctrEditBC
 
     Private Sub UpdatePTView(ByVal bcc As BCStream.BC_CLASS)
         Select Case bcc
-            Case BCStream.BC_CLASS.BC_1AB, BCStream.BC_CLASS.BC_2ABC, BCStream.BC_CLASS.BC_3US
+            Case BCStream.BC_CLASS.BOLT, BCStream.BC_CLASS.SCREW, BCStream.BC_CLASS.BOLT_SCREW
                 tlpPartType.Visible = True
                 cmbPartType.Visible = False
                 cmbPT3.Enabled = True
@@ -397,7 +397,7 @@ Public Class ctrEditBC
                     cmbPT3.SelectedIndex = 0
                 End If
 
-            Case BCStream.BC_CLASS.BC_6MN
+            Case BCStream.BC_CLASS.WASHER
                 tlpPartType.Visible = True
                 cmbPartType.Visible = False
                 cmbPT3.Enabled = False
@@ -425,7 +425,7 @@ Public Class ctrEditBC
                     cmbPT2.SelectedIndex = 0
                 End If
 
-            Case BCStream.BC_CLASS.BC_14
+            Case BCStream.BC_CLASS.NUT
 
                 tlpPartType.Visible = False
                 cmbPartType.Visible = True
@@ -494,17 +494,17 @@ Public Class ctrEditBC
             If er Is Nothing Or cmbBCType.SelectedIndex < 0 Then Return
             Dim strNewPT As String = ""
             Select Case BCStream.AllClasses(cmbBCType.SelectedIndex)
-                Case BCStream.BC_CLASS.BC_1AB, BCStream.BC_CLASS.BC_3US
+                Case BCStream.BC_CLASS.BOLT, BCStream.BC_CLASS.BOLT_SCREW
                     If cmbPT1.SelectedIndex < 0 Or _
                     cmbPT2.SelectedIndex < 0 Or _
                     cmbPT3.SelectedIndex < 0 Then Exit Sub
                     strNewPT = "11." & GetSelCode(1) & "." & GetSelCode(2) & "." & GetSelCode(3)
-                Case BCStream.BC_CLASS.BC_2ABC
+                Case BCStream.BC_CLASS.SCREW
                     If cmbPT1.SelectedIndex < 0 Or _
                     cmbPT2.SelectedIndex < 0 Or _
                     cmbPT3.SelectedIndex < 0 Then Exit Sub
                     strNewPT = "12." & GetSelCode(1) & "." & GetSelCode(2) & "." & GetSelCode(3)
-                Case BCStream.BC_CLASS.BC_6MN
+                Case BCStream.BC_CLASS.WASHER
                     ' 13 code ie no C component
                     If cmbPT1.SelectedIndex < 0 Or _
                     cmbPT2.SelectedIndex < 0 Then Exit Sub

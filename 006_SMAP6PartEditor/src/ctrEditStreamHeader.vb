@@ -115,7 +115,7 @@ Public Overridable Property Report() As EditReport Implements I_EditControl.Repo
         ' differs.
         er.cats = New CatDict
         If er.ss Is Nothing Then
-            If er.cats.LoadedLang = Language.___ Then
+            If er.cats.LoadedLang = Language.Empty Then
                 er.cats.Clear()
                 er.cats.DB_Load()
             End If
@@ -544,7 +544,7 @@ Public Overridable Property Report() As EditReport Implements I_EditControl.Repo
             If txtPreviewCode.TextLength > 0 Then
                 ' The code must be a valid path part, because it becomes part of a file name. On
                 ' failure the stored code is restored.
-                FileServer.ValidatePathPart(txtPreviewCode.Text, Language.ENG, 0, 1, True)
+                FileServer.ValidatePathPart(txtPreviewCode.Text, Language.English, 0, 1, True)
             End If
             er.ss.SH.strPreviewCode = txtPreviewCode.Text
         Catch ex As Exception

@@ -283,6 +283,10 @@ Public Class CatDict
         m_LoadedLang = lngDisplay
         RaiseEvent DataChange()
     End Sub
+    ''' <summary>Loads in the current interface language.</summary>
+    Public Sub DB_Load()
+        DB_Load(AlleVia.Common.Singleton(Of AlleVia.Common.LRS).Instance.Language)
+    End Sub
     Public Sub onFilterChanged()
         Me.Clear()
         Base.DB.DBCat.ProcessFilter(Me.Filter, Me, 0)

@@ -15,6 +15,12 @@ Public Class CatPropDict
         End Get
 
     End Property
+    ''' <summary>The part editor's name of Item.</summary>
+    ReadOnly Property Properties(ID_cat As Integer, ID_prop As Integer) As I_SMAPProperty
+        Get
+            Return Item(ID_cat, ID_prop)
+        End Get
+    End Property
     Function getNew() As I_SMAPProperty Implements I_SMAPPropArray.getNew
         Return New SMAPPropDef
     End Function

@@ -207,6 +207,12 @@ Partial Public Class DBDocument
             m_Row(10) = Value
         End Set
     End Property
+    ''' <summary>The part editor's name of VariantID.</summary>
+    Public ReadOnly Property iVariant() As Integer
+        Get
+            Return VariantID
+        End Get
+    End Property
     ''' <summary>
     ''' Looks the path up in the DB on every call and ignores the cached ID.
     ''' </summary>

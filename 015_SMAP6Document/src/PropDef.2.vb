@@ -185,7 +185,7 @@ Public Class PropDef
         Return LangStr.ContainsKey("NAME@" & CInt(id_lang))
     End Function
 
-    Public Property Lang() As AlleVia.Common.Language
+    Public Property Lang() As AlleVia.Common.Language Implements I_Property.Lang
         Get
             Return Me.m_lang
         End Get

@@ -103,7 +103,7 @@ Public Class PropItem
     End Property
 
     <Category("ID")>
-    Public Overridable Property Lang As Language
+    Public Overridable Property Lang As Language Implements I_Property.Lang
         Get
             Return m_nLangID
         End Get
@@ -129,6 +129,42 @@ Public Class PropItem
         End Get
         Set(ByVal value As String)
             m_guidProp = value
+        End Set
+    End Property
+
+    ' The names the part editor reads and sets for ID, Lang, Name, UnitClass and Unit.
+    Public ReadOnly Property iProp As Integer
+        Get
+            Return ID
+        End Get
+    End Property
+    Public ReadOnly Property nLangID As Language
+        Get
+            Return Lang
+        End Get
+    End Property
+    Public Property strName As String
+        Get
+            Return Name
+        End Get
+        Set(ByVal value As String)
+            Name = value
+        End Set
+    End Property
+    Public Property nUnitClass As UNIT_CLASS
+        Get
+            Return UnitClass
+        End Get
+        Set(ByVal value As UNIT_CLASS)
+            UnitClass = value
+        End Set
+    End Property
+    Public Property nUnit As UNIT
+        Get
+            Return Unit
+        End Get
+        Set(ByVal value As UNIT)
+            Unit = value
         End Set
     End Property
 #End Region

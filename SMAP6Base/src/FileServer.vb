@@ -366,4 +366,25 @@ Public Module FileServer
     End Sub
 #End Region
 
+    ''' <summary>Lets the user choose an existing file (Filter: "text|patterns|…"; a text alone stands for all files).</summary>
+    Public Class BrowseDialog
+        Public Property Title As String = ""
+        Public Property Filter As String = ""
+        ''' <summary>The file shown first; the chosen file after OK.</summary>
+        Public Property FileName As String = ""
+
+        ''' <summary>Shows the dialog in the folder (default: the one of FileName).</summary>
+        Public Function ShowDialog(Optional ByVal folder As String = Nothing, Optional ByVal owner As IWin32Window = Nothing) As DialogResult
+            Using d As New OpenFileDialog With {.Title = Title, .CheckFileExists = True,
+                                               .Filter = If(Filter.Contains("|"), Filter, Filter & "|*.*")}
+                If String.IsNullOrEmpty(folder) AndAlso Not String.IsNullOrEmpty(FileName) Then folder = GetParentFolderName(FileName)
+                If DirectoryExists(folder) Then d.InitialDirectory = folder
+                If FileExists(FileName) Then d.FileName = GetFileName(FileName)
+                Dim res As DialogResult = d.ShowDialog(owner)
+                If res = DialogResult.OK Then FileName = d.FileName
+                Return res
+            End Using
+        End Function
+    End Class
+
 End Module

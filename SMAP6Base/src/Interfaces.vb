@@ -132,6 +132,7 @@ Public Interface I_Property
     Property GUIDProp() As String
     Property ID() As Integer
     Property Name() As String
+    Property Lang() As Language
     Property SmapType() As PROP_CLASS
     Function DBLoaded() As Boolean
     Function Loaded() As Boolean

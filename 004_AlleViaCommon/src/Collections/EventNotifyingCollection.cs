@@ -2,7 +2,7 @@ using System;
 using System.Collections.Generic;
 using System.Threading;
 
-namespace AlleVia.Common.Collections
+namespace AlleVia.Common.Containers
 {
     [Obsolete("Use System.Collections.ObjectModel.ObservableCollection instead.")]
     public class EventNotifyingCollection<T> : System.Collections.ObjectModel.Collection<T>

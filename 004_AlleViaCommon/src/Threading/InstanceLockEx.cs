@@ -3,7 +3,7 @@ using System.Runtime.InteropServices;
 using System.IO.MemoryMappedFiles;
 using System.Threading;
 
-using AlleVia.Common.Windows;
+using AlleVia.Common.Win32;
 
 namespace AlleVia.Common.Threading
 {
