@@ -3,11 +3,26 @@ Imports System.IO
 Imports System.Windows.Forms
 Imports AlleVia.Common
 
+' Invariant culture, and the predefined characteristics (merklng.xml) that 015 reads beside the program, for
+' every fixture: 015 loads them once a process.
 <SetUpFixture>
 Public Class InvariantCulture
+    Private merkFile As String = Path.Combine(Application.StartupPath, "merklng.xml")
+
     <OneTimeSetUp>
     Public Sub SetCulture()
         System.Threading.Thread.CurrentThread.CurrentCulture = CultureInfo.InvariantCulture
+        IO.File.WriteAllText(merkFile, "<MerkLng>" &
+            "<prp><id_prop>7</id_prop><aGUID>aa11</aGUID><shortcut>DIN</shortcut><smap_type>10</smap_type><unitclass>7</unitclass></prp>" &
+            "<prp><id_prop>8</id_prop><aGUID>bb22</aGUID><shortcut>#</shortcut><smap_type>20</smap_type><unitclass>5</unitclass></prp>" &
+            "<lng><id_prop>7</id_prop><id_lang>2</id_lang><name>Length</name></lng>" &
+            "<lng><id_prop>7</id_prop><id_lang>1</id_lang><name>Länge</name></lng>" &
+            "<lng><id_prop>8</id_prop><id_lang>2</id_lang><name>Angle</name></lng></MerkLng>")
+    End Sub
+
+    <OneTimeTearDown>
+    Public Sub Remove()
+        IO.File.Delete(merkFile)
     End Sub
 End Class
 
@@ -234,25 +249,6 @@ End Class
 
 <TestFixture>
 Public Class DefCharSetTests
-    Private merkFile As String = Path.Combine(Application.StartupPath, "merklng.xml")
-    Private ownFile As Boolean
-
-    <OneTimeSetUp>
-    Public Sub Install()
-        If IO.File.Exists(merkFile) Then Return
-        ownFile = True
-        IO.File.WriteAllText(merkFile, "<MerkLng>" &
-            "<prp><id_prop>7</id_prop><aGUID>aa11</aGUID><shortcut>DIN</shortcut><smap_type>10</smap_type><unitclass>7</unitclass></prp>" &
-            "<prp><id_prop>8</id_prop><aGUID>bb22</aGUID><shortcut>#</shortcut><smap_type>20</smap_type><unitclass>5</unitclass></prp>" &
-            "<lng><id_prop>7</id_prop><id_lang>2</id_lang><name>Length</name></lng>" &
-            "<lng><id_prop>7</id_prop><id_lang>1</id_lang><name>Länge</name></lng>" &
-            "<lng><id_prop>8</id_prop><id_lang>2</id_lang><name>Angle</name></lng></MerkLng>")
-    End Sub
-
-    <OneTimeTearDown>
-    Public Sub Remove()
-        If ownFile Then IO.File.Delete(merkFile)
-    End Sub
 
     <Test>
     Public Sub PredefinedCharacteristicsAreRead()
