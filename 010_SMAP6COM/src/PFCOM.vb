@@ -266,7 +266,7 @@ Public Class PFCOM
             If doc.StatusID = 0 Then
                 ' 2. Generate document
                 getCAD().Visible = cadVisible
-                doc.Generate(getCAD(), True, False)
+                doc.Generate(getCAD(), True, bShowEdit)
                 ' 3. Return path
                 Return FileServer.GetCADPath(doc.FilePath, False)
             Else

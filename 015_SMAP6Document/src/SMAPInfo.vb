@@ -19,6 +19,8 @@ Public Class SMAPInfo
     ''' </remarks>
     Enum STREAM_TYPE
         EMPTY = 0
+        PART_FAMILY = MULTISTREAM
+        GENERATED_SCP = SINGLESTREAM
         SINGLESTREAM = 1
         MULTISTREAM = 2
     End Enum
