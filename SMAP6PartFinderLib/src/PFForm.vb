@@ -74,7 +74,7 @@ Public Class PFForm
         Dim node As CatNode = FindNode(tvwCat.Nodes, doc.ID_Cat)
         If node Is Nothing Then Return
         If tvwCat.SelectedNode IsNot node Then tvwCat.SelectedNode = node
-        Dim col As DataGridViewColumn = grdParts.Columns.GetFirstColumn(DataGridViewElementStates.Visible)
+        Dim col As DataGridViewColumn = grdParts.Columns.Cast(Of DataGridViewColumn).First(Function(c) c.Visible)
         For Each row As DataGridViewRow In grdParts.Rows
             If CInt(CType(row.DataBoundItem, DataRowView)("id_doc")) = doc.ID Then grdParts.CurrentCell = row.Cells(col.Index)
         Next
