@@ -10,7 +10,9 @@ Imports SMAP6.COM
 Public Class PFCOMTests
     Private Shared ReadOnly dir As String = Path.Combine(Path.GetTempPath, "pfcom_" & Guid.NewGuid.ToString("N"))
     Private Const LIC_KEY As String = "Software\SMAP6\Licensing", TOP_KEY As String = "SOFTWARE\SMAP6"
+    Private Shared ReadOnly merkFile As String = Path.Combine(Application.StartupPath, "merklng.xml")
     Private savedFolder, savedDBType As Object
+    Private ownMerk As Boolean
     Private pf As PFCOM
     Private template As String
     Private ids As Integer()
@@ -18,6 +20,9 @@ Public Class PFCOMTests
 
     <OneTimeSetUp>
     Public Sub NewSite()
+        ' The predefined characteristics (none) that 015 reads beside the program when it reads a SMAP stream.
+        ownMerk = Not System.IO.File.Exists(merkFile)
+        If ownMerk Then System.IO.File.WriteAllText(merkFile, "<MerkLng />")
         savedFolder = Registry.CurrentUser.CreateSubKey(LIC_KEY).GetValue("SMAPFolder")
         savedDBType = Registry.LocalMachine.CreateSubKey(TOP_KEY).GetValue("DBType")
         ' The settings a SMAP setup leaves in the SMAP folder; PFCOM saves them anew, which makes the data base.
@@ -63,6 +68,7 @@ Public Class PFCOMTests
         Restore(Registry.CurrentUser, LIC_KEY, "SMAPFolder", savedFolder)
         Restore(Registry.LocalMachine, TOP_KEY, "DBType", savedDBType)
         Directory.Delete(dir, True)
+        If ownMerk Then System.IO.File.Delete(merkFile)
     End Sub
 
     Private Shared Sub Restore(root As RegistryKey, key As String, name As String, value As Object)
