@@ -172,11 +172,12 @@ Public Enum MULTI_VAL_CLASS
     EDITABLE = 1
     VALF = 1
     VARIABLE = 1
+    ' A bolted-connection attribute (BCStream.BCItem) holds one value of each variant.
+    LIST = 1
     interval = 2
     INRANGE = 2
     vector = 3
     DISTINCT = 3
-    LIST = 3
     MIXED = 3
 End Enum
 

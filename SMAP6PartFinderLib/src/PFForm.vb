@@ -17,6 +17,7 @@ Public Class PFForm
 
     Public Sub New()
         InitializeComponent()
+        AddEditorItems()
         Text = PF_CAPTION & " "
         cmbCmp.SelectedIndex = 0
     End Sub
