@@ -453,7 +453,7 @@ Public Class Category
                 ' Single-stream documents carry VariantID -1, which is mapped to variant 0 of the
                 ' stream.
                 xsmap.pm.Var = CInt(IIf(xtd.VariantID < 0, 0, xtd.VariantID))
-                xcpr = CType(xsmap.pm(CInt(smpe.Key)), ValueDef)
+                xcpr = CType(CType(xsmap.pm, I_ValArray)(CInt(smpe.Key)), ValueDef)
                 xcpr.ID_Doc = CType(xtd, DBDocument).ID
 
                 xcpr.ID_Prop = CType(smpe.Value, Integer)
@@ -530,8 +530,9 @@ Public Class Category
             xstrSpec = SI.stream.LH(xlang).strCatSpec.Trim
             If xstrBranch <> "" Then
                 If xstrSpec = "" Then xstrSpec = Base.Utils.GetLastCat(xstrBranch)
-                LangStr.Add("BRANCH@" & CStr(xlang), xstrBranch)
-                LangStr.Add("SPEC@" & CStr(xlang), xstrSpec)
+                ' The stream's texts replace those a category loaded from the data base holds.
+                LangStr("BRANCH@" & CStr(xlang)) = xstrBranch
+                LangStr("SPEC@" & CStr(xlang)) = xstrSpec
                 If xlang = DefLang Then
                     m_Branch = xstrBranch
                     m_Spec = xstrSpec

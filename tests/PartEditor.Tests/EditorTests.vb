@@ -223,6 +223,9 @@ Public Class EditorTests
                                                     CType(FormDriver.Member(frm, "tabMain"), TabControl).SelectedTab = FormDriver.Member(frm, "tabBC")
                                                     Dim bc = FormDriver.Member(frm, "ctrBC")
                                                     CType(FormDriver.Member(bc, "chkBC"), CheckBox).Checked = True
+                                                    Fire(bc, "btnShowHelp_Click", Nothing, EventArgs.Empty)
+                                                    Dim help As Form = FormDriver.Member(frm, "frmHelp")
+                                                    Assert.That(help.Visible AndAlso CType(help.Controls(0), PictureBox).Image IsNot Nothing, [Is].True, "help picture")
                                                     CType(FormDriver.Member(bc, "cmbPT1"), ComboBox).SelectedIndex = 2
                                                     Type(FormDriver.Member(bc, "fxgBC"), 1, "strValue", "40", "fxgEditBC_AfterEdit")
                                                     Ok(frm)
@@ -274,12 +277,17 @@ Public Class EditorTests
                                  For Each x In {"xSelectCat", "xSelectVisNav", "xHelp", "xAbout"}
                                      FormDriver.Handler(frm, x)
                                  Next
-                                 frm.DialogResult = DialogResult.Cancel
+                                 Type(FormDriver.Member(frm, "fxgChars"), 1, "strValueVariable", "M16", "fxgEditCharacteristics_AfterEdit")
+                                 Ok(frm)
                              End Sub)
             FormDriver.Handler(pf, "mnuEdit_Click")
             d.Check()
             Assert.That(d.Shown, [Is].EqualTo({"frmMain", "frmCategory", "frmVisNav", "frmAbout"}))
             Assert.That(d.Boxes.Messages, Has.Some.StartsWith("No help is installed"))
+            ' The data base holds the value the editor wrote into the file.
+            Dim vals As DataTable = Nothing
+            DB.Administrative.RunSQLQuery("select strval from prop_vals", vals)
+            Assert.That(vals.Rows.Cast(Of DataRow).Select(Function(r) r(0)), Has.Member("M16"))
             d.Act("frmMain", AddressOf Ok)
             For i = 0 To 1
                 d.Boxes.Expect(FormDriver.Member(pf, "dlgAddPart"), f)
