@@ -71,8 +71,13 @@ Public Class EditorTests
         dir = FormDriver.NewFolder()
         If Not File.Exists(merk) Then
             ownMerk = True
-            File.WriteAllText(merk, "<MerkLng><prp><id_prop>7</id_prop><aGUID>aa11</aGUID><shortcut>#</shortcut><smap_type>10</smap_type><unitclass>7</unitclass></prp>" &
-                "<lng><id_prop>7</id_prop><id_lang>2</id_lang><name>Length</name></lng></MerkLng>")
+            ' The same predefined characteristics as the 015 tests install there.
+            File.WriteAllText(merk, "<MerkLng>" &
+                "<prp><id_prop>7</id_prop><aGUID>aa11</aGUID><shortcut>DIN</shortcut><smap_type>10</smap_type><unitclass>7</unitclass></prp>" &
+                "<prp><id_prop>8</id_prop><aGUID>bb22</aGUID><shortcut>#</shortcut><smap_type>20</smap_type><unitclass>5</unitclass></prp>" &
+                "<lng><id_prop>7</id_prop><id_lang>2</id_lang><name>Length</name></lng>" &
+                "<lng><id_prop>7</id_prop><id_lang>1</id_lang><name>Länge</name></lng>" &
+                "<lng><id_prop>8</id_prop><id_lang>2</id_lang><name>Angle</name></lng></MerkLng>")
         End If
         Settings.StandardFolder = Path.Combine(dir, "std")
         Settings.GenFolder = Path.Combine(dir, "gen")
