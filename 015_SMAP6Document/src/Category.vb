@@ -530,8 +530,9 @@ Public Class Category
             xstrSpec = SI.stream.LH(xlang).strCatSpec.Trim
             If xstrBranch <> "" Then
                 If xstrSpec = "" Then xstrSpec = Base.Utils.GetLastCat(xstrBranch)
-                LangStr.Add("BRANCH@" & CStr(xlang), xstrBranch)
-                LangStr.Add("SPEC@" & CStr(xlang), xstrSpec)
+                ' The stream's texts replace those a category loaded from the data base holds.
+                LangStr("BRANCH@" & CStr(xlang)) = xstrBranch
+                LangStr("SPEC@" & CStr(xlang)) = xstrSpec
                 If xlang = DefLang Then
                     m_Branch = xstrBranch
                     m_Spec = xstrSpec
