@@ -37,9 +37,11 @@ Public Enum PROP_CLASS
     ENUMERAT = 130
     EXPRESS = 140
     [STRING] = 150
-    TEXT = 160
-    MULTI = 170
-    LINK = 180
+    ' The classes of the characteristics a part generated from the data base carries in its stream:
+    ' single values, variables, and intervals (two values).
+    TEXT = 10
+    MULTI = 20
+    LINK = 30
     PRP_VARIANT = 190
     IS_INTERNAL_TYP = 200
     CLASS_SEMANTIC = 210
@@ -71,6 +73,8 @@ Public Enum UNIT_CLASS
     UC_None = 0
     CLASS_NONE = 0
     PLAIN_STRING = 1
+    ' A class of its own (not a length): its values keep no number (015's Category.ReadRestProps).
+    Unit_Long = 2
     BOOL = 3
     NO = 3
     NULL = 4
@@ -81,7 +85,6 @@ Public Enum UNIT_CLASS
     LENGTH = 7
     LENGTH_CLASS = 7
     UC_LengthInch = 7
-    Unit_Long = 7
     MASS = 13
     PRESSURE_CLASS = 18
     PERCENT = 56

@@ -71,7 +71,13 @@ Public Class CadTests
         Assert.That(gen.nStreamType, [Is].EqualTo(SMAPInfo.STREAM_TYPE.SINGLESTREAM))
         Assert.That(gen.ss.strAnyPartName, [Is].EqualTo("M12x50"))
         Assert.That(gen.pm.pds.Lang(0).strName, [Is].EqualTo("Length"))
+        Assert.That(gen.pm.pds.Part(0).numVal, [Is].EqualTo(0.05).Within(0.000001))
+
         Assert.That(New StdDocument(id).StatusID, [Is].EqualTo(STATUS.OK))
+        ' The generated file's own stream names the part it is (as PFCOM's SelectPart by file path reads it).
+        Dim fromStream As StdDocument = StdDocument.GetStdDocFromStream(part.FilePath)
+        Assert.That(DB.DBDoc.Get_DocID_By_GUIDVer(fromStream.GUIDVer), [Is].EqualTo(id))
+
         Dim pm As New PropMan
         CadServer.CADMan.ReadAllProps(pm, part.FilePath, True)
         Assert.That(pm.Custom("L"), [Is].EqualTo("50 mm"))
