@@ -201,8 +201,9 @@ End Enum
 ''' </summary>
 Public Enum STATUS
     NONE = 0
+    ' A registered standard part whose file is not generated yet (PFCOM generates status 0).
+    STD = 0
     OK = 1
-    STD = 2
     VALID = 3
     NOT_AVAILABLE = 4
     OutOfDate = 5

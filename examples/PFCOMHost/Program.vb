@@ -75,10 +75,6 @@ Module Program
         cat.ReadSmapInfo(template, False)
         cat.Catalog = Licensing.LIC_PRODUCTS.LP_PM_ACCESS
         cat.Synchronize()
-        ' The family's sizes are registered as STD; listed as not generated (NONE), GeneratePart makes their files.
-        For Each e As DictionaryEntry In cat
-            DB.DBDoc.UpdateStatus(CType(e.Value, StdDocument).ID, STATUS.NONE)
-        Next
         Return template
     End Function
 End Module

@@ -104,7 +104,6 @@ Public Class PFCOMTests
 
     <Test>
     Public Sub APartIsGeneratedAndKnownAsAStandardPart()
-        DB.DBDoc.UpdateStatus(ids(0), STATUS.NONE) ' listed as not generated
         Dim file = pf.GeneratePart(ids(0), False)
         Assert.That(file.Replace("\", "/"), [Is].EqualTo(Path.Combine(dir, "gen", "Screws", "ISO 4017", "m12x40.par")))
         Assert.That(New StdDocument(ids(0)).StatusID, [Is].EqualTo(STATUS.OK))
