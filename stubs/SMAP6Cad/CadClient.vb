@@ -451,8 +451,8 @@ Namespace SMAP6.Base.Cad
     End Class
 
     Public Class CadServer
-        ''' <summary>The CAD client the documents use.</summary>
         Private Shared m_CADMan As New CADClient
+        ''' <summary>The CAD client the documents use.</summary>
         Public Shared Property CADMan() As CADClient
             Get
                 Return m_CADMan
@@ -460,8 +460,8 @@ Namespace SMAP6.Base.Cad
             Set(ByVal value As CADClient)
                 m_CADMan = value
             End Set
-
         End Property
+
 
         Public Shared Function CadToString(ByVal t As CAD_TYPE) As String
             Return t.ToString
