@@ -109,7 +109,7 @@ namespace AlleVia.Common
     public class PostPoneHandler<T> : BasePostponeHandler
     {
         public delegate void PostponeDelegate(T argument);
-        public delegate void ResumeDelegate(Common.Containers.KeyedBySelfCollection<T> postponedArguments);
+        public delegate void ResumeDelegate(Common.Collections.KeyedBySelfCollection<T> postponedArguments);
         protected PostponeDelegate _postponedMethod;
         protected ResumeDelegate _resumeMethod;
 
@@ -122,14 +122,14 @@ namespace AlleVia.Common
         /// <summary>
         /// Collects distinct arguments while suspended, keyed by the arguments themselves.
         /// </summary>
-        protected Common.Containers.KeyedBySelfCollection<T> pendingArgs = new Common.Containers.KeyedBySelfCollection<T>();
+        protected Common.Collections.KeyedBySelfCollection<T> pendingArgs = new Common.Collections.KeyedBySelfCollection<T>();
         
         protected override void Resume()
         {
             this._resumeMethod(this.pendingArgs);
             // A new collection replaces the old one instead of being cleared. The resume handler
             // may therefore keep the collection it was given.
-            this.pendingArgs = new AlleVia.Common.Containers.KeyedBySelfCollection<T>();
+            this.pendingArgs = new AlleVia.Common.Collections.KeyedBySelfCollection<T>();
         }
 
         public override void Reset()

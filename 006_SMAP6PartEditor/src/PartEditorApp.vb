@@ -107,7 +107,7 @@ Public Class PartEditorApp
                     End If
                     If (pt And PART_TYPE.FRAME_PROFILE) = PART_TYPE.FRAME_PROFILE Then .AddEditControl(frm.ctrFrameDesign)
                 End With
-                If frm.ShowDialog() = Windows.Forms.DialogResult.OK Then
+                If frm.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
                     Edit = rp.Write(strPath)
                 Else
                     rp.OnRejectChanges()

@@ -6,7 +6,7 @@ Imports PS = SMAP6.Document.PipingStream
 Partial Public Class ctrEditPiping
     Implements PartEditor.I_EditControl
 
-    Dim htPartTypes As Collections.Specialized.OrderedDictionary
+    Dim htPartTypes As System.Collections.Specialized.OrderedDictionary
     Public Sub New()
 
         ' This call is required by the Windows Form Designer.
@@ -23,7 +23,7 @@ Partial Public Class ctrEditPiping
         Catch ex As Exception
         End Try
 
-        Dim de As Collections.DictionaryEntry
+        Dim de As System.Collections.DictionaryEntry
         For Each de In htPartTypes
             ' The combo holds the keys. cmbPartType_SelectedIndexChanged maps a key back to the
             ' value stored in the report.

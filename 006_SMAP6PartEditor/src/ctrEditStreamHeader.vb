@@ -421,7 +421,7 @@ Public Overridable Property Report() As EditReport Implements I_EditControl.Repo
             Else
                 ' Below EDIT_SMAP_NOCHAR, changing an existing version must be confirmed.
                 If em < EDIT_MODE.EDIT_SMAP_NOCHAR AndAlso er.ss.SH.strPartVersion.Length > 0 _
-                AndAlso MsgBox(Singleton(Of LRS).Instance("peConfirmVersionChange", "#<peConfirmVersionChange>"), MsgBoxStyle.YesNo Or MsgBoxStyle.Exclamation, LogMan.strApp) <> Windows.Forms.DialogResult.Yes Then
+                AndAlso MsgBox(Singleton(Of LRS).Instance("peConfirmVersionChange", "#<peConfirmVersionChange>"), MsgBoxStyle.YesNo Or MsgBoxStyle.Exclamation, LogMan.strApp) <> System.Windows.Forms.DialogResult.Yes Then
                     txtVersion.Text = er.ss.SH.strPartVersion
                     Exit Sub
                 End If
@@ -505,7 +505,7 @@ Public Overridable Property Report() As EditReport Implements I_EditControl.Repo
                 ' The target is StandardFolder\Previews2\<code>_1.dxf. For example, code AB12
                 ' gives AB12_1.dxf.
                 sTargetPath = FileServer.BuildPath(sTargetPath, Me.txtPreviewCode.Text & "_1.dxf")
-                If FileServer.FileExists(sTargetPath) AndAlso MsgBox(Singleton(Of LRS).Instance("pePreviewOverwrite", "#<pePreviewOverwrite>"), MsgBoxStyle.YesNo Or MsgBoxStyle.Question, LogMan.strApp) <> Windows.Forms.DialogResult.Yes Then
+                If FileServer.FileExists(sTargetPath) AndAlso MsgBox(Singleton(Of LRS).Instance("pePreviewOverwrite", "#<pePreviewOverwrite>"), MsgBoxStyle.YesNo Or MsgBoxStyle.Question, LogMan.strApp) <> System.Windows.Forms.DialogResult.Yes Then
                     Exit Sub
                 End If
                 FileServer.Copy(d.FileName, sTargetPath, True)

@@ -222,7 +222,7 @@ Friend Class frmCategory
                     ' list, and only when a part type is known.
                     If (er.pm.nPropSum < 1) And (er.PartType.Length > 0) Then
                         'load chars
-                        Dim cs As Collections.Specialized.StringCollection = StdCodeHelper.GetChars(er.PartType)
+                        Dim cs As System.Collections.Specialized.StringCollection = StdCodeHelper.GetChars(er.PartType)
                         For Each strProp As String In cs
                             Dim ip As I_SMAPProperty = DefCharSet.GetProp(strProp)
                             er.pm.Add(ip)

@@ -1,7 +1,7 @@
 using System.Collections.Generic;
 using System.Collections.ObjectModel;
 
-namespace AlleVia.Common.Containers
+namespace AlleVia.Common.Collections
 {
     /// <summary>
     /// Keeps one item per key and counts how many times that key was added. Adding an existing key

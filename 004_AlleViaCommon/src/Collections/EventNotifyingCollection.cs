@@ -2,7 +2,7 @@ using System;
 using System.Collections.Generic;
 using System.Threading;
 
-namespace AlleVia.Common.Containers
+namespace AlleVia.Common.Collections
 {
     [Obsolete("Use System.Collections.ObjectModel.ObservableCollection instead.")]
     public class EventNotifyingCollection<T> : System.Collections.ObjectModel.Collection<T>

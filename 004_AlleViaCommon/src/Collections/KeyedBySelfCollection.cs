@@ -3,7 +3,7 @@ using System.Collections.Generic;
 using System.Collections.ObjectModel;
 using System.Linq;
 
-namespace AlleVia.Common.Containers
+namespace AlleVia.Common.Collections
 {
     /// <summary>
     /// KeyedBySelfCollection represents a collection, that can be accessed in a hash-map manner.

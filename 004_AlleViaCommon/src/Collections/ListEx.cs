@@ -1,7 +1,7 @@
 using System;
 using System.Collections.Generic;
 
-namespace AlleVia.Common.Containers
+namespace AlleVia.Common.Collections
 {
 	///<summary>
 	/// Represents a strongly typed list of objects that can be accessed by index. Provides methods to search, sort, and manipulate lists.

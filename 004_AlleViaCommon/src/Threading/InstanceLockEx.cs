@@ -3,7 +3,7 @@ using System.Runtime.InteropServices;
 using System.IO.MemoryMappedFiles;
 using System.Threading;
 
-using AlleVia.Common.Win32;
+using AlleVia.Common.Windows;
 
 namespace AlleVia.Common.Threading
 {

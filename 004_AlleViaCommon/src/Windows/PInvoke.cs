@@ -1,7 +1,7 @@
 using System;
 using System.Runtime.InteropServices;
 
-namespace AlleVia.Common.Win32
+namespace AlleVia.Common.Windows
 {
     /// <summary>
     /// Windows API calls the library makes (user32).
