@@ -83,6 +83,11 @@ namespace AlleViaCommon.Tests
             new TestSettingsProvider { RootFolder = _dir }.SetPropertyValues(new SettingsContext(), values);
             var read = new TestSettingsProvider { RootFolder = _dir }.GetPropertyValues(new SettingsContext(), new SettingsPropertyCollection { recent });
             CollectionAssert.AreEqual(new[] { "a.xml", "b.xml" }, (StringCollection)read["Recent"].PropertyValue);
+
+            values["Recent"].PropertyValue = new StringCollection { "c.xml" };
+            new TestSettingsProvider { RootFolder = _dir }.SetPropertyValues(new SettingsContext(), values);
+            read = new TestSettingsProvider { RootFolder = _dir }.GetPropertyValues(new SettingsContext(), new SettingsPropertyCollection { recent });
+            CollectionAssert.AreEqual(new[] { "c.xml" }, (StringCollection)read["Recent"].PropertyValue);
         }
 
         [Test]

@@ -308,7 +308,7 @@ namespace AlleVia.Common.Persistence
 				else
 				{
 					//placed code in here to clean up the string left by the XmlSerializer
-					node.InnerXml =
+					node.FirstChild.InnerXml =
 						setProp.SerializedValue.ToString().Replace(@"<?xml version=""1.0"" encoding=""utf-16""?>", "");
 
 				}
