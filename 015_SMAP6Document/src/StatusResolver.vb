@@ -74,12 +74,12 @@ Public Class StatusResolver
     Private Shared lrStStr() As String = { _
         "strStatus0", _
         "strStatus1", _
-        "", _
-        "", _
-        "", _
+        "strStatusInvisible", "strStatusOutOfDate", "strStatusOld", "strStatusAdded", "strStatusReservedByMe", _
+        "strStatusPending", "strStatusCollectionPending", "strStatusApproved", "strStatusFinal", "strStatusNA", _
+        "strStatusInitial", "strStatusInDocSys", "strStatusEngineering", "strStatusFileNotFound", _
+        "strStatusInNative", "strStatusOutNative", "strStatusInExtern", "strStatusOutOrdered", _
         "strStatusUnknown", _
-        "strStatusInvisible", _
-        "", "", "strStatusNotExists" _
+        "strStatusReviewed", "strStatusReviewInitial", "strStatusUndefined", "strStatusNotExists", "strStatusNotSet" _
     }
 
     Private Shared bInitOK As Boolean
@@ -91,7 +91,7 @@ Public Class StatusResolver
         sta = CType(System.Enum.GetValues(GetType(SMAP6.Base.STATUS)), STATUS())
         For i As Integer = 0 To sta.Length - 1
             ' NONE takes no slot in lrStStr. It is answered from lrsNone instead.
-            If sta(i) <> STATUS.NONE Then
+            If sta(i) <> STATUS.NONE AndAlso Not StatusStr.Contains(CStr(CInt(sta(i)))) Then
                 StatusStr.Add(CStr(CInt(sta(i))), New StatusML(j))
                 j += 1
             End If

@@ -230,6 +230,9 @@ Public Enum STATUS
     Review_Initial = 46
     UNDEFINED = 47
     NOTEXISTS = 60
+    ' No status yet: a new document, or a user document without its status property (Document.New,
+    ' UserDocument.ResolveCustProps set -1).
+    NOT_SET = -1
 End Enum
 
 Public Enum ADVANCED_STATUS

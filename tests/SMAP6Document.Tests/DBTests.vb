@@ -139,13 +139,44 @@ Public Class DataBaseJobTests
             d.Synchronize()
             revs.Add(d.FilePath)
         Next
-        ' (UserDocument, the caller of these, cannot be built yet: StatusResolver fails on the STATUS values.)
         Dim latest As New DBDocument
         DB.DBDoc.rvGetLatestRevisionORIG("DRW1", latest)
         Assert.That(latest.FilePath, [Is].EqualTo(revs(1)))
         Dim all As New DBDocArray
         DB.DBDoc.rvGetAllRevVerbyORIG("DRW1", all)
         Assert.That(all.Count, [Is].EqualTo(2))
+    End Sub
+
+    ''' <summary>The status of a user document is kept as its text in the custom property Status, and read back from it.</summary>
+    <Test>
+    Public Sub UserDocumentIsReadBackWithItsStatusThroughItsText()
+        Dim f As String = Path.Combine(dir, "U100.par")
+        Using s As FileStream = File.Create(f)
+            Call New NPOI.POIFS.FileSystem.POIFSFileSystem().WriteFileSystem(s)
+        End Using
+        Dim u As New UserDocument(f), st As STATUS = CType(STATUS.IsReviewed + 2, STATUS)
+        u.File_ReadProps()
+        u.StatusID = st
+        u.File_WriteProps()
+        u.Synchronize()
+        Dim back As New UserDocument(f)
+        back.File_ReadProps()
+        Assert.That(New Object() {back.StatusID, back.Properties.Custom("Status")}, [Is].EqualTo(New Object() {st, "Reviewed 3"}))
+        Dim stored As New UserDocument(f)
+        stored.DB_ReadAll()
+        Assert.That(New Object() {stored.ID, stored.StatusID}, [Is].EqualTo(New Object() {u.ID, st}))
+    End Sub
+
+    <Test>
+    Public Sub TableReportShowsTheStatusText()
+        Dim a As New DBDocArray
+        a.Add(Stored("R100.par"))
+        Using r As New TableReport
+            r.DAfilter.Add(DOCATTRIB.STATUSID)
+            r.DataSource = a
+            Assert.That(r.Data.Columns("DOC_STATUSID").Caption, [Is].EqualTo("Status"))
+            Assert.That(r.Data.Rows(0)("DOC_STATUSID"), [Is].EqualTo("Undefined"))
+        End Using
     End Sub
 
     <Test>
