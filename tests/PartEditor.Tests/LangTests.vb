@@ -8,4 +8,12 @@ Public Class LangTests
             Assert.That(d.Messages, Has.Some.StartsWith("The file does not exist:" & vbNewLine))
         End Using
     End Sub
+
+    ''' <summary>The refusal of a reserved custom property name (the part editor's, through its log) is the exception's English text, not its class name.</summary>
+    <Test>
+    Public Sub ReservedNameRefusalIsEnglish()
+        Dim log As New MemoryLogMan
+        Assert.That(PropMan.CheckCustomName("Organizer", log), [Is].False)
+        Assert.That(log.ToString, [Is].EqualTo("This name is reserved and cannot be used for a custom property [Organizer]"))
+    End Sub
 End Class
