@@ -12,14 +12,27 @@ Partial Class PFForm
         mnuPart.DropDownItems.Insert(2, mnuAddCustom)
     End Sub
 
+    ''' <summary>
+    ''' Runs the editor, then gives the window its log back: the editor leaves its own log in
+    ''' SharedLogBase.lm, or a silent one once it has assigned GUIDs.
+    ''' </summary>
+    Private Function RunEditor(Of T)(ByVal edit As Func(Of PartEditorApp, T)) As T
+        Dim lmWindow As LogMan = SharedLogBase.lm
+        Try
+            Using pe As New PartEditorApp(PFCore.License)
+                Return edit(pe)
+            End Using
+        Finally
+            SharedLogBase.lm = lmWindow
+        End Try
+    End Function
+
     ''' <summary>A part the editor changed is listed anew.</summary>
     Private Sub mnuEdit_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuEdit.Click
         Dim doc As DBDocument = SelectedDocument
         If doc Is Nothing Then Return
         Try
-            Using pe As New PartEditorApp(PFCore.License)
-                If pe.Edit(doc) > 0 Then btnAll_Click(sender, e)
-            End Using
+            If RunEditor(Function(pe) pe.Edit(doc)) > 0 Then btnAll_Click(sender, e)
         Catch ex As Exception
             SharedLogBase.Log(ex)
         End Try
@@ -29,9 +42,7 @@ Partial Class PFForm
         If dlgAddPart.ShowDialog(Me) <> DialogResult.OK Then Return
         Dim strPath As String = dlgAddPart.FileName
         Try
-            Using pe As New PartEditorApp(PFCore.License)
-                If pe.AddSinglePart(strPath) Then SharedLogBase.Log(strPath, MsgBoxStyle.Information)
-            End Using
+            If RunEditor(Function(pe) pe.AddSinglePart(strPath)) Then SharedLogBase.Log(strPath, MsgBoxStyle.Information)
         Catch ex As Exception
             SharedLogBase.Log(ex)
         End Try

@@ -64,7 +64,8 @@ End Class
 Public Class EditorTests
     Private dir As String
     Private ReadOnly merk As String = Path.Combine(Application.StartupPath, "merklng.xml")
-    Private ownMerk As Boolean
+    Private ReadOnly piping As String = Path.Combine(Application.StartupPath, "PipingTemplate.xml")
+    Private ownMerk, ownPiping As Boolean
 
     <OneTimeSetUp>
     Public Sub Install()
@@ -79,6 +80,10 @@ Public Class EditorTests
                 "<lng><id_prop>7</id_prop><id_lang>1</id_lang><name>Länge</name></lng>" &
                 "<lng><id_prop>8</id_prop><id_lang>2</id_lang><name>Angle</name></lng></MerkLng>")
         End If
+        ' The piping template that 006 ships beside every program, beside the runner (the program here).
+        Dim shipped = Path.Combine(Path.GetDirectoryName(GetType(EditorTests).Assembly.Location), "PipingTemplate.xml")
+        ownPiping = Not File.Exists(piping) AndAlso File.Exists(shipped)
+        If ownPiping Then File.Copy(shipped, piping)
         Settings.StandardFolder = Path.Combine(dir, "std")
         Settings.GenFolder = Path.Combine(dir, "gen")
         Directory.CreateDirectory(Path.Combine(Settings.StandardFolder, "VisNav"))
@@ -91,6 +96,7 @@ Public Class EditorTests
     <OneTimeTearDown>
     Public Sub Remove()
         If ownMerk Then File.Delete(merk)
+        If ownPiping Then File.Delete(piping)
     End Sub
 
     ''' <summary>A part file (an empty compound file) with a SMAP stream: one part with the characteristic Thread M12; with bPiping one pair of connection points.</summary>
@@ -163,6 +169,17 @@ Public Class EditorTests
                                                                Ok(frm)
                                                            End Sub), [Is].EqualTo(EDIT_RESULT.VAL_CHANGE))
         Assert.That(Read(f).pm.pds.Part(0).strVal, [Is].EqualTo("M16"))
+    End Sub
+
+    <Test>
+    Public Sub FilePropertyGridShowsTheCaptionsOfItsVisibleColumns()
+        Dim captions As String() = Nothing
+        Edit(NewPart(), EDIT_MODE.EDIT_ALL, Sub(frm)
+                                                Dim g As C1FlexGrid = FormDriver.Member(frm, "fxgFileProps")
+                                                captions = g.Cols.Cast(Of Column).Where(Function(c) c.Visible).Select(Function(c) c.Caption).ToArray()
+                                                frm.DialogResult = DialogResult.Cancel
+                                            End Sub)
+        Assert.That(captions, [Is].EqualTo({"Name", "Value"}))
     End Sub
 
     <Test>
@@ -257,6 +274,20 @@ Public Class EditorTests
                     [Is].EqualTo({"INPUT_POINT_1", "OUTPUT_POINT_1", "INPUT_POINT_2", "OUTPUT_POINT_2"}))
     End Sub
 
+    <Test>
+    Public Sub PipingIsAddedToAPartWithoutIt()
+        Dim f = NewPart()
+        Assert.That(Edit(f, EDIT_MODE.EDIT_ALL, Sub(frm)
+                                                    CType(FormDriver.Member(frm, "tabMain"), TabControl).SelectedTab = FormDriver.Member(frm, "tabPiping")
+                                                    CType(FormDriver.Member(FormDriver.Member(frm, "ctrPiping"), "chkPiping"), CheckBox).Checked = True
+                                                    Ok(frm)
+                                                End Sub), [Is].EqualTo(EDIT_RESULT.NEW_CAT))
+        Dim pip As New PipingStream
+        pip.Read(f)
+        Assert.That(pip.pps.CS.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("strName"))), [Is].EqualTo({"INPUT_POINT_1", "OUTPUT_POINT_1"}))
+        Assert.That(pip.pps.Attr.FindBystrAttr("CD").nUnit, [Is].EqualTo(CInt(UNIT.MILLIMETER)))
+    End Sub
+
     ''' <summary>The PartFinder window (behind its licence gate) opens the editor on the chosen part, whose menu opens each dialog, and adds custom parts.</summary>
     <Test>
     Public Sub PartFinderEditsTheChosenPartAndAddsCustomParts()
@@ -272,6 +303,9 @@ Public Class EditorTests
         cat.Add(doc)
         cat.Synchronize()
         Dim cancel = CType(Sub(x As Form) x.DialogResult = DialogResult.Cancel, Action(Of Form))
+        ' The window's messages show in boxes, as PartFinder's start (Utils.CommonInit) gives it.
+        SharedLogBase.lm = New MessageLogMan(False)
+        Dim confirmed As List(Of String)
         Using pf As New PFForm With {.ActionControl = New ActionCAD()},
               d As New Driver("frmCategory", cancel, "frmVisNav", cancel, "frmAbout", cancel)
             pf.Show()
@@ -299,9 +333,12 @@ Public Class EditorTests
                 FormDriver.Handler(pf, "mnuAddCustom_Click")
             Next
             d.Check()
+            confirmed = d.Boxes.Messages
         End Using
         Dim name = Path.GetFileNameWithoutExtension(f)
-        Assert.That(Directory.GetFiles(Path.Combine(Settings.GenFolder, "Custom_parts")).Select(Function(p) Path.GetFileName(p)),
-                    [Is].EquivalentTo({name & ".par", name & "_1.par"}))
+        Dim stored = Directory.GetFiles(Path.Combine(Settings.GenFolder, "Custom_parts"))
+        Assert.That(stored.Select(Function(p) Path.GetFileName(p)), [Is].EquivalentTo({name & ".par", name & "_1.par"}))
+        ' Each stored copy is confirmed after the editor's OK.
+        Assert.That(confirmed, [Is].SupersetOf(stored))
     End Sub
 End Class
