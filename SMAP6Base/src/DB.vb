@@ -11,10 +11,10 @@ Namespace DB
             DB_REMOTE_SHARED = 4
         End Enum
 
-        ''' <summary>The property ids up to this one belong to the standard set (file, CAD and virtual properties).</summary>
+        ''' <summary>The property ids up to this one belong to the standard set (file, CAD and virtual properties, then SW_ID and CAD_ID).</summary>
         Friend Shared ReadOnly Property StdLastID() As Integer
             Get
-                Return Utils.__VIRTstart() + 6
+                Return FILE_ID.CAD_ID
             End Get
         End Property
 
@@ -1128,6 +1128,13 @@ Public Class DBCreator
                         Dim p As I_Property = CType(de.Value, I_Property)
                         DB.Executive.Exec(c, "INSERT OR REPLACE INTO properties (id_prop, aGUID, smap_type, unitclass) VALUES (?, ?, ?, ?)", p.ID, p.GUIDProp, p.SmapType, p.UnitClass)
                         DB.DBProp.WriteNames(c, p)
+                    Next
+                    ' The file properties that generation writes besides the program's standard set.
+                    For Each fid As FILE_ID In {FILE_ID.SW_ID, FILE_ID.CAD_ID}
+                        DB.Executive.Exec(c, "INSERT INTO properties (id_prop, smap_type) VALUES (?, ?)", fid, PROP_CLASS.FILE)
+                        For Each l As Language In LRS.Languages
+                            DB.Executive.Exec(c, "INSERT INTO lngprop (id_prop, id_lang, name) VALUES (?, ?, ?)", fid, l, Utils.GetMulStr(fid.ToString, l))
+                        Next
                     Next
                 End If
                 For Each l As Language In LRS.Languages

@@ -271,7 +271,10 @@ Public Enum DOCATTRIB
     DOC_EXT = 17
 End Enum
 
-''' <summary>Standard file properties; 1 to 8 are the ones every document has.</summary>
+''' <summary>
+''' Standard file properties; 1 to 8 are the ones every document has. SW_ID (the user) and CAD_ID (the
+''' CAD system's company), which generation writes, follow the CAD (9 to 12) and virtual (13 to 18) ids.
+''' </summary>
 Public Enum FILE_ID
     FILENAME = 1
     FILENAMEEXT = 2
@@ -281,8 +284,8 @@ Public Enum FILE_ID
     FILEDT = 6
     FILEMASS = 7
     TEMPLATENAME = 8
-    SW_ID = 9
-    CAD_ID = 10
+    SW_ID = 19
+    CAD_ID = 20
 End Enum
 
 ''' <summary>CAD properties; every document has 1 to 4 (item id, revision, name, section).</summary>

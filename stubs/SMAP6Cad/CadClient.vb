@@ -297,7 +297,7 @@ Namespace SMAP6.Base.Cad
         Private Function Places() As Dictionary(Of Integer, String())
             Dim p As New Dictionary(Of Integer, String())
             p(FILE_ID.TEMPLATENAME) = {"SummaryInformation", "Template"}
-            For Each f As FILE_ID In {FILE_ID.FILESHORTNAME, FILE_ID.FILEDN, FILE_ID.FILEDT, FILE_ID.FILEMASS}
+            For Each f As FILE_ID In {FILE_ID.FILESHORTNAME, FILE_ID.FILEDN, FILE_ID.FILEDT, FILE_ID.FILEMASS, FILE_ID.SW_ID, FILE_ID.CAD_ID}
                 p(f) = {"ExtendedSummaryInformation", f.ToString}
             Next
             Dim cad()() As String = {New String() {"ProjectInformation", "Document Number"}, New String() {"ProjectInformation", "Revision Number"},

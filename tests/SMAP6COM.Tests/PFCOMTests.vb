@@ -113,6 +113,23 @@ Public Class PFCOMTests
     End Sub
 
     <Test>
+    Public Sub AGeneratedPartGetsItsCadItemIdOnceSet()
+        Dim file = pf.GeneratePart(ids(0), False)
+        Dim item As String = "", rev As String = "", name As String = ""
+        Assert.That({pf.GetTeamCenterID(file, item, rev, name), item, rev}, [Is].EqualTo(New Object() {PFCOM.TC_RESULT.NO_TC_ID, "", ""}))
+        ' Generation keeps the user as a standard property of the file, which the data base names.
+        Dim pm As New PropMan
+        Cad.CadServer.CADMan.ReadAllProps(pm, file, True)
+        Assert.That({pm.GetPropDef(FILE_ID.SW_ID).Name, pm(FILE_ID.SW_ID).StrVal}, [Is].EqualTo({"User", SystemInformation.UserName}))
+        ' The CAD user gives the part its item id, revision and name.
+        pm.Cad(CAD_ID.ITEM) = "4711"
+        pm.Cad(CAD_ID.ITEMREV) = "A"
+        pm.Cad(CAD_ID.ITEMTITLE) = "Hex screw"
+        Cad.CadServer.CADMan.WriteAllProps(file, pm, True, True)
+        Assert.That({pf.GetTeamCenterID(file, item, rev, name), item, rev, name}, [Is].EqualTo(New Object() {PFCOM.TC_RESULT.FOUND, "4711", "A", "Hex screw"}))
+    End Sub
+
+    <Test>
     Public Sub TheCatalogueLicenceIsRefused()
         Assert.That(pf.GetLicense(ids(0)), [Is].EqualTo(PFCOM.LICENSE_RESULT.LIC_ERROR_PL))
     End Sub
