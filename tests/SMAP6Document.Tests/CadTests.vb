@@ -40,23 +40,7 @@ Public Class CadTests
         DBCache.UseDB = True
         Settings.StandardFolder = Path.Combine(dir, "std")
         Settings.GenFolder = Path.Combine(dir, "gen")
-        ' Made with the stream library's package: it cannot read an empty compound file that NPOI wrote.
-        Dim template As String = Path.Combine(Settings.StandardFolder, "Screws", "ISO 4017", "iso4017.par")
-        Directory.CreateDirectory(Path.GetDirectoryName(template))
-        OpenMcdf.RootStorage.Create(template, OpenMcdf.Version.V3, OpenMcdf.StorageModeFlags.None).Dispose()
-        Dim si As New SMAPInfo(SMAPInfo.STREAM_TYPE.MULTISTREAM)
-        si.stream.SH.strPartVersion = "1.0"
-        si.ids.LangInfo.AddLangInfoRow(Language.English, "Screws\ISO 4017", "ISO 4017")
-        si.pm.pds.Type.AddTypeRow(0, UNIT_CLASS.LENGTH, UNIT.MILLIMETER, "", "L", Guid.NewGuid.ToString("N"), 1, 1, 0, "")
-        si.pm.pds.Lang.AddLangRow(0, Language.English, "Length")
-        si.gs = New GenStream
-        For i = 0 To 1
-            si.ids.PartInfo.AddPartInfoRow(i, 1, Guid.NewGuid.ToString("N"))
-            si.ids.PartLangInfo.AddPartLangInfoRow(i, Language.English, "M12x" & (40 + 10 * i), "m12x" & (40 + 10 * i) & ".par", "")
-            si.pm.pds.Part.AddPartRow(0, i, 0.04 + 0.01 * i, "", 1, False)
-            si.gs.gds.Vars.Rows.Add(i, "L", 40 + 10 * i, "mm")
-        Next
-        si.Write(template, False, True)
+        Dim template As String = ScrewFamily.WriteTemplate()
         Dim cat As New Category
         Assert.That(cat.ReadSmapInfo(template, False), [Is].True)
         cat.Synchronize()
