@@ -497,9 +497,9 @@ namespace AlleVia.Common.Actions
         {
             if (Act.ExecuteHandlers != null)
             {
-                EventHandler ev = Act.ExecuteHandlers.GetInvocationList()[0] as EventHandler;
                 if (_ActCompDict.ContainsKey(Act) && _ActCompDict[Act].Contains(ic))
-                    _setEventMethod(ic, Act, ev, false);
+                    foreach (Delegate d in Act.ExecuteHandlers.GetInvocationList())
+                        _setEventMethod(ic, Act, d as EventHandler, false);
             }
         }
         
