@@ -2,6 +2,7 @@ using System;
 using System.Collections.Generic;
 using System.IO;
 using System.Net;
+using System.Text.RegularExpressions;
 
 namespace AlleVia.Common.Archive
 {
@@ -89,7 +90,11 @@ namespace AlleVia.Common.Archive
                         {
                             while (!reader.EndOfStream)
                             {
-                                l.Add(reader.ReadLine());
+                                string line = reader.ReadLine();
+                                if (Matches(line, filters))
+                                {
+                                    l.Add(line);
+                                }
                             }
                         }
                     }
@@ -100,6 +105,27 @@ namespace AlleVia.Common.Archive
             }
 
             return l.ToArray();
+        }
+
+        private static bool Matches(string name, IEnumerable<string> filters)
+        {
+            if (filters == null)
+            {
+                return true;
+            }
+
+            bool any = false;
+            foreach (string f in filters)
+            {
+                any = true;
+                string pattern = "^" + Regex.Escape(f).Replace("\\*", ".*").Replace("\\?", ".") + "$";
+                if (Regex.IsMatch(name, pattern, RegexOptions.IgnoreCase))
+                {
+                    return true;
+                }
+            }
+
+            return !any;
         }
 
         public string Name
