@@ -34,6 +34,10 @@ namespace AlleVia.Common.Asynchronous
                 {
                     this.workFunction.ComputerResult();
                 }
+                catch (Exception)
+                {
+                    // Result keeps the default of TResult.
+                }
                 finally
                 {
                     // Completion is signalled even if the function throws, so a waiter in
