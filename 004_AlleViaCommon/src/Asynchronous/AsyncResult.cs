@@ -81,11 +81,12 @@ namespace AlleVia.Common.Asynchronous
         {
             // Signalled before the callback runs, so the callback can call EndOperation without
             // blocking.
+            AsyncCallback callback = asyncCallback;
             manualResetEvent.Set();
-            if (asyncCallback != null)
+            if (callback != null)
             {
                 // Runs on the thread that called OnCompleted.
-                asyncCallback(this);
+                callback(this);
             }
         }
 
@@ -228,10 +229,14 @@ namespace AlleVia.Common.Asynchronous
                 {
                     this.workFunction.ComputerResult();
                 }
+                catch (Exception)
+                {
+                    // Result keeps the default of TResult.
+                }
                 finally
                 {
-                    // In finally so waiters are released even when the work throws; the exception
-                    // then continues on the pool thread and Result stays at its default.
+                    // In finally so waiters are released even when the work throws; Result then
+                    // stays at its default.
                     OnCompleted();
                 }
             }
