@@ -46,12 +46,13 @@ namespace AlleVia.Common.Collections
 
         protected override void SetItem(int index, TItem item)
         {
-            // Replacing an item moves one count from the old key to the new one. The slot is
-            // always overwritten, even if the old key still has a count left or the new key was
-            // already present.
-            DecrementCounter(GetKeyForItem(this[index]));
-            base.SetItem(index, item);
-            IncrementCounter(GetKeyForItem(item));
+            // Replacing an item moves one count from the old key to the new one. The old item stays
+            // while its key still has a count left, and the new item is stored only if its key is new.
+            bool removeOld = DecrementCounter(GetKeyForItem(this[index]));
+            bool addNew = IncrementCounter(GetKeyForItem(item));
+            if (removeOld && addNew) base.SetItem(index, item);
+            else if (removeOld) base.RemoveItem(index);
+            else if (addNew) base.InsertItem(index, item);
         }
 
         protected virtual bool IncrementCounter(TKey key)
