@@ -78,6 +78,8 @@ namespace AlleVia.Common.Collections
             // Equals.
             List<T> todo = new List<T>(items);
             todo.Sort();
+            for (int j = todo.Count - 1; j > 0; j--)
+                if (Comparer<T>.Default.Compare(todo[j - 1], todo[j]) == 0) todo.RemoveAt(j);
             for (int i = 0; i < Count; i++)
             {
                 int index = todo.BinarySearch(this[i]);
