@@ -32,6 +32,8 @@ namespace AlleVia.Common
         /// Load before indexing it.
         /// </summary>
         private static Dictionary<CommonNamedColor, CommonColor> _dict=null;
+        private static readonly object _loadLock=new object();
+        private static volatile bool _loaded=false;
         #region constructors
         /// <summary>
         /// Constructor with color channel values
@@ -416,14 +418,17 @@ namespace AlleVia.Common
         }
 
         /// <summary>
-        /// Lazy and unlocked: concurrent first callers may each build a dictionary, and one may
-        /// index _dict while another is filling it.
+        /// Lazy and locked: the first caller builds the dictionary, and others wait until it is
+        /// completely filled.
         /// </summary>
         private static void Load()
         {
         	// Once built, the table is reused; the returned Colors dictionary is the shared
         	// instance, so edits by callers change every later lookup.
-        	if (_dict!=null) return;
+        	if (_loaded) return;
+        	lock (_loadLock)
+        	{
+        	if (_loaded) return;
         	_dict=new Dictionary<CommonNamedColor,CommonColor>();
         	// Invalid keeps alpha 1 but NaN colour channels; IsNaN relies on that.
         	_dict.Add(CommonNamedColor.Invalid,new CommonColor(float.NaN,float.NaN,float.NaN,1));
@@ -467,6 +472,8 @@ namespace AlleVia.Common
             _dict.Add(CommonNamedColor.PaleBlue , FromRGB255  ( 153 , 204 , 255));
             _dict.Add(CommonNamedColor.Lavender , FromRGB255  ( 204 , 153 , 255));
             _dict.Add(CommonNamedColor.White , FromRGB255  ( 255 , 255 , 255));
+            _loaded=true;
+        	}
         }
 		/// <summary>
 		/// Custom binary deserialization
