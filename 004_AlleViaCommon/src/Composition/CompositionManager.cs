@@ -96,6 +96,7 @@ namespace AlleVia.Common.Composition
         public void Compose()
         {
             this.container.Compose(this.batch);
+            this.batch = new CompositionBatch();
         }
 
         /// <summary>
