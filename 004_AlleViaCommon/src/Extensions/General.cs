@@ -100,9 +100,10 @@ namespace AlleVia.Common.Extensions
 
 			try
 			{
-				object res = Convert.ChangeType( value, conversionType, System.Globalization.CultureInfo.InvariantCulture );
+				Type targetType = Nullable.GetUnderlyingType( conversionType ) ?? conversionType;
+				object res = targetType.IsEnum ? Enum.Parse( targetType, value ) : Convert.ChangeType( value, targetType, System.Globalization.CultureInfo.InvariantCulture );
 				// DateTime results are normalised to UTC.
-				if ( conversionType == typeof( DateTime ) )
+				if ( targetType == typeof( DateTime ) )
 					res = ( (DateTime) res ).ToUniversalTime();
 
 				return res;
@@ -143,15 +144,14 @@ namespace AlleVia.Common.Extensions
 
 		public static void ThrowIfDefault( this object inputObject )
 		{
-			// This uses reference comparison on boxed values, so the result depends on what
-			// GetDefaultValue returns.
-			if ( inputObject == inputObject.GetType().GetDefaultValue() )
+			// This compares values, so boxed defaults of value types are detected; null counts as default.
+			if ( inputObject == null || object.Equals( inputObject, inputObject.GetType().GetDefaultValue() ) )
 				throw new ArgumentException( "Parameter cannot have default value." );
 		}
 
 		public static void ThrowIfDefault( this object inputObject, string objectName )
 		{
-			if ( inputObject == inputObject.GetType().GetDefaultValue() )
+			if ( inputObject == null || object.Equals( inputObject, inputObject.GetType().GetDefaultValue() ) )
 				throw new ArgumentException( "Parameter cannot have default value.", objectName );
 		}
 
