@@ -50,8 +50,8 @@ namespace AlleVia.Common
             public IntPtr ExceptionRecord;
             public IntPtr ExceptionAddress;
             public UInt32 NumberParameters;
-            [MarshalAs(UnmanagedType.ByValArray, SizeConst = 15, ArraySubType = UnmanagedType.U4)]
-            public UInt32[] ExceptionInformation;
+            [MarshalAs(UnmanagedType.ByValArray, SizeConst = 15, ArraySubType = UnmanagedType.SysInt)]
+            public IntPtr[] ExceptionInformation;
         }
         #endregion
         #endregion
@@ -166,14 +166,14 @@ namespace AlleVia.Common
                         // For access violations, element 0 is the operation: 0 read, 1 write, 8
                         // DEP. Element 1 is the inaccessible address. Other values keep
                         // "<unknown>".
-                        switch (record.ExceptionInformation[0])
+                        switch (record.ExceptionInformation[0].ToInt64())
                         {
                             case 0: operation = "Reading from inaccessible address."; break;
                             case 1: operation = "Writting at inaccessible address."; break;
                             case 8: operation = "Data execution prevention (DEP) violation."; break;
                         }
                         ex.Data.Add("Operation", operation);
-                        ex.Data.Add("Operation address", String.Format("0x{0:X}", record.ExceptionInformation[1]));
+                        ex.Data.Add("Operation address", String.Format("0x{0:X}", record.ExceptionInformation[1].ToInt64()));
                     }
                 }
             }
