@@ -143,8 +143,9 @@ namespace AlleVia.Common.LangResImpl
                 {
                     writer = XmlWriter.Create(fileName, wrsets);
                 }
-                catch (Exception)
+                catch (Exception e)
                 {
+                    Log.Write(e);
                     continue;
                 }
                 
