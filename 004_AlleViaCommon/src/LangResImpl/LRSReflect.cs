@@ -24,7 +24,7 @@ namespace AlleVia.Common.LangResImpl
 
         #region Converters
         private readonly static Converter<Type, string> CONV_TYPE_NAME = (t) => t.FullName;
-        private readonly static Converter<object, string> CONV_STRING = obj => obj.ToString();
+        private readonly static Converter<object, string> CONV_STRING = obj => (obj == null) ? String.Empty : obj.ToString();
         #endregion
         #endregion
 
@@ -226,6 +226,12 @@ namespace AlleVia.Common.LangResImpl
                 // The object reached so far becomes the owner of the next property, and its value
                 // replaces ValueObject.
                 ri.PropObject = ri.ValueObject;
+                if (ri.PropObject == null)
+                {
+                    LogWarn("Cannot get the property value - the owning object is null.", defItem, ri);
+                    properties.RemoveAt(i);
+                    continue;
+                }
                 string err;
                 // Write access is demanded only when this is the final segment and a value will be
                 // set.
@@ -280,7 +286,9 @@ namespace AlleVia.Common.LangResImpl
         {
             // An empty index needs positional access, so IList is required here. ProcessIndex
             // needs only IEnumerable.
-            if (ri.ValueObject.GetType().GetInterface(typeof(System.Collections.IList).FullName) == null)
+            if (ri.ValueObject == null)
+                LogWarn("Property cannot be indexed because its value is null.", defItem, ri);
+            else if (ri.ValueObject.GetType().GetInterface(typeof(System.Collections.IList).FullName) == null)
                 LogWarn("Property cannot be indexed because it doesn't implement IList interface.", defItem, ri);
             else
             {
@@ -325,7 +333,9 @@ namespace AlleVia.Common.LangResImpl
         private static void ProcessIndex(ReflectionItem ri, List<string> defIndex, PathItem defItem, List<ReflectionItem> newProps,
             LRSItem destItem, LangRes langRes, bool skipEmpty)
         {
-            if (ri.ValueObject.GetType().GetInterface(typeof(System.Collections.IEnumerable).FullName) == null)
+            if (ri.ValueObject == null)
+                LogWarn("Property cannot be indexed because its value is null.", defItem, ri);
+            else if (ri.ValueObject.GetType().GetInterface(typeof(System.Collections.IEnumerable).FullName) == null)
                 LogWarn("Property cannot be indexed because it doesn't implement IEnumerable interface.", defItem, ri);
             else
             {
@@ -360,7 +370,7 @@ namespace AlleVia.Common.LangResImpl
                         if (destItem != null)
                         {
                             // Check for setter
-                            Type[] indexTypes = Type.GetTypeArray(index);
+                            Type[] indexTypes = Array.ConvertAll(index, o => (o == null) ? typeof(object) : o.GetType());
                             // The Item indexer is looked up by the runtime types of the key
                             // values. Only a collection whose indexer takes exactly those types
                             // can be written back to.
