@@ -181,7 +181,7 @@ namespace AlleVia.Common.Listeners
                     if (Path.GetFileNameWithoutExtension(_originalFilePath) == Path.GetFileNameWithoutExtension(_filePath))
                     {
                         
-                        _filePath = Path.GetDirectoryName(_originalFilePath) + "\\" + Path.GetFileNameWithoutExtension(_originalFilePath) + "_1" + new FileInfo(_filePath).Extension;         
+                        _filePath = Path.Combine(Path.GetDirectoryName(_originalFilePath), Path.GetFileNameWithoutExtension(_originalFilePath) + "_1" + new FileInfo(_filePath).Extension);         
                         // Recurses until it reaches a file below the limit. Any failure, such as
                         // the file not existing yet, ends the check silently and keeps the current
                         // path.
@@ -202,7 +202,7 @@ namespace AlleVia.Common.Listeners
                             num = fileName[i] + num;
                         }
                         int n = Int32.Parse(num) + 1;
-                        _filePath = Path.GetDirectoryName(_originalFilePath) + "\\" + Path.GetFileNameWithoutExtension(_originalFilePath) + "_" + n.ToString() + new FileInfo(_originalFilePath).Extension;
+                        _filePath = Path.Combine(Path.GetDirectoryName(_originalFilePath), Path.GetFileNameWithoutExtension(_originalFilePath) + "_" + n.ToString() + new FileInfo(_originalFilePath).Extension);
                         manageFilePath();
                     }
                           
@@ -316,9 +316,9 @@ namespace AlleVia.Common.Listeners
                 return;
             
             // only writing threads- which come from tracelistener
-            rwl.EnterReadLock();
+            rwl.EnterWriteLock();
             readBuffer.Add(record);
-            rwl.ExitReadLock();
+            rwl.ExitWriteLock();
 
 
             // The logger disables itself at the limit. Without an overflow handler, the exception
@@ -395,14 +395,22 @@ namespace AlleVia.Common.Listeners
         
         public void Dispose()
         {
-            // Performs only a synchronous final flush; the listener stays registered and the timer
-            // keeps running.
+            // Unregisters the listener, stops the timer and performs a synchronous final flush.
+            Singleton<LangTrace>.Instance.UnregisterListener(_listener);
+            bufferReleaser.Stop();
             ReleaseBuffer(false);
+            bufferReleaser.Dispose();
         }
 
         private void ReleaseBuffer(bool async = true)
         {
             List<XElement> tmp;
+
+            lock (logBufferLocker)
+            {
+            // A batch still waiting from an earlier release is written before the swap replaces it.
+            if (writeBuffer.Count != 0)
+                WriteBufferToFile();
 
             try
             {
@@ -427,11 +435,12 @@ namespace AlleVia.Common.Listeners
             // unregister write inline.
             if (async)
             {
-                Task t = new Task(() => WriteBufferToFile());
+                Task t = new Task(() => { lock (logBufferLocker) WriteBufferToFile(); });
                 t.Start();
             }
             else 
                 WriteBufferToFile();
+            }
         }
     }
 }
