@@ -73,7 +73,7 @@ namespace AlleVia.Common
                 {
                     return 1;
                 }
-                while (dbl <= 0)
+                while (dbl < 0.1)
                 {
                     dbl *= 10;
                     cnt--;
@@ -102,6 +102,11 @@ namespace AlleVia.Common
             // d is about 2.588 mm and the area is about 5.26 mm².
             try
             {
+                //Repeated zeros name the 2/0, 3/0 and 4/0 gauges, not gauge 0
+                string trimmed = awg.Trim();
+                if (trimmed == "00" || trimmed == "000" || trimmed == "0000")
+                    throw new FormatException();
+
                 //Convert to numeric format
                 double A = double.Parse(awg);
 
@@ -113,7 +118,7 @@ namespace AlleVia.Common
             }
             catch (Exception)
             {
-                // Only strings that double.Parse rejects get here, such as "2/0" or "OOO". The
+                // Strings that double.Parse rejects, and repeated zeros, get here, such as "2/0" or "OOO". The
                 // letter O is accepted for zero. An unknown gauge returns 0 instead of throwing.
                 awg = awg.Trim();
                 switch (awg)

@@ -150,6 +150,11 @@ namespace AlleViaCommon.Tests
             Assert.AreEqual(0.762, p.ValueHolder.NumVal, 1e-9);
             Assert.AreEqual("1 ~ 2.5 ft", p.GetDisplayValue());
 
+            // Repeated zeros name the 2/0 gauge, not gauge 0.
+            var wire = new Property(Unit_Class.AREA, "wire", Prop_Type.CUSTOM);
+            Assert.IsTrue(wire.Parse("00 AWG"));
+            Assert.AreEqual(67.4e-6, wire.ValueHolder.NumVal, 1e-12);
+
             Assert.AreEqual(2500.0, p.PropDef.UnitClass.ValueToUnit(2.5, (int)AlleVia.Common.Units.Unit.mm, true));
             string msg;
             Assert.IsFalse(p.Parse("3 parsecs", out msg));
