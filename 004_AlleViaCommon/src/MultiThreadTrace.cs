@@ -57,12 +57,24 @@ namespace AlleVia.Common {
             TraceEvent(activityStartEventType, info);
             Guid rollbackGuid = System.Diagnostics.Trace.CorrelationManager.ActivityId;
             System.Diagnostics.Trace.CorrelationManager.ActivityId = activityId;
+            TTraceInfo previousInfo;
+            bool hadPreviousInfo = _actInfoByGuid.TryGetValue(activityId, out previousInfo);
             _actInfoByGuid[activityId] = info;
 
-            activity();
-            System.Diagnostics.Trace.CorrelationManager.ActivityId = rollbackGuid;
+            try {
+                activity();
+            }
+            finally {
+                System.Diagnostics.Trace.CorrelationManager.ActivityId = rollbackGuid;
+                if (hadPreviousInfo)
+                    _actInfoByGuid[activityId] = previousInfo;
+                else {
+                    TTraceInfo removedInfo;
+                    _actInfoByGuid.TryRemove(activityId, out removedInfo);
+                }
 
-            TraceEvent(activityStopEventType, info);
+                TraceEvent(activityStopEventType, info);
+            }
         }
 
         /// <summary>
