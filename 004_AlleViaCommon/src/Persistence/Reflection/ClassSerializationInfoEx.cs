@@ -95,7 +95,7 @@ namespace AlleVia.Common.Persistence.Reflection
                     ClassSerializationInfoEx baseInfo = ClassSerializationInfoCollection.Instance.GetClassInfo(baseType) as ClassSerializationInfoEx;
 
                     IDictionary dataDict = (IDictionary)data;
-                    if (!dataDict.Contains("orderedItemsTypes") && baseInfo.GenericParameters.Any())
+                    if (!dataDict.Contains("orderedItemsTypes") && baseInfo != null && baseInfo.genericParameters != null && baseInfo.genericParameters.Any())
                         dataDict.Add("orderedItemsTypes", baseInfo.GenericParameters.Select(classInfo => classInfo.TargetType).ToList());
 
                     object baseObject = factory.CreateObject(dataDict);
