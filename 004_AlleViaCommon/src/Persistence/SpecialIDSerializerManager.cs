@@ -40,10 +40,10 @@ namespace AlleVia.Common.Persistence
 
         public static string RestoreRuntimeID(string value, string propertyName, object container)
         {
-          // Without a converter this yields null, not the saved value; a null converter result
+          // Without a converter this yields the saved value; a null converter result
           // keeps the saved value.
           if (CurrentSerializer == null)
-            return null;
+            return value;
 
           string r = CurrentSerializer.RestoreRuntimeID(value, propertyName, container);
           return r ?? value;
