@@ -135,6 +135,15 @@ namespace AlleViaCommon.Tests
             Assert.AreEqual(Tuple.Create(4, "four"), back.Pair);
             Assert.AreEqual("plgA.dll", back.Plugin.Assembly);
             Assert.AreEqual(12.5, back.Note);
+
+            // Written without whitespace between the tags, an empty text member is still followed
+            // by the next one.
+            ms = new MemoryStream();
+            new XmlFormatterEx().Serialize(ms, new Order { Id = 8, Customer = "", Lines = { new Line { Qty = 3 } } });
+            string compact = System.Text.RegularExpressions.Regex.Replace(System.Text.Encoding.UTF8.GetString(ms.ToArray()), @">\s+<", "><");
+            back = (Order)new XmlFormatterEx().Deserialize(new MemoryStream(System.Text.Encoding.UTF8.GetBytes(compact)));
+            Assert.AreEqual("", back.Customer);
+            Assert.AreEqual(3.0, back.Lines.Single().Qty);
         }
 
         [Test]

@@ -200,9 +200,10 @@ namespace AlleVia.Common.Persistence{
 									ms.Position = 0;
 									ows.BinDeser(ms.ToArray());
 								}
-								// Moves past the end tag so the caller's next ReadToData starts
-								// after this element.
-								xr.Read();
+								// Leaves the reader on the end tag so the caller's next ReadToData
+								// starts after this element.
+								if (xr.NodeType != XmlNodeType.EndElement)
+									xr.Read();
 							}
 							return o;
 
@@ -220,7 +221,8 @@ namespace AlleVia.Common.Persistence{
 							}
 
 							// Steps past the text node so the caller continues at the end tag.
-							xr.Read();
+							if(xr.NodeType==XmlNodeType.CDATA || xr.NodeType==XmlNodeType.Text)
+								xr.Read();
 
 							if(info!=null && info.SpecialIDSer) textValue=SpecialIDSerializerManager.RestoreRuntimeID(textValue,name,parentInfo.Instance);
 							return memberClass.CreateObject(textValue);
