@@ -59,7 +59,8 @@ namespace AlleVia.Common
             cache.Locker.EnterReadLock();
             try
             {
-                innerDict = new Dictionary<TKey, WeakReference>(cache.innerDict);
+                innerDict = new Dictionary<TKey, WeakReference>(cache.innerDict,
+                    cache.innerDict is Dictionary<TKey, WeakReference> ? ((Dictionary<TKey, WeakReference>)cache.innerDict).Comparer : null);
             }
             finally
             {
