@@ -48,8 +48,10 @@ namespace AlleVia.Common
                 if (index >= _l.Count || index < 0)
                     throw new ArgumentException("Index out of range");
                 T old = _l[index];
-                // Dropping the old key first lets a replacement reuse the same ID; Add still
-                // throws if another item holds the new ID.
+                if (!_d.Comparer.Equals(old.ID, value.ID) && _d.ContainsKey(value.ID))
+                    throw new ArgumentException("Storage already contains id " + value.ID);
+                // Dropping the old key first lets a replacement reuse the same ID; the check
+                // above throws if another item holds the new ID.
                 _d.Remove(old.ID);
                 _l[index] = value;
                 _d.Add(value.ID, value);
@@ -130,9 +132,10 @@ namespace AlleVia.Common
         {
             if (_d.ContainsKey(item.ID))
             {
+                T stored = _d[item.ID];
                 _d.Remove(item.ID);
-                _l.Remove(item);
-                OnAfterRemove(item);
+                _l.Remove(stored);
+                OnAfterRemove(stored);
             }
         }
         public void Remove(TID id)
