@@ -64,6 +64,7 @@ namespace ExcludeVDir
             }
             catch (Exception)
             {
+                Environment.ExitCode = 1;
             }
 
             if (!suppress)
