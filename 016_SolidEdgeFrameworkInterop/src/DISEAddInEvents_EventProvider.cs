@@ -68,7 +68,7 @@ namespace SolidEdge.Framework.Interop
             {
                 // n is the count before removal; the loop breaks right after RemoveAt, so the old
                 // bound is never used to index.
-                for (int i = 0, n = this.m_aEventSinkHelpers.Count; i < n; i++)
+                for (int i = 0, n = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count; i < n; i++)
                 {
                     DISEAddInEvents_SinkHelper helper = (DISEAddInEvents_SinkHelper)this.m_aEventSinkHelpers[i];
                     if (((helper.m_OnCommandUpdateUIDelegate != null) && helper.m_OnCommandUpdateUIDelegate.Equals(eventHandler)))
@@ -127,7 +127,7 @@ namespace SolidEdge.Framework.Interop
             System.Threading.Monitor.Enter(this);
             try
             {
-                for (int i = 0, n = this.m_aEventSinkHelpers.Count; i < n; i++)
+                for (int i = 0, n = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count; i < n; i++)
                 {
                     DISEAddInEvents_SinkHelper helper = (DISEAddInEvents_SinkHelper)this.m_aEventSinkHelpers[i];
                     if (((helper.m_OnCommandHelpDelegate != null) && helper.m_OnCommandHelpDelegate.Equals(eventHandler)))
@@ -183,7 +183,7 @@ namespace SolidEdge.Framework.Interop
             System.Threading.Monitor.Enter(this);
             try
             {
-                for (int i = 0, n = this.m_aEventSinkHelpers.Count; i < n; i++)
+                for (int i = 0, n = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count; i < n; i++)
                 {
                     DISEAddInEvents_SinkHelper helper = (DISEAddInEvents_SinkHelper)this.m_aEventSinkHelpers[i];
                     if (((helper.m_OnCommandDelegate != null) && helper.m_OnCommandDelegate.Equals(eventHandler)))
