@@ -55,6 +55,7 @@ namespace SolidEdge.Framework.Interop
 			System.Threading.Monitor.Enter(this);
 			try
 			{
+					if (m_aEventSinkHelpers == null) return;
 					// Counted before RemoveAt, so a count of 1 means the list is empty afterwards.
 					int eventSinkCount = m_aEventSinkHelpers.Count;
 					int index = 0;
