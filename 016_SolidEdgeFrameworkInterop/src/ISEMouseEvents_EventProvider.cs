@@ -79,7 +79,7 @@ namespace SolidEdge.Framework.Interop
             {
                 // n is the count before removal. The loop breaks right after RemoveAt, so the
                 // stale bound is never used to index.
-                for (int i = 0, n = this.m_aEventSinkHelpers.Count; i < n; i++)
+                for (int i = 0, n = (this.m_aEventSinkHelpers == null) ? 0 : this.m_aEventSinkHelpers.Count; i < n; i++)
                 {
                     ISEMouseEvents_SinkHelper helper = (ISEMouseEvents_SinkHelper)this.m_aEventSinkHelpers[i];
                     // Sinks made for other mouse events share this list with a null MouseDrag
@@ -140,7 +140,7 @@ namespace SolidEdge.Framework.Interop
             System.Threading.Monitor.Enter(this);
             try
             {
-                for (int i = 0, n = this.m_aEventSinkHelpers.Count; i < n; i++)
+                for (int i = 0, n = (this.m_aEventSinkHelpers == null) ? 0 : this.m_aEventSinkHelpers.Count; i < n; i++)
                 {
                     ISEMouseEvents_SinkHelper helper = (ISEMouseEvents_SinkHelper)this.m_aEventSinkHelpers[i];
                     if (((helper.m_MouseDblClickDelegate != null) && helper.m_MouseDblClickDelegate.Equals(eventHandler)))
@@ -196,7 +196,7 @@ namespace SolidEdge.Framework.Interop
             System.Threading.Monitor.Enter(this);
             try
             {
-                for (int i = 0, n = this.m_aEventSinkHelpers.Count; i < n; i++)
+                for (int i = 0, n = (this.m_aEventSinkHelpers == null) ? 0 : this.m_aEventSinkHelpers.Count; i < n; i++)
                 {
                     ISEMouseEvents_SinkHelper helper = (ISEMouseEvents_SinkHelper)this.m_aEventSinkHelpers[i];
                     if (((helper.m_MouseClickDelegate != null) && helper.m_MouseClickDelegate.Equals(eventHandler)))
@@ -252,7 +252,7 @@ namespace SolidEdge.Framework.Interop
             System.Threading.Monitor.Enter(this);
             try
             {
-                for (int i = 0, n = this.m_aEventSinkHelpers.Count; i < n; i++)
+                for (int i = 0, n = (this.m_aEventSinkHelpers == null) ? 0 : this.m_aEventSinkHelpers.Count; i < n; i++)
                 {
                     ISEMouseEvents_SinkHelper helper = (ISEMouseEvents_SinkHelper)this.m_aEventSinkHelpers[i];
                     if (((helper.m_MouseMoveDelegate != null) && helper.m_MouseMoveDelegate.Equals(eventHandler)))
@@ -308,7 +308,7 @@ namespace SolidEdge.Framework.Interop
             System.Threading.Monitor.Enter(this);
             try
             {
-                for (int i = 0, n = this.m_aEventSinkHelpers.Count; i < n; i++)
+                for (int i = 0, n = (this.m_aEventSinkHelpers == null) ? 0 : this.m_aEventSinkHelpers.Count; i < n; i++)
                 {
                     ISEMouseEvents_SinkHelper helper = (ISEMouseEvents_SinkHelper)this.m_aEventSinkHelpers[i];
                     if (((helper.m_MouseUpDelegate != null) && helper.m_MouseUpDelegate.Equals(eventHandler)))
@@ -364,7 +364,7 @@ namespace SolidEdge.Framework.Interop
             System.Threading.Monitor.Enter(this);
             try
             {
-                for (int i = 0, n = this.m_aEventSinkHelpers.Count; i < n; i++)
+                for (int i = 0, n = (this.m_aEventSinkHelpers == null) ? 0 : this.m_aEventSinkHelpers.Count; i < n; i++)
                 {
                     ISEMouseEvents_SinkHelper helper = (ISEMouseEvents_SinkHelper)this.m_aEventSinkHelpers[i];
                     if (((helper.m_MouseDownDelegate != null) && helper.m_MouseDownDelegate.Equals(eventHandler)))
