@@ -61,6 +61,10 @@ namespace SolidEdge.Framework.Interop
             System.Threading.Monitor.Enter(this);
             try
             {
+                if (this.m_aEventSinkHelpers == null)
+                {
+                    return;
+                }
                 for (int i = 0, n = this.m_aEventSinkHelpers.Count; i < n; i++)
                 {
                     ISENewFileUIEvents_SinkHelper helper = (ISENewFileUIEvents_SinkHelper)this.m_aEventSinkHelpers[i];
