@@ -65,7 +65,7 @@ namespace SolidEdge.Framework.Interop
 			{
 					// eventSinkCount is read before RemoveAt, so a count of 1 means the list is
 					// empty after this removal.
-					int eventSinkCount = m_aEventSinkHelpers.Count;
+					int eventSinkCount = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
 					int index = 0;
 					for ( index = 0; index < eventSinkCount; index++)
 					{
@@ -126,7 +126,7 @@ namespace SolidEdge.Framework.Interop
 			System.Threading.Monitor.Enter(this);
 			try
 			{
-					int eventSinkCount = m_aEventSinkHelpers.Count;
+					int eventSinkCount = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
 					int index = 0;
 					for ( index = 0; index < eventSinkCount; index++)
 					{
@@ -181,7 +181,7 @@ namespace SolidEdge.Framework.Interop
 			System.Threading.Monitor.Enter(this);
 			try
 			{
-					int eventSinkCount = m_aEventSinkHelpers.Count;
+					int eventSinkCount = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
 					int index = 0;
 					for ( index = 0; index < eventSinkCount; index++)
 					{
