@@ -87,6 +87,8 @@ namespace SolidEdge.Framework.Interop {
         public void remove_EndhDCMainDisplay(DISEhDCDisplayEvents_EndhDCMainDisplayEventHandler eventHandler) {
             System.Threading.Monitor.Enter(this);
             try {
+                if (m_aEventSinkHelpers == null)
+                    return;
                 // The count is read before RemoveAt, so a value of 1 means the list has just
                 // become empty. For example, with one subscription the count is 1, the removal
                 // releases the connection point, and the next add calls Init again.
@@ -145,6 +147,8 @@ namespace SolidEdge.Framework.Interop {
         public void remove_BeginhDCMainDisplay(DISEhDCDisplayEvents_BeginhDCMainDisplayEventHandler eventHandler) {
             System.Threading.Monitor.Enter(this);
             try {
+                if (m_aEventSinkHelpers == null)
+                    return;
                 Int32 tmpCount = m_aEventSinkHelpers.Count;
                 Int32 tmpCounter = 0;
                 for (; tmpCounter < tmpCount; tmpCounter++) {
@@ -189,6 +193,8 @@ namespace SolidEdge.Framework.Interop {
         public void remove_EndDisplay(DISEhDCDisplayEvents_EndDisplayEventHandler eventHandler) {
             System.Threading.Monitor.Enter(this);
             try {
+                if (m_aEventSinkHelpers == null)
+                    return;
                 Int32 tmpCount = m_aEventSinkHelpers.Count;
                 Int32 tmpCounter = 0;
                 for (; tmpCounter < tmpCount; tmpCounter++) {
@@ -233,6 +239,8 @@ namespace SolidEdge.Framework.Interop {
         public void remove_BeginDisplay(DISEhDCDisplayEvents_BeginDisplayEventHandler eventHandler) {
             System.Threading.Monitor.Enter(this);
             try {
+                if (m_aEventSinkHelpers == null)
+                    return;
                 Int32 tmpCount = m_aEventSinkHelpers.Count;
                 Int32 tmpCounter = 0;
                 for (; tmpCounter < tmpCount; tmpCounter++) {
@@ -386,6 +394,8 @@ namespace SolidEdge.Framework.Interop {
         public void remove_EndhDCMainDisplay(ISEhDCDisplayEvents_EndhDCMainDisplayEventHandler eventHandler) {
             System.Threading.Monitor.Enter(this);
             try {
+                if (m_aEventSinkHelpers == null)
+                    return;
                 // A count of 1 here means the last subscription is going away. The connection
                 // point is released and both fields are nulled so the next add rebinds.
                 Int32 tmpCount = m_aEventSinkHelpers.Count;
@@ -429,6 +439,8 @@ namespace SolidEdge.Framework.Interop {
         public void remove_BeginhDCMainDisplay(ISEhDCDisplayEvents_BeginhDCMainDisplayEventHandler eventHandler) {
             System.Threading.Monitor.Enter(this);
             try {
+                if (m_aEventSinkHelpers == null)
+                    return;
                 Int32 tmpCount = m_aEventSinkHelpers.Count;
                 Int32 tmpCounter = 0;
                 for (; tmpCounter < tmpCount; tmpCounter++) {
@@ -470,6 +482,8 @@ namespace SolidEdge.Framework.Interop {
         public void remove_EndDisplay(ISEhDCDisplayEvents_EndDisplayEventHandler eventHandler) {
             System.Threading.Monitor.Enter(this);
             try {
+                if (m_aEventSinkHelpers == null)
+                    return;
                 Int32 tmpCount = m_aEventSinkHelpers.Count;
                 Int32 tmpCounter = 0;
                 for (; tmpCounter < tmpCount; tmpCounter++) {
@@ -511,6 +525,8 @@ namespace SolidEdge.Framework.Interop {
         public void remove_BeginDisplay(ISEhDCDisplayEvents_BeginDisplayEventHandler eventHandler) {
             System.Threading.Monitor.Enter(this);
             try {
+                if (m_aEventSinkHelpers == null)
+                    return;
                 Int32 tmpCount = m_aEventSinkHelpers.Count;
                 Int32 tmpCounter = 0;
                 for (; tmpCounter < tmpCount; tmpCounter++) {
