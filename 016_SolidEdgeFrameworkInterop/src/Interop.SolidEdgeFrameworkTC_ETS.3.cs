@@ -150,7 +150,7 @@ namespace SolidEdge.Framework.Interop
             {
                 // Count is read before any removal, so the check against count further down refers
                 // to the list as it was on entry.
-                int count = (int)m_aEventSinkHelpers.Count;
+                int count = (null == m_aEventSinkHelpers) ? 0 : (int)m_aEventSinkHelpers.Count;
                 for (int index = 0; index < count; index++)
                 {
                     ISEModelRecomputeEvents_SinkHelper helper = (ISEModelRecomputeEvents_SinkHelper)m_aEventSinkHelpers[index];
@@ -216,7 +216,7 @@ namespace SolidEdge.Framework.Interop
             System.Threading.Monitor.Enter(this);
             try
             {
-                int count = (int)m_aEventSinkHelpers.Count;
+                int count = (null == m_aEventSinkHelpers) ? 0 : (int)m_aEventSinkHelpers.Count;
                 for (int index = 0; index < count; index++)
                 {
                     ISEModelRecomputeEvents_SinkHelper helper = (ISEModelRecomputeEvents_SinkHelper)m_aEventSinkHelpers[index];
@@ -271,7 +271,7 @@ namespace SolidEdge.Framework.Interop
             System.Threading.Monitor.Enter(this);
             try
             {
-                int count = (int)m_aEventSinkHelpers.Count;
+                int count = (null == m_aEventSinkHelpers) ? 0 : (int)m_aEventSinkHelpers.Count;
                 for (int index = 0; index < count; index++)
                 {
                     ISEModelRecomputeEvents_SinkHelper helper = (ISEModelRecomputeEvents_SinkHelper)m_aEventSinkHelpers[index];
@@ -326,7 +326,7 @@ namespace SolidEdge.Framework.Interop
             System.Threading.Monitor.Enter(this);
             try
             {
-                int count = (int)m_aEventSinkHelpers.Count;
+                int count = (null == m_aEventSinkHelpers) ? 0 : (int)m_aEventSinkHelpers.Count;
                 for (int index = 0; index < count; index++)
                 {
                     ISEModelRecomputeEvents_SinkHelper helper = (ISEModelRecomputeEvents_SinkHelper)m_aEventSinkHelpers[index];
@@ -381,7 +381,7 @@ namespace SolidEdge.Framework.Interop
             System.Threading.Monitor.Enter(this);
             try
             {
-                int count = (int)m_aEventSinkHelpers.Count;
+                int count = (null == m_aEventSinkHelpers) ? 0 : (int)m_aEventSinkHelpers.Count;
                 for (int index = 0; index < count; index++)
                 {
                     ISEModelRecomputeEvents_SinkHelper helper = (ISEModelRecomputeEvents_SinkHelper)m_aEventSinkHelpers[index];
@@ -436,7 +436,7 @@ namespace SolidEdge.Framework.Interop
             System.Threading.Monitor.Enter(this);
             try
             {
-                int count = (int)m_aEventSinkHelpers.Count;
+                int count = (null == m_aEventSinkHelpers) ? 0 : (int)m_aEventSinkHelpers.Count;
                 for (int index = 0; index < count; index++)
                 {
                     ISEModelRecomputeEvents_SinkHelper helper = (ISEModelRecomputeEvents_SinkHelper)m_aEventSinkHelpers[index];
@@ -619,7 +619,7 @@ namespace SolidEdge.Framework.Interop
             {
                 // Read before removal, so a count of 1 means the list is empty once the match is
                 // removed.
-                int count = (int)m_aEventSinkHelpers.Count;
+                int count = (null == m_aEventSinkHelpers) ? 0 : (int)m_aEventSinkHelpers.Count;
                 for (int index = 0; index < count; index++)
                 {
                     DISEMouseEvents_SinkHelper helper = (DISEMouseEvents_SinkHelper)m_aEventSinkHelpers[index];
@@ -679,7 +679,7 @@ namespace SolidEdge.Framework.Interop
             System.Threading.Monitor.Enter(this);
             try
             {
-                int count = (int)m_aEventSinkHelpers.Count;
+                int count = (null == m_aEventSinkHelpers) ? 0 : (int)m_aEventSinkHelpers.Count;
                 for (int index = 0; index < count; index++)
                 {
                     DISEMouseEvents_SinkHelper helper = (DISEMouseEvents_SinkHelper)m_aEventSinkHelpers[index];
@@ -734,7 +734,7 @@ namespace SolidEdge.Framework.Interop
             System.Threading.Monitor.Enter(this);
             try
             {
-                int count = (int)m_aEventSinkHelpers.Count;
+                int count = (null == m_aEventSinkHelpers) ? 0 : (int)m_aEventSinkHelpers.Count;
                 for (int index = 0; index < count; index++)
                 {
                     DISEMouseEvents_SinkHelper helper = (DISEMouseEvents_SinkHelper)m_aEventSinkHelpers[index];
@@ -789,7 +789,7 @@ namespace SolidEdge.Framework.Interop
             System.Threading.Monitor.Enter(this);
             try
             {
-                int count = (int)m_aEventSinkHelpers.Count;
+                int count = (null == m_aEventSinkHelpers) ? 0 : (int)m_aEventSinkHelpers.Count;
                 for (int index = 0; index < count; index++)
                 {
                     DISEMouseEvents_SinkHelper helper = (DISEMouseEvents_SinkHelper)m_aEventSinkHelpers[index];
@@ -844,7 +844,7 @@ namespace SolidEdge.Framework.Interop
             System.Threading.Monitor.Enter(this);
             try
             {
-                int count = (int)m_aEventSinkHelpers.Count;
+                int count = (null == m_aEventSinkHelpers) ? 0 : (int)m_aEventSinkHelpers.Count;
                 for (int index = 0; index < count; index++)
                 {
                     DISEMouseEvents_SinkHelper helper = (DISEMouseEvents_SinkHelper)m_aEventSinkHelpers[index];
@@ -899,7 +899,7 @@ namespace SolidEdge.Framework.Interop
             System.Threading.Monitor.Enter(this);
             try
             {
-                int count = (int)m_aEventSinkHelpers.Count;
+                int count = (null == m_aEventSinkHelpers) ? 0 : (int)m_aEventSinkHelpers.Count;
                 for (int index = 0; index < count; index++)
                 {
                     DISEMouseEvents_SinkHelper helper = (DISEMouseEvents_SinkHelper)m_aEventSinkHelpers[index];
