@@ -129,7 +129,7 @@ namespace SolidEdge.Framework.Interop
 			{
 				// Count before removal. It is read again only in the size check after RemoveAt,
 				// and the loop returns right after that.
-				int tmpSize = m_aEventSinkHelpers.Count;
+				int tmpSize = (m_aEventSinkHelpers == null) ? 0 : m_aEventSinkHelpers.Count;
 				for (int i = 0; (i < tmpSize); i++)
 				{
 					ISEDividePartEvents_SinkHelper tmpSinkHelper = (ISEDividePartEvents_SinkHelper)(m_aEventSinkHelpers[i]);
@@ -188,7 +188,7 @@ namespace SolidEdge.Framework.Interop
 			System.Threading.Monitor.Enter(this);
 			try
 			{
-				int tmpSize = m_aEventSinkHelpers.Count;
+				int tmpSize = (m_aEventSinkHelpers == null) ? 0 : m_aEventSinkHelpers.Count;
 				for (int i = 0; (i < tmpSize); i++)
 				{
 					ISEDividePartEvents_SinkHelper tmpSinkHelper = (ISEDividePartEvents_SinkHelper)(m_aEventSinkHelpers[i]);
@@ -239,7 +239,7 @@ namespace SolidEdge.Framework.Interop
 			System.Threading.Monitor.Enter(this);
 			try
 			{
-				int tmpSize = m_aEventSinkHelpers.Count;
+				int tmpSize = (m_aEventSinkHelpers == null) ? 0 : m_aEventSinkHelpers.Count;
 				for (int i = 0; (i < tmpSize); i++)
 				{
 					ISEDividePartEvents_SinkHelper tmpSinkHelper = (ISEDividePartEvents_SinkHelper)(m_aEventSinkHelpers[i]);
@@ -370,7 +370,7 @@ namespace SolidEdge.Framework.Interop
 			System.Threading.Monitor.Enter(this);
 			try
 			{
-				int tmpSize = m_aEventSinkHelpers.Count;
+				int tmpSize = (m_aEventSinkHelpers == null) ? 0 : m_aEventSinkHelpers.Count;
 				for (int i = 0; (i < tmpSize); i++)
 				{
 					DISEViewEvents_SinkHelper tmpSinkHelper = (DISEViewEvents_SinkHelper)(m_aEventSinkHelpers[i]);
@@ -423,7 +423,7 @@ namespace SolidEdge.Framework.Interop
 			System.Threading.Monitor.Enter(this);
 			try
 			{
-				int tmpSize = m_aEventSinkHelpers.Count;
+				int tmpSize = (m_aEventSinkHelpers == null) ? 0 : m_aEventSinkHelpers.Count;
 				for (int i = 0; (i < tmpSize); i++)
 				{
 					DISEViewEvents_SinkHelper tmpSinkHelper = (DISEViewEvents_SinkHelper)(m_aEventSinkHelpers[i]);
@@ -474,7 +474,7 @@ namespace SolidEdge.Framework.Interop
 			System.Threading.Monitor.Enter(this);
 			try
 			{
-				int tmpSize = m_aEventSinkHelpers.Count;
+				int tmpSize = (m_aEventSinkHelpers == null) ? 0 : m_aEventSinkHelpers.Count;
 				for (int i = 0; (i < tmpSize); i++)
 				{
 					DISEViewEvents_SinkHelper tmpSinkHelper = (DISEViewEvents_SinkHelper)(m_aEventSinkHelpers[i]);
@@ -584,7 +584,7 @@ namespace SolidEdge.Framework.Interop
 			System.Threading.Monitor.Enter(this);
 			try
 			{
-				int tmpSize = m_aEventSinkHelpers.Count;
+				int tmpSize = (m_aEventSinkHelpers == null) ? 0 : m_aEventSinkHelpers.Count;
 				for (int i = 0; (i < tmpSize); i++)
 				{
 					ISEApplicationWindowEvents_SinkHelper tmpSinkHelper = (ISEApplicationWindowEvents_SinkHelper)(m_aEventSinkHelpers[i]);
@@ -698,7 +698,7 @@ namespace SolidEdge.Framework.Interop
 			{
 				// The count is taken before removal. A value of 1 means the last helper goes, and
 				// the connection point is released.
-				int tmpSize = m_aEventSinkHelpers.Count;
+				int tmpSize = (m_aEventSinkHelpers == null) ? 0 : m_aEventSinkHelpers.Count;
 				for (int i = 0; (i < tmpSize); i++)
 				{
 					DISECommandWindowEvents_SinkHelper tmpSinkHelper = (DISECommandWindowEvents_SinkHelper)(m_aEventSinkHelpers[i]);
