@@ -90,7 +90,7 @@ namespace SolidEdge.Framework.Interop
             {
                 // The count is taken before any removal, so inside the loop it still holds the
                 // size the list had on entry.
-                int count = this.m_aEventSinkHelpers.Count;
+                int count = (this.m_aEventSinkHelpers == null) ? 0 : this.m_aEventSinkHelpers.Count;
                 for (int i = 0; i < count; i++)
                 {
                     ISEFamilyOfPartsExEvents_SinkHelper helper = (ISEFamilyOfPartsExEvents_SinkHelper) this.m_aEventSinkHelpers[i];
