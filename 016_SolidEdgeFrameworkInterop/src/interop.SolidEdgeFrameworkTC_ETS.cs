@@ -51,6 +51,7 @@ namespace SolidEdge.Framework.Interop
             System.Threading.Monitor.Enter(this);
             try
             {
+                if (null == m_aEventSinkHelpers) return;
                 int count = m_aEventSinkHelpers.Count;
                 for (int index = 0; index < count; index++)
                 {
