@@ -75,6 +75,8 @@ namespace BranoRen
 		
 		[DllImport("User32.dll")]
 		static extern IntPtr GetDCEx(IntPtr hWnd, IntPtr hRgn, int flags);
+		[DllImport("User32.dll")]
+		static extern int ReleaseDC(IntPtr hWnd, IntPtr hDC);
 		protected override void OnPaint(PaintEventArgs e)
 		{
 			base.OnPaint(e);
@@ -98,6 +100,7 @@ namespace BranoRen
      				System.Drawing.Rectangle rect = new Rectangle(0, 0, size.Width - 1, size.Height - 1);
 	     			g.DrawRectangle(pen, rect);
      			}
+     			if (bUser32) ReleaseDC(hwnd, hdc);
 			}
 		}
 		
