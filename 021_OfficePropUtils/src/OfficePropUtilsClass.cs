@@ -3,6 +3,7 @@ namespace OfficePropUtils
     using System;
     using System.Collections;
     using System.Collections.Generic;
+    using System.Globalization;
     using System.IO;
     using System.IO.Packaging;
     using System.Reflection;
@@ -23,8 +24,8 @@ namespace OfficePropUtils
         /// </summary>
         public bool GetPropertiesofOffice2007andHigherfile(string sFilename, ref object[] PropNames, ref object[] PropValues, string OfficePropType)
         {
-            // The status returned is the one from the last reader called, so an earlier success
-            // can be overwritten by a later false.
+            // Except for a lookup of all properties, the status returned is the one from the last
+            // reader called, so an earlier success can be overwritten by a later false.
             bool status = false;
             ArrayList pValueArray = new ArrayList();
             ArrayList PropNameArray = null;
@@ -51,8 +52,8 @@ namespace OfficePropUtils
                 {
                     // document contains summary and custom properties
                     status = JGetSummaryCoreProperties(sFilename, ref PropNameArray, ref pValueArray); //get the summary core properties
-                    status = JGetSummaryDocProperties(sFilename, ref PropNameArray, ref pValueArray); //get the summary Doc properties
-                    status = JGetCustomProperties(sFilename, ref PropNameArray, ref pValueArray); //get the custom properties
+                    status |= JGetSummaryDocProperties(sFilename, ref PropNameArray, ref pValueArray); //get the summary Doc properties
+                    status |= JGetCustomProperties(sFilename, ref PropNameArray, ref pValueArray); //get the custom properties
                 }
                 else
                 {
@@ -167,6 +168,20 @@ namespace OfficePropUtils
         }
 
         /// <summary>
+        /// Maps the display names Author, Comments and Status to their core element names.
+        /// </summary>
+        private static string CoreElementName(string name)
+        {
+            if (name.Equals("Author", StringComparison.OrdinalIgnoreCase))
+                return "creator";
+            if (name.Equals("Comments", StringComparison.OrdinalIgnoreCase))
+                return "description";
+            if (name.Equals("Status", StringComparison.OrdinalIgnoreCase))
+                return "contentStatus";
+            return name;
+        }
+
+        /// <summary>
         /// Reads the custom properties part. An empty name list appends every property in document
         /// order; otherwise it fills the matching slots. Returns false when the part is missing,
         /// when nothing matched, or on any exception.
@@ -218,30 +233,31 @@ namespace OfficePropUtils
                                         node1 = node.ChildNodes[0];
                                         if (node1 != null)
                                         {
-                                            // The name is added before the type switch, so a value
-                                            // type not listed below leaves the name list one
-                                            // longer than the value list.
+                                            // The name is added before the type switch and
+                                            // removed again for a value type not listed below.
                                             propertyName.Add(node.Attributes["name"].Value);
 
                                             switch (node1.Name)
                                             {
                                                 case "vt:filetime":
-                                                    // Insert at i assumes one value for each earlier
-                                                    // child. Skipped children, such as ones without
-                                                    // content, can push i past Count and throw.
-                                                    propertyValue.Insert(i, System.Convert.ToDateTime(node1.InnerText).ToLocalTime());
+                                                    // Values are appended, so skipped children
+                                                    // do not shift later ones.
+                                                    propertyValue.Add(System.Convert.ToDateTime(node1.InnerText).ToLocalTime());
                                                     break;
                                                 case "vt:i4":
-                                                    propertyValue.Insert(i, System.Convert.ToInt32(node1.InnerText));
+                                                    propertyValue.Add(System.Convert.ToInt32(node1.InnerText));
                                                     break;
                                                 case "vt:r8":
-                                                    propertyValue.Insert(i, System.Convert.ToDouble(node1.InnerText));
+                                                    propertyValue.Add(System.Convert.ToDouble(node1.InnerText, CultureInfo.InvariantCulture));
                                                     break;
                                                 case "vt:lpwstr":
-                                                    propertyValue.Insert(i, node1.InnerText);
+                                                    propertyValue.Add(node1.InnerText);
                                                     break;
                                                 case "vt:bool":
-                                                    propertyValue.Insert(i, System.Convert.ToBoolean(node1.InnerText));
+                                                    propertyValue.Add(System.Convert.ToBoolean(node1.InnerText));
+                                                    break;
+                                                default:
+                                                    propertyName.RemoveAt(propertyName.Count - 1);
                                                     break;
                                             }
 
@@ -278,7 +294,7 @@ namespace OfficePropUtils
                                                     propertyValue[i] = System.Convert.ToInt32(node1.InnerText);
                                                     break;
                                                 case "vt:r8":
-                                                    propertyValue[i] = System.Convert.ToDouble(node1.InnerText);
+                                                    propertyValue[i] = System.Convert.ToDouble(node1.InnerText, CultureInfo.InvariantCulture);
                                                     break;
                                                 case "vt:lpwstr"://string
                                                     propertyValue[i] = node1.InnerText;
@@ -402,10 +418,10 @@ namespace OfficePropUtils
                                 {
                                     XmlNode node = null;
                                     // Lookup mode uses the lower-cased name as an element name
-                                    // under dc:, then falls back to cp:. The display names from
-                                    // listing mode therefore do not all round-trip; for example,
-                                    // "Author" looks up dc:author, not dc:creator.
-                                    var path = String.Format(@"dc:{0}", propertyName[i].ToString().ToLower());
+                                    // under dc:, then falls back to cp:. The display names
+                                    // Author, Comments and Status from listing mode are first
+                                    // mapped to creator, description and contentStatus.
+                                    var path = String.Format(@"dc:{0}", CoreElementName(propertyName[i].ToString()).ToLower());
                                     // A space cannot occur in an element name, and the XPath would
                                     // be invalid, so such names are skipped.
                                     if (!path.Contains(" "))
@@ -418,9 +434,9 @@ namespace OfficePropUtils
                                         }
                                         else
                                         {
-                                            // The cp: fallback keeps the name's original case, so
-                                            // "contentStatus" matches while "Status" does not.
-                                            path = String.Format(@"cp:{0}", propertyName[i].ToString());
+                                            // The cp: fallback keeps the mapped name's case, so
+                                            // "contentStatus" and "Status" both match.
+                                            path = String.Format(@"cp:{0}", CoreElementName(propertyName[i].ToString()));
                                             node = root.SelectSingleNode(path, ns);
                                             if (node != null)
                                             {
@@ -603,10 +619,9 @@ namespace OfficePropUtils
                         // returns false and nothing is saved.
                         if (propertyValue[prop].GetType() == typeof(DateTime))
                         {
-                            // The sortable format plus Z marks the time as UTC without converting
-                            // it. A local 2020-01-02 03:04:05 is therefore written as
-                            // 2020-01-02T03:04:05Z.
-                            strValue = String.Format("{0:s}Z", System.Convert.ToDateTime(propertyValue[prop]));
+                            // The time is converted to UTC and written in the sortable format
+                            // plus Z.
+                            strValue = String.Format("{0:s}Z", System.Convert.ToDateTime(propertyValue[prop]).ToUniversalTime());
                             strType = "vt:filetime";
                         }
                         else if (propertyValue[prop].GetType() == typeof(int))
@@ -616,9 +631,9 @@ namespace OfficePropUtils
                         }
                         else if (propertyValue[prop].GetType() == typeof(double))
                         {
-                            // Double and bool are written with ToString using the current culture;
-                            // on a comma-decimal culture 1.5 is written as "1,5".
-                            strValue = propertyValue[prop].ToString();
+                            // Double is written with the invariant culture, so 1.5 is always
+                            // written as "1.5".
+                            strValue = System.Convert.ToString(propertyValue[prop], CultureInfo.InvariantCulture);
                             strType = "vt:r8";
                         }
                         else if (propertyValue[prop].GetType() == typeof(bool))

@@ -71,7 +71,7 @@ namespace OfficePropUtils.Tests
         public void LooksUpNamedPropertiesAndLeavesUnknownNamesEmpty()
         {
             MakeDocx(file, true);
-            Assert.That(Get("OfficeAllProperties", "title", "keywords", "Company", "Qty", "Author")[1], Is.EqualTo(new object[] { "Bracket", "steel", "Acme", 4, "" }));
+            Assert.That(Get("OfficeAllProperties", "title", "keywords", "Company", "Qty", "Author", "Colour")[1], Is.EqualTo(new object[] { "Bracket", "steel", "Acme", 4, "Ann", "" }));
         }
 
         [Test]
@@ -100,10 +100,20 @@ namespace OfficePropUtils.Tests
         public void SetCustomPropertiesCreatesTheCustomPartAndReadsBack()
         {
             MakeDocx(file, false);
-            object[] names = { "Part No", "Qty" };
-            object[] values = { "P-200", 7 };
-            Assert.That(props.SetPropertiesofOffice2007andHigherfile(file, ref names, ref values, "OfficeCustomProperty"), Is.True);
-            Assert.That(Get("OfficeCustomProperty", "Part No", "Qty")[1], Is.EqualTo(new object[] { "P-200", 7 }));
+            object[] names = { "Part No", "Qty", "Weight" };
+            object[] values = { "P-200", 7, 1.5 };
+            // A comma-decimal culture writes the same file as any other.
+            System.Globalization.CultureInfo culture = System.Threading.Thread.CurrentThread.CurrentCulture;
+            System.Threading.Thread.CurrentThread.CurrentCulture = new System.Globalization.CultureInfo("de-DE");
+            try
+            {
+                Assert.That(props.SetPropertiesofOffice2007andHigherfile(file, ref names, ref values, "OfficeCustomProperty"), Is.True);
+            }
+            finally
+            {
+                System.Threading.Thread.CurrentThread.CurrentCulture = culture;
+            }
+            Assert.That(Get("OfficeCustomProperty", "Part No", "Qty", "Weight")[1], Is.EqualTo(new object[] { "P-200", 7, 1.5 }));
         }
     }
 }
