@@ -69,7 +69,7 @@ namespace SolidEdge.Framework.Interop
             {
                 // n is taken before RemoveAt; the break right after removal keeps the shrunken
                 // list from being indexed past its end.
-                for (int i = 0, n = this.m_aEventSinkHelpers.Count; i < n; i++)
+                for (int i = 0, n = (this.m_aEventSinkHelpers == null) ? 0 : this.m_aEventSinkHelpers.Count; i < n; i++)
                 {
                     DISECommandBarButtonEvents_SinkHelper helper = (DISECommandBarButtonEvents_SinkHelper)this.m_aEventSinkHelpers[i];
                     if (((helper.m_UpdateUIDelegate != null) && helper.m_UpdateUIDelegate.Equals(eventHandler)))
@@ -128,7 +128,7 @@ namespace SolidEdge.Framework.Interop
             System.Threading.Monitor.Enter(this);
             try
             {
-                for (int i = 0, n = this.m_aEventSinkHelpers.Count; i < n; i++)
+                for (int i = 0, n = (this.m_aEventSinkHelpers == null) ? 0 : this.m_aEventSinkHelpers.Count; i < n; i++)
                 {
                     DISECommandBarButtonEvents_SinkHelper helper = (DISECommandBarButtonEvents_SinkHelper)this.m_aEventSinkHelpers[i];
                     if (((helper.m_HelpDelegate != null) && helper.m_HelpDelegate.Equals(eventHandler)))
@@ -184,7 +184,7 @@ namespace SolidEdge.Framework.Interop
             System.Threading.Monitor.Enter(this);
             try
             {
-                for (int i = 0, n = this.m_aEventSinkHelpers.Count; i < n; i++)
+                for (int i = 0, n = (this.m_aEventSinkHelpers == null) ? 0 : this.m_aEventSinkHelpers.Count; i < n; i++)
                 {
                     DISECommandBarButtonEvents_SinkHelper helper = (DISECommandBarButtonEvents_SinkHelper)this.m_aEventSinkHelpers[i];
                     if (((helper.m_ClickDelegate != null) && helper.m_ClickDelegate.Equals(eventHandler)))

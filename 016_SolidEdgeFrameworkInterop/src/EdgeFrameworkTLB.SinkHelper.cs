@@ -184,7 +184,7 @@ namespace SolidEdge.Framework.Interop
 					// The count is taken before the removal. When it is 1, the list is empty after
 					// RemoveAt, so the connection point is released and the next add starts again
 					// with Init.
-					int count = m_aEventSinkHelpers.Count;
+					int count = (m_aEventSinkHelpers == null) ? 0 : m_aEventSinkHelpers.Count;
 					int num = 0;
 					if (0 < count)
 					{
@@ -255,7 +255,7 @@ namespace SolidEdge.Framework.Interop
 				global::System.Threading.Monitor.Enter(this);
 				try
 				{
-					int count = m_aEventSinkHelpers.Count;
+					int count = (m_aEventSinkHelpers == null) ? 0 : m_aEventSinkHelpers.Count;
 					int num = 0;
 					if (0 < count)
 					{
@@ -318,7 +318,7 @@ namespace SolidEdge.Framework.Interop
 				global::System.Threading.Monitor.Enter(this);
 				try
 				{
-					int count = m_aEventSinkHelpers.Count;
+					int count = (m_aEventSinkHelpers == null) ? 0 : m_aEventSinkHelpers.Count;
 					int num = 0;
 					if (0 < count)
 					{
@@ -381,7 +381,7 @@ namespace SolidEdge.Framework.Interop
 				global::System.Threading.Monitor.Enter(this);
 				try
 				{
-					int count = m_aEventSinkHelpers.Count;
+					int count = (m_aEventSinkHelpers == null) ? 0 : m_aEventSinkHelpers.Count;
 					int num = 0;
 					if (0 < count)
 					{
@@ -444,7 +444,7 @@ namespace SolidEdge.Framework.Interop
 				global::System.Threading.Monitor.Enter(this);
 				try
 				{
-					int count = m_aEventSinkHelpers.Count;
+					int count = (m_aEventSinkHelpers == null) ? 0 : m_aEventSinkHelpers.Count;
 					int num = 0;
 					if (0 < count)
 					{
@@ -507,7 +507,7 @@ namespace SolidEdge.Framework.Interop
 				global::System.Threading.Monitor.Enter(this);
 				try
 				{
-					int count = m_aEventSinkHelpers.Count;
+					int count = (m_aEventSinkHelpers == null) ? 0 : m_aEventSinkHelpers.Count;
 					int num = 0;
 					if (0 < count)
 					{
@@ -568,7 +568,7 @@ namespace SolidEdge.Framework.Interop
 				global::System.Threading.Monitor.Enter(this);
 				try
 				{
-					int count = m_aEventSinkHelpers.Count;
+					int count = (m_aEventSinkHelpers == null) ? 0 : m_aEventSinkHelpers.Count;
 					int num = 0;
 					if (0 < count)
 					{
@@ -705,7 +705,7 @@ namespace SolidEdge.Framework.Interop
 				global::System.Threading.Monitor.Enter(this);
 				try
 				{
-					int count = m_aEventSinkHelpers.Count;
+					int count = (m_aEventSinkHelpers == null) ? 0 : m_aEventSinkHelpers.Count;
 					int num = 0;
 					if (0 < count)
 					{
@@ -857,7 +857,7 @@ namespace SolidEdge.Framework.Interop
 				global::System.Threading.Monitor.Enter(this);
 				try
 				{
-					int count = m_aEventSinkHelpers.Count;
+					int count = (m_aEventSinkHelpers == null) ? 0 : m_aEventSinkHelpers.Count;
 					int num = 0;
 					if (0 < count)
 					{
@@ -921,7 +921,7 @@ namespace SolidEdge.Framework.Interop
 				global::System.Threading.Monitor.Enter(this);
 				try
 				{
-					int count = m_aEventSinkHelpers.Count;
+					int count = (m_aEventSinkHelpers == null) ? 0 : m_aEventSinkHelpers.Count;
 					int num = 0;
 					if (0 < count)
 					{
@@ -982,7 +982,7 @@ namespace SolidEdge.Framework.Interop
 				global::System.Threading.Monitor.Enter(this);
 				try
 				{
-					int count = m_aEventSinkHelpers.Count;
+					int count = (m_aEventSinkHelpers == null) ? 0 : m_aEventSinkHelpers.Count;
 					int num = 0;
 					if (0 < count)
 					{

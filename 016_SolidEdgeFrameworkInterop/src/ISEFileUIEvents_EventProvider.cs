@@ -62,7 +62,7 @@ namespace SolidEdge.Framework.Interop
 			{
 					// The count is taken before RemoveAt. A count of 1 therefore means this
 					// removal empties the list, whichever event the remaining sinks served.
-					int eventSinkCount = m_aEventSinkHelpers.Count;
+					int eventSinkCount = (m_aEventSinkHelpers == null) ? 0 : m_aEventSinkHelpers.Count;
 					int index = 0;
 					for ( index = 0; index < eventSinkCount; index++)
 					{
@@ -128,7 +128,7 @@ namespace SolidEdge.Framework.Interop
 			System.Threading.Monitor.Enter(this);
 			try
 			{
-					int eventSinkCount = m_aEventSinkHelpers.Count;
+					int eventSinkCount = (m_aEventSinkHelpers == null) ? 0 : m_aEventSinkHelpers.Count;
 					int index = 0;
 					for ( index = 0; index < eventSinkCount; index++)
 					{
@@ -186,7 +186,7 @@ namespace SolidEdge.Framework.Interop
 			System.Threading.Monitor.Enter(this);
 			try
 			{
-					int eventSinkCount = m_aEventSinkHelpers.Count;
+					int eventSinkCount = (m_aEventSinkHelpers == null) ? 0 : m_aEventSinkHelpers.Count;
 					int index = 0;
 					for ( index = 0; index < eventSinkCount; index++)
 					{
@@ -244,7 +244,7 @@ namespace SolidEdge.Framework.Interop
 			System.Threading.Monitor.Enter(this);
 			try
 			{
-					int eventSinkCount = m_aEventSinkHelpers.Count;
+					int eventSinkCount = (m_aEventSinkHelpers == null) ? 0 : m_aEventSinkHelpers.Count;
 					int index = 0;
 					for ( index = 0; index < eventSinkCount; index++)
 					{
@@ -302,7 +302,7 @@ namespace SolidEdge.Framework.Interop
 			System.Threading.Monitor.Enter(this);
 			try
 			{
-					int eventSinkCount = m_aEventSinkHelpers.Count;
+					int eventSinkCount = (m_aEventSinkHelpers == null) ? 0 : m_aEventSinkHelpers.Count;
 					int index = 0;
 					for ( index = 0; index < eventSinkCount; index++)
 					{
@@ -364,7 +364,7 @@ namespace SolidEdge.Framework.Interop
 			System.Threading.Monitor.Enter(this);
 			try
 			{
-					int eventSinkCount = m_aEventSinkHelpers.Count;
+					int eventSinkCount = (m_aEventSinkHelpers == null) ? 0 : m_aEventSinkHelpers.Count;
 					int index = 0;
 					for ( index = 0; index < eventSinkCount; index++)
 					{

@@ -161,7 +161,7 @@ namespace SolidEdge.Framework.Interop
             Monitor.Enter(this);
             try
             {
-                int count = this.m_aEventSinkHelpers.Count;
+                int count = (this.m_aEventSinkHelpers == null) ? 0 : this.m_aEventSinkHelpers.Count;
                 for (int i = 0; i < count; i++)
                 {
                     ISEFamilyOfPartsExEvents_SinkHelper helper = (ISEFamilyOfPartsExEvents_SinkHelper) this.m_aEventSinkHelpers[i];
@@ -219,7 +219,7 @@ namespace SolidEdge.Framework.Interop
             Monitor.Enter(this);
             try
             {
-                int count = this.m_aEventSinkHelpers.Count;
+                int count = (this.m_aEventSinkHelpers == null) ? 0 : this.m_aEventSinkHelpers.Count;
                 for (int i = 0; i < count; i++)
                 {
                     ISEFamilyOfPartsExEvents_SinkHelper helper = (ISEFamilyOfPartsExEvents_SinkHelper) this.m_aEventSinkHelpers[i];
@@ -413,7 +413,7 @@ namespace SolidEdge.Framework.Interop
             Monitor.Enter(this);
             try
             {
-                int count = this.m_aEventSinkHelpers.Count;
+                int count = (this.m_aEventSinkHelpers == null) ? 0 : this.m_aEventSinkHelpers.Count;
                 for (int i = 0; i < count; i++)
                 {
                     ISEIGLDisplayEvents_SinkHelper helper = (ISEIGLDisplayEvents_SinkHelper) this.m_aEventSinkHelpers[i];
@@ -471,7 +471,7 @@ namespace SolidEdge.Framework.Interop
             Monitor.Enter(this);
             try
             {
-                int count = this.m_aEventSinkHelpers.Count;
+                int count = (this.m_aEventSinkHelpers == null) ? 0 : this.m_aEventSinkHelpers.Count;
                 for (int i = 0; i < count; i++)
                 {
                     ISEIGLDisplayEvents_SinkHelper helper = (ISEIGLDisplayEvents_SinkHelper) this.m_aEventSinkHelpers[i];
@@ -529,7 +529,7 @@ namespace SolidEdge.Framework.Interop
             Monitor.Enter(this);
             try
             {
-                int count = this.m_aEventSinkHelpers.Count;
+                int count = (this.m_aEventSinkHelpers == null) ? 0 : this.m_aEventSinkHelpers.Count;
                 for (int i = 0; i < count; i++)
                 {
                     ISEIGLDisplayEvents_SinkHelper helper = (ISEIGLDisplayEvents_SinkHelper) this.m_aEventSinkHelpers[i];
@@ -587,7 +587,7 @@ namespace SolidEdge.Framework.Interop
             Monitor.Enter(this);
             try
             {
-                int count = this.m_aEventSinkHelpers.Count;
+                int count = (this.m_aEventSinkHelpers == null) ? 0 : this.m_aEventSinkHelpers.Count;
                 for (int i = 0; i < count; i++)
                 {
                     ISEIGLDisplayEvents_SinkHelper helper = (ISEIGLDisplayEvents_SinkHelper) this.m_aEventSinkHelpers[i];
@@ -724,7 +724,7 @@ namespace SolidEdge.Framework.Interop
             Monitor.Enter(this);
             try
             {
-                int count = this.m_aEventSinkHelpers.Count;
+                int count = (this.m_aEventSinkHelpers == null) ? 0 : this.m_aEventSinkHelpers.Count;
                 for (int i = 0; i < count; i++)
                 {
                     ISEDrawingViewEvents_SinkHelper helper = (ISEDrawingViewEvents_SinkHelper) this.m_aEventSinkHelpers[i];
@@ -883,7 +883,7 @@ namespace SolidEdge.Framework.Interop
             Monitor.Enter(this);
             try
             {
-                int count = this.m_aEventSinkHelpers.Count;
+                int count = (this.m_aEventSinkHelpers == null) ? 0 : this.m_aEventSinkHelpers.Count;
                 for (int i = 0; i < count; i++)
                 {
                     ISEFamilyOfPartsEvents_SinkHelper helper = (ISEFamilyOfPartsEvents_SinkHelper) this.m_aEventSinkHelpers[i];
@@ -941,7 +941,7 @@ namespace SolidEdge.Framework.Interop
             Monitor.Enter(this);
             try
             {
-                int count = this.m_aEventSinkHelpers.Count;
+                int count = (this.m_aEventSinkHelpers == null) ? 0 : this.m_aEventSinkHelpers.Count;
                 for (int i = 0; i < count; i++)
                 {
                     ISEFamilyOfPartsEvents_SinkHelper helper = (ISEFamilyOfPartsEvents_SinkHelper) this.m_aEventSinkHelpers[i];
@@ -1000,7 +1000,7 @@ namespace SolidEdge.Framework.Interop
             Monitor.Enter(this);
             try
             {
-                int count = this.m_aEventSinkHelpers.Count;
+                int count = (this.m_aEventSinkHelpers == null) ? 0 : this.m_aEventSinkHelpers.Count;
                 for (int i = 0; i < count; i++)
                 {
                     ISEFamilyOfPartsEvents_SinkHelper helper = (ISEFamilyOfPartsEvents_SinkHelper) this.m_aEventSinkHelpers[i];

@@ -148,7 +148,7 @@ namespace SolidEdge.Framework.Interop
             Monitor.Enter(this);
             try
             {  
-                int count = m_aEventSinkHelpers.Count;
+                int count = (m_aEventSinkHelpers == null) ? 0 : m_aEventSinkHelpers.Count;
                 int index = 0;
                 
                 while (index < count)
@@ -228,7 +228,7 @@ namespace SolidEdge.Framework.Interop
             Monitor.Enter(this);
             try
             {  
-                int count = m_aEventSinkHelpers.Count;
+                int count = (m_aEventSinkHelpers == null) ? 0 : m_aEventSinkHelpers.Count;
                 int index = 0;
                 
                 while (index < count)
@@ -292,7 +292,7 @@ namespace SolidEdge.Framework.Interop
             Monitor.Enter(this);
             try
             {  
-                int count = m_aEventSinkHelpers.Count;
+                int count = (m_aEventSinkHelpers == null) ? 0 : m_aEventSinkHelpers.Count;
                 int index = 0;
                 
                 while (index < count)
@@ -356,7 +356,7 @@ namespace SolidEdge.Framework.Interop
             Monitor.Enter(this);
             try
             {  
-                int count = m_aEventSinkHelpers.Count;
+                int count = (m_aEventSinkHelpers == null) ? 0 : m_aEventSinkHelpers.Count;
                 int index = 0;
                 
                 while (index < count)
@@ -515,7 +515,7 @@ namespace SolidEdge.Framework.Interop
             Monitor.Enter(this);
             try
             {  
-                int count = m_aEventSinkHelpers.Count;
+                int count = (m_aEventSinkHelpers == null) ? 0 : m_aEventSinkHelpers.Count;
                 int index = 0;
                 
                 while (index < count)
@@ -581,7 +581,7 @@ namespace SolidEdge.Framework.Interop
             Monitor.Enter(this);
             try
             {  
-                int count = m_aEventSinkHelpers.Count;
+                int count = (m_aEventSinkHelpers == null) ? 0 : m_aEventSinkHelpers.Count;
                 int index = 0;
                 
                 while (index < count)
@@ -645,7 +645,7 @@ namespace SolidEdge.Framework.Interop
             Monitor.Enter(this);
             try
             {  
-                int count = m_aEventSinkHelpers.Count;
+                int count = (m_aEventSinkHelpers == null) ? 0 : m_aEventSinkHelpers.Count;
                 int index = 0;
                 
                 while (index < count)
@@ -802,7 +802,7 @@ namespace SolidEdge.Framework.Interop
             Monitor.Enter(this);
             try
             {  
-                int count = m_aEventSinkHelpers.Count;
+                int count = (m_aEventSinkHelpers == null) ? 0 : m_aEventSinkHelpers.Count;
                 int index = 0;
                 
                 while (index < count)
@@ -869,7 +869,7 @@ namespace SolidEdge.Framework.Interop
             Monitor.Enter(this);
             try
             {  
-                int count = m_aEventSinkHelpers.Count;
+                int count = (m_aEventSinkHelpers == null) ? 0 : m_aEventSinkHelpers.Count;
                 int index = 0;
                 
                 while (index < count)
@@ -933,7 +933,7 @@ namespace SolidEdge.Framework.Interop
             Monitor.Enter(this);
             try
             {  
-                int count = m_aEventSinkHelpers.Count;
+                int count = (m_aEventSinkHelpers == null) ? 0 : m_aEventSinkHelpers.Count;
                 int index = 0;
                 
                 while (index < count)
@@ -1057,7 +1057,7 @@ namespace SolidEdge.Framework.Interop
             Monitor.Enter(this);
             try
             {  
-                int count = m_aEventSinkHelpers.Count;
+                int count = (m_aEventSinkHelpers == null) ? 0 : m_aEventSinkHelpers.Count;
                 int index = 0;
                 
                 while (index < count)
