@@ -135,6 +135,15 @@ namespace AlleViaCommon.Tests
             Assert.AreEqual(Tuple.Create(4, "four"), back.Pair);
             Assert.AreEqual("plgA.dll", back.Plugin.Assembly);
             Assert.AreEqual(12.5, back.Note);
+
+            // Written without whitespace between the tags, an empty text member is still followed
+            // by the next one.
+            ms = new MemoryStream();
+            new XmlFormatterEx().Serialize(ms, new Order { Id = 8, Customer = "", Lines = { new Line { Qty = 3 } } });
+            string compact = System.Text.RegularExpressions.Regex.Replace(System.Text.Encoding.UTF8.GetString(ms.ToArray()), @">\s+<", "><");
+            back = (Order)new XmlFormatterEx().Deserialize(new MemoryStream(System.Text.Encoding.UTF8.GetBytes(compact)));
+            Assert.AreEqual("", back.Customer);
+            Assert.AreEqual(3.0, back.Lines.Single().Qty);
         }
 
         [Test]
@@ -149,6 +158,11 @@ namespace AlleViaCommon.Tests
             Assert.AreEqual((int)AlleVia.Common.Units.Unit.ft, p.ValueHolder.UNIT);
             Assert.AreEqual(0.762, p.ValueHolder.NumVal, 1e-9);
             Assert.AreEqual("1 ~ 2.5 ft", p.GetDisplayValue());
+
+            // Repeated zeros name the 2/0 gauge, not gauge 0.
+            var wire = new Property(Unit_Class.AREA, "wire", Prop_Type.CUSTOM);
+            Assert.IsTrue(wire.Parse("00 AWG"));
+            Assert.AreEqual(67.4e-6, wire.ValueHolder.NumVal, 1e-12);
 
             Assert.AreEqual(2500.0, p.PropDef.UnitClass.ValueToUnit(2.5, (int)AlleVia.Common.Units.Unit.mm, true));
             string msg;
