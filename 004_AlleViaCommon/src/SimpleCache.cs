@@ -60,7 +60,7 @@ namespace AlleVia.Common
             try
             {
                 innerDict = new Dictionary<TKey, WeakReference>(cache.innerDict,
-                    cache.innerDict is Dictionary<TKey, WeakReference> ? ((Dictionary<TKey, WeakReference>)cache.innerDict).Comparer : null);
+                    (cache.innerDict as Dictionary<TKey, WeakReference>)?.Comparer);
             }
             finally
             {
