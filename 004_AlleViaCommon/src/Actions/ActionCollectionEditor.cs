@@ -15,16 +15,16 @@ namespace AlleVia.Common.Actions
         /// </summary>
         protected override object SetItems(object editValue, object[] value)
         {
-            object obj2;
+            object result;
             ActionCollection actList = (ActionCollection)editValue;
 
-            obj2 = base.SetItems(editValue, value);
+            result = base.SetItems(editValue, value);
 
             // Every element must be an Action, or the cast in this loop throws.
             foreach (Actions.Action act in value)
                 act._provider = actList.Provider;
 
-            return obj2;
+            return result;
         }
 
     }

@@ -18,25 +18,25 @@ namespace AlleVia.Common.Persistence
             xd.AppendChild(docNode);
 
             XmlElement controlElement = xd.CreateElement("", "Control", "");
-            XmlText text1 = xd.CreateTextNode("Form");
-            controlElement.AppendChild(text1);
+            XmlText controlText = xd.CreateTextNode("Form");
+            controlElement.AppendChild(controlText);
             xd.AppendChild(controlElement);
             //Height
             XmlElement heightElement = xd.CreateElement("", "Height", "");
-            XmlText text2 = xd.CreateTextNode((control as System.Windows.Forms.Form).Height.ToString());
-            heightElement.AppendChild(text2);
+            XmlText heightText = xd.CreateTextNode((control as System.Windows.Forms.Form).Height.ToString());
+            heightElement.AppendChild(heightText);
             //Width
             XmlElement widthElement = xd.CreateElement("", "Width", "");
-            XmlText text3 = xd.CreateTextNode((control as System.Windows.Forms.Form).Width.ToString());
-            widthElement.AppendChild(text3);
+            XmlText widthText = xd.CreateTextNode((control as System.Windows.Forms.Form).Width.ToString());
+            widthElement.AppendChild(widthText);
             //X-Coordinate
             XmlElement leftElement = xd.CreateElement("", "Left", "");
-            XmlText text4 = xd.CreateTextNode((control as System.Windows.Forms.Form).Left.ToString());
-            leftElement.AppendChild(text4);
+            XmlText leftText = xd.CreateTextNode((control as System.Windows.Forms.Form).Left.ToString());
+            leftElement.AppendChild(leftText);
             //Y-Coordinate
             XmlElement topElement = xd.CreateElement("", "Top", "");
-            XmlText text5 = xd.CreateTextNode((control as System.Windows.Forms.Form).Top.ToString());
-            topElement.AppendChild(text5);
+            XmlText topText = xd.CreateTextNode((control as System.Windows.Forms.Form).Top.ToString());
+            topElement.AppendChild(topText);
 
             // Child node 0 is the XML declaration, so Item(1) is the Control element.
             xd.ChildNodes.Item(1).AppendChild(heightElement);
