@@ -26,7 +26,7 @@ namespace SolidEdge.Framework.Interop
             UCOMIConnectionPoint pCP = null;
             Guid tmp = new Guid(new byte[] { 0x45, 0x92, 0x53, 15, 0x16, 0x48, 210, 0x11, 0xb5, 0xac, 8, 0, 0x36, 0xe8, 0xb8, 2 });
             this.m_ConnectionPointContainer.FindConnectionPoint(ref tmp, out pCP);
-            this.m_ConnectionPoint = (UCOMIConnectionPoint)pCP;
+            this.m_ConnectionPoint = pCP;
             this.m_aEventSinkHelpers = new System.Collections.ArrayList();
         }
 

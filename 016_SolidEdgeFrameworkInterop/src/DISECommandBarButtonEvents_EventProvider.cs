@@ -26,7 +26,7 @@ namespace SolidEdge.Framework.Interop
             UCOMIConnectionPoint pCP = null;
             Guid tmp = new Guid(new byte[] { 6, 0xa5, 0x3d, 0x1d, 0xff, 0x9b, 0xd1, 0x11, 0xba, 150, 8, 0, 0x36, 0x23, 6, 2 });
             this.m_ConnectionPointContainer.FindConnectionPoint(ref tmp, out pCP);
-            this.m_ConnectionPoint = (UCOMIConnectionPoint)pCP;
+            this.m_ConnectionPoint = pCP;
             this.m_aEventSinkHelpers = new System.Collections.ArrayList();
         }
 

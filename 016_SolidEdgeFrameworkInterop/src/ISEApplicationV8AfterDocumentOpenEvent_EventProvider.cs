@@ -17,7 +17,7 @@ namespace SolidEdge.Framework.Interop
 		
 			ComTypes.IConnectionPoint  pCP = null;
 			Guid tmp0 = new Guid (new byte[] { 140, 176, 212, 124, 32, 253, 222, 77, 139, 59, 25, 212, 219, 18, 158, 222 });m_ConnectionPointContainer.FindConnectionPoint(ref tmp0, out pCP);
-			m_ConnectionPoint = (ComTypes.IConnectionPoint)pCP;
+			m_ConnectionPoint = pCP;
 			 
 			m_aEventSinkHelpers = new System.Collections.ArrayList();
 		}

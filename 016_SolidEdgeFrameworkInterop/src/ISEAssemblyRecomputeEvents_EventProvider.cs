@@ -53,7 +53,7 @@ namespace SolidEdge.Framework.Interop
             System.Guid tempGUID = new System.Guid(tempArray);
             // A failed lookup throws before either field is set, so the next add runs Init again.
             m_ConnectionPointContainer.FindConnectionPoint(ref tempGUID, out pCP);
-            m_ConnectionPoint = (System.Runtime.InteropServices.UCOMIConnectionPoint)pCP;
+            m_ConnectionPoint = pCP;
             // The list is created only after the lookup succeeds, so it is non-null whenever
             // m_ConnectionPoint is.
             m_aEventSinkHelpers = new System.Collections.ArrayList();

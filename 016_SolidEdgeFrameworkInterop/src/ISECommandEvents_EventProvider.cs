@@ -55,7 +55,7 @@ namespace SolidEdge.Framework.Interop
             // A failed lookup throws here, before either field is set. m_ConnectionPoint then
             // stays null, so the next add call runs Init again.
             m_ConnectionPointContainer.FindConnectionPoint(ref tempGUID, out pCP);
-            m_ConnectionPoint = (System.Runtime.InteropServices.UCOMIConnectionPoint)pCP;
+            m_ConnectionPoint = pCP;
             // The list is created only after the connection point is found, so it is non-null
             // whenever m_ConnectionPoint is.
             m_aEventSinkHelpers = new System.Collections.ArrayList();

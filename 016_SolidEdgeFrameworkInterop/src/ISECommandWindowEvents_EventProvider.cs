@@ -14,7 +14,7 @@ namespace SolidEdge.Framework.Interop
             // on.
             System.Guid casGuid = new System.Guid(new byte[] { 0xd7, 0xff, 0x60, 0x84, 0x24, 0x2a, 0xd1, 0x11, 0xba, 0x2e, 0x08, 0x00, 0x36, 0x23, 0x06, 0x02 });
             m_ConnectionPointContainer.FindConnectionPoint(ref casGuid, out pConnectionPoint);
-            m_ConnectionPoint = (System.Runtime.InteropServices.UCOMIConnectionPoint)pConnectionPoint;
+            m_ConnectionPoint = pConnectionPoint;
             m_aEventSinkHelpers = new System.Collections.ArrayList();
         }
         

@@ -81,7 +81,7 @@ namespace SolidEdge.Framework.Interop
 			System.Guid IID_ISEDividePartEvents = new System.Guid(
 				0x03A58A85, 0x9CFB, 0x11D3, 0xA3, 0xF0, 0x00, 0x04, 0xAC, 0x96, 0x9A, 0x5D);
 			m_ConnectionPointContainer.FindConnectionPoint(ref IID_ISEDividePartEvents, out tmpConnectionPoint);
-			m_ConnectionPoint   = (System.Runtime.InteropServices.UCOMIConnectionPoint)tmpConnectionPoint;
+			m_ConnectionPoint   = tmpConnectionPoint;
 			m_aEventSinkHelpers = new System.Collections.ArrayList();
 		}
 
@@ -339,7 +339,7 @@ namespace SolidEdge.Framework.Interop
 				0x5BDAAD32, 0x966B, 0x11D1, 0xAE, 0xCB, 0x08, 0x00, 0x36, 0x16, 0xCE, 0x02);
 			// The IID must stay that of DISEViewEvents, matching DISEViewEvents_SinkHelper.
 			m_ConnectionPointContainer.FindConnectionPoint(ref IID_DISEViewEvents, out tmpConnectionPoint);
-			m_ConnectionPoint   = (System.Runtime.InteropServices.UCOMIConnectionPoint)tmpConnectionPoint;
+			m_ConnectionPoint   = tmpConnectionPoint;
 			m_aEventSinkHelpers = new System.Collections.ArrayList();
 		}
 
@@ -549,7 +549,7 @@ namespace SolidEdge.Framework.Interop
 			System.Guid IID_ISEApplicationWindowEvents = new System.Guid(
 				0x25045F7B, 0x965C, 0x11D1, 0xBA, 0x90, 0x08, 0x00, 0x36, 0x23, 0x06, 0x02);
 			m_ConnectionPointContainer.FindConnectionPoint(ref IID_ISEApplicationWindowEvents, out tmpConnectionPoint);
-			m_ConnectionPoint   = (System.Runtime.InteropServices.UCOMIConnectionPoint)tmpConnectionPoint;
+			m_ConnectionPoint   = tmpConnectionPoint;
 			m_aEventSinkHelpers = new System.Collections.ArrayList();
 		}
 
@@ -663,7 +663,7 @@ namespace SolidEdge.Framework.Interop
 			System.Guid IID_DISECommandWindowEvents = new System.Guid(
 				0x3B77DE45, 0x6B3E, 0x11D1, 0x91, 0x9E, 0x08, 0x00, 0x36, 0x01, 0xBE, 0x21);
 			m_ConnectionPointContainer.FindConnectionPoint(ref IID_DISECommandWindowEvents, out tmpConnectionPoint);
-			m_ConnectionPoint   = (System.Runtime.InteropServices.UCOMIConnectionPoint)tmpConnectionPoint;
+			m_ConnectionPoint   = tmpConnectionPoint;
 			m_aEventSinkHelpers = new System.Collections.ArrayList();
 		}
 

@@ -40,7 +40,7 @@ namespace SolidEdge.Framework.Interop
             // the container has no connection point for it, the call fails here, on the first add
             // and not at construction.
             this.m_ConnectionPointContainer.FindConnectionPoint(ref tmpGuid, out pCP);
-            this.m_ConnectionPoint = (UCOMIConnectionPoint) pCP;
+            this.m_ConnectionPoint = pCP;
             // A fresh list is created on every Init, so helpers from before the last full removal
             // are never carried over.
             this.m_aEventSinkHelpers = new ArrayList();
@@ -375,7 +375,7 @@ namespace SolidEdge.Framework.Interop
                         190,
                         0x98});
             this.m_ConnectionPointContainer.FindConnectionPoint(ref tmpGuid, out pCP);
-            this.m_ConnectionPoint = (UCOMIConnectionPoint) pCP;
+            this.m_ConnectionPoint = pCP;
             this.m_aEventSinkHelpers = new ArrayList();
         }
         
@@ -686,7 +686,7 @@ namespace SolidEdge.Framework.Interop
                         0x95,
                         0xcb});
             this.m_ConnectionPointContainer.FindConnectionPoint(ref tmpGuid, out pCP);
-            this.m_ConnectionPoint = (UCOMIConnectionPoint) pCP;
+            this.m_ConnectionPoint = pCP;
             this.m_aEventSinkHelpers = new ArrayList();
         }
         
@@ -845,7 +845,7 @@ namespace SolidEdge.Framework.Interop
                         0x9a,
                         0x5d});
             this.m_ConnectionPointContainer.FindConnectionPoint(ref tmpGuid, out pCP);
-            this.m_ConnectionPoint = (UCOMIConnectionPoint) pCP;
+            this.m_ConnectionPoint = pCP;
             this.m_aEventSinkHelpers = new ArrayList();
         }
         

@@ -19,7 +19,7 @@ namespace SolidEdge.Framework.Interop
 			ComTypes.IConnectionPoint  pCP = null;
 			// If this lookup throws, m_ConnectionPoint stays null and the next add tries again.
 			Guid tmp0 = new Guid (new byte[] { 161, 103, 198, 236, 170, 164, 209, 17, 174, 204, 8, 0, 54, 22, 206, 2 });m_ConnectionPointContainer.FindConnectionPoint(ref tmp0, out pCP);
-			m_ConnectionPoint = (ComTypes.IConnectionPoint)pCP;
+			m_ConnectionPoint = pCP;
 			 
 			m_aEventSinkHelpers = new System.Collections.ArrayList();
 		}

@@ -104,7 +104,7 @@ namespace SolidEdge.Framework.Interop
             // If the container has no connection point for this IID, the call throws. The calling
             // add then registers nothing, and both fields stay as they were.
             m_ConnectionPointContainer.FindConnectionPoint(ref IID, out pCP);
-            m_ConnectionPoint = (System.Runtime.InteropServices.UCOMIConnectionPoint)pCP;
+            m_ConnectionPoint = pCP;
             m_aEventSinkHelpers = new System.Collections.ArrayList();
         }
 
@@ -150,7 +150,7 @@ namespace SolidEdge.Framework.Interop
             {
                 // Count is read before any removal, so the check against count further down refers
                 // to the list as it was on entry.
-                int count = (null == m_aEventSinkHelpers) ? 0 : (int)m_aEventSinkHelpers.Count;
+                int count = (null == m_aEventSinkHelpers) ? 0 : m_aEventSinkHelpers.Count;
                 for (int index = 0; index < count; index++)
                 {
                     ISEModelRecomputeEvents_SinkHelper helper = (ISEModelRecomputeEvents_SinkHelper)m_aEventSinkHelpers[index];
@@ -216,7 +216,7 @@ namespace SolidEdge.Framework.Interop
             System.Threading.Monitor.Enter(this);
             try
             {
-                int count = (null == m_aEventSinkHelpers) ? 0 : (int)m_aEventSinkHelpers.Count;
+                int count = (null == m_aEventSinkHelpers) ? 0 : m_aEventSinkHelpers.Count;
                 for (int index = 0; index < count; index++)
                 {
                     ISEModelRecomputeEvents_SinkHelper helper = (ISEModelRecomputeEvents_SinkHelper)m_aEventSinkHelpers[index];
@@ -271,7 +271,7 @@ namespace SolidEdge.Framework.Interop
             System.Threading.Monitor.Enter(this);
             try
             {
-                int count = (null == m_aEventSinkHelpers) ? 0 : (int)m_aEventSinkHelpers.Count;
+                int count = (null == m_aEventSinkHelpers) ? 0 : m_aEventSinkHelpers.Count;
                 for (int index = 0; index < count; index++)
                 {
                     ISEModelRecomputeEvents_SinkHelper helper = (ISEModelRecomputeEvents_SinkHelper)m_aEventSinkHelpers[index];
@@ -326,7 +326,7 @@ namespace SolidEdge.Framework.Interop
             System.Threading.Monitor.Enter(this);
             try
             {
-                int count = (null == m_aEventSinkHelpers) ? 0 : (int)m_aEventSinkHelpers.Count;
+                int count = (null == m_aEventSinkHelpers) ? 0 : m_aEventSinkHelpers.Count;
                 for (int index = 0; index < count; index++)
                 {
                     ISEModelRecomputeEvents_SinkHelper helper = (ISEModelRecomputeEvents_SinkHelper)m_aEventSinkHelpers[index];
@@ -381,7 +381,7 @@ namespace SolidEdge.Framework.Interop
             System.Threading.Monitor.Enter(this);
             try
             {
-                int count = (null == m_aEventSinkHelpers) ? 0 : (int)m_aEventSinkHelpers.Count;
+                int count = (null == m_aEventSinkHelpers) ? 0 : m_aEventSinkHelpers.Count;
                 for (int index = 0; index < count; index++)
                 {
                     ISEModelRecomputeEvents_SinkHelper helper = (ISEModelRecomputeEvents_SinkHelper)m_aEventSinkHelpers[index];
@@ -436,7 +436,7 @@ namespace SolidEdge.Framework.Interop
             System.Threading.Monitor.Enter(this);
             try
             {
-                int count = (null == m_aEventSinkHelpers) ? 0 : (int)m_aEventSinkHelpers.Count;
+                int count = (null == m_aEventSinkHelpers) ? 0 : m_aEventSinkHelpers.Count;
                 for (int index = 0; index < count; index++)
                 {
                     ISEModelRecomputeEvents_SinkHelper helper = (ISEModelRecomputeEvents_SinkHelper)m_aEventSinkHelpers[index];
@@ -574,7 +574,7 @@ namespace SolidEdge.Framework.Interop
             // The IID of the outgoing interface requested for this provider's connection point.
             System.Guid IID = new System.Guid(0x3B77DE43, 0x6B3E, 0x11D1, 0x91, 0x9E, 0x08, 0x00, 0x36, 0x01, 0xBE, 0x21);
             m_ConnectionPointContainer.FindConnectionPoint(ref IID, out pCP);
-            m_ConnectionPoint = (System.Runtime.InteropServices.UCOMIConnectionPoint)pCP;
+            m_ConnectionPoint = pCP;
             m_aEventSinkHelpers = new System.Collections.ArrayList();
         }
 
@@ -619,7 +619,7 @@ namespace SolidEdge.Framework.Interop
             {
                 // Read before removal, so a count of 1 means the list is empty once the match is
                 // removed.
-                int count = (null == m_aEventSinkHelpers) ? 0 : (int)m_aEventSinkHelpers.Count;
+                int count = (null == m_aEventSinkHelpers) ? 0 : m_aEventSinkHelpers.Count;
                 for (int index = 0; index < count; index++)
                 {
                     DISEMouseEvents_SinkHelper helper = (DISEMouseEvents_SinkHelper)m_aEventSinkHelpers[index];
@@ -679,7 +679,7 @@ namespace SolidEdge.Framework.Interop
             System.Threading.Monitor.Enter(this);
             try
             {
-                int count = (null == m_aEventSinkHelpers) ? 0 : (int)m_aEventSinkHelpers.Count;
+                int count = (null == m_aEventSinkHelpers) ? 0 : m_aEventSinkHelpers.Count;
                 for (int index = 0; index < count; index++)
                 {
                     DISEMouseEvents_SinkHelper helper = (DISEMouseEvents_SinkHelper)m_aEventSinkHelpers[index];
@@ -734,7 +734,7 @@ namespace SolidEdge.Framework.Interop
             System.Threading.Monitor.Enter(this);
             try
             {
-                int count = (null == m_aEventSinkHelpers) ? 0 : (int)m_aEventSinkHelpers.Count;
+                int count = (null == m_aEventSinkHelpers) ? 0 : m_aEventSinkHelpers.Count;
                 for (int index = 0; index < count; index++)
                 {
                     DISEMouseEvents_SinkHelper helper = (DISEMouseEvents_SinkHelper)m_aEventSinkHelpers[index];
@@ -789,7 +789,7 @@ namespace SolidEdge.Framework.Interop
             System.Threading.Monitor.Enter(this);
             try
             {
-                int count = (null == m_aEventSinkHelpers) ? 0 : (int)m_aEventSinkHelpers.Count;
+                int count = (null == m_aEventSinkHelpers) ? 0 : m_aEventSinkHelpers.Count;
                 for (int index = 0; index < count; index++)
                 {
                     DISEMouseEvents_SinkHelper helper = (DISEMouseEvents_SinkHelper)m_aEventSinkHelpers[index];
@@ -844,7 +844,7 @@ namespace SolidEdge.Framework.Interop
             System.Threading.Monitor.Enter(this);
             try
             {
-                int count = (null == m_aEventSinkHelpers) ? 0 : (int)m_aEventSinkHelpers.Count;
+                int count = (null == m_aEventSinkHelpers) ? 0 : m_aEventSinkHelpers.Count;
                 for (int index = 0; index < count; index++)
                 {
                     DISEMouseEvents_SinkHelper helper = (DISEMouseEvents_SinkHelper)m_aEventSinkHelpers[index];
@@ -899,7 +899,7 @@ namespace SolidEdge.Framework.Interop
             System.Threading.Monitor.Enter(this);
             try
             {
-                int count = (null == m_aEventSinkHelpers) ? 0 : (int)m_aEventSinkHelpers.Count;
+                int count = (null == m_aEventSinkHelpers) ? 0 : m_aEventSinkHelpers.Count;
                 for (int index = 0; index < count; index++)
                 {
                     DISEMouseEvents_SinkHelper helper = (DISEMouseEvents_SinkHelper)m_aEventSinkHelpers[index];

@@ -31,7 +31,7 @@ namespace SolidEdge.Framework.Interop
             UCOMIConnectionPoint pCP = null;
             Guid tmp = new Guid(new byte[] { 0x48, 0x6b, 0x46, 0x19, 0x10, 0x2a, 0xd1, 0x11, 0xba, 0x2e, 8, 0, 0x36, 0x23, 6, 2 });
             this.m_ConnectionPointContainer.FindConnectionPoint(ref tmp, out pCP);
-            this.m_ConnectionPoint = (UCOMIConnectionPoint)pCP;
+            this.m_ConnectionPoint = pCP;
             this.m_aEventSinkHelpers = new System.Collections.ArrayList();
         }
 

@@ -22,7 +22,7 @@ namespace SolidEdge.Framework.Interop
             UCOMIConnectionPoint pCP = null;
             Guid tmp = new Guid(new byte[] { 0xa7, 0x88, 0x8a, 0x76, 0x17, 0xc4, 0x3a, 0x45, 0xa7, 12, 250, 0x29, 0x23, 0x79, 0xc1, 0x48 });
             this.m_ConnectionPointContainer.FindConnectionPoint(ref tmp, out pCP);
-            this.m_ConnectionPoint = (UCOMIConnectionPoint)pCP;
+            this.m_ConnectionPoint = pCP;
             this.m_aEventSinkHelpers = new System.Collections.ArrayList();
         }
 

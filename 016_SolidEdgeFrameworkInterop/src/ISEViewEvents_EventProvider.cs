@@ -20,7 +20,7 @@ namespace SolidEdge.Framework.Interop
 			Guid tmp0 = new Guid (new byte[] { 49, 173, 218, 91, 107, 150, 209, 17, 174, 203, 8, 0, 54, 22, 206, 2 });m_ConnectionPointContainer.FindConnectionPoint(ref tmp0, out pCP);
 			// If FindConnectionPoint throws, m_ConnectionPoint is still null, so the next add
 			// calls Init again.
-			m_ConnectionPoint = (ComTypes.IConnectionPoint)pCP;
+			m_ConnectionPoint = pCP;
 			 
 			m_aEventSinkHelpers = new System.Collections.ArrayList();
 		}
