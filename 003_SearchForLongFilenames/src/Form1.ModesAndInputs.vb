@@ -1,6 +1,5 @@
-' Members of Form1 that the other parts of the form call or that its controls need, written after their
-' siblings: the mode buttons as ModeTC, the browse buttons as Button9, the property readers as
-' GetNonStructuredStorageProperty.
+' Members of Form1 that the other parts of the form call or that its controls need: the mode
+' buttons, the browse buttons and the property readers.
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
