@@ -171,7 +171,7 @@ Partial Public Class Form1
                 End If
                 ' The status label is refreshed only in this branch, so it is not updated for the
                 ' very first file found.
-                LblStatus.Text = "Processing folders  !!!! ..... number of files found -> " & CStr(strFileNames.Count.ToString)
+                LblStatus.Text = "Processing folders  !!!! ..... number of files found -> " & strFileNames.Count.ToString
                 Me.Refresh()
 
             End If

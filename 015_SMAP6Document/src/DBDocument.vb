@@ -480,10 +480,10 @@ Partial Public Class DBDocument
             InterPLinks.Clear()
             m_LinksLoadedMain = False
         End If
-        If m_LinksLoadedMain Then Return CInt(Links.Count + InterPLinks.Count)
+        If m_LinksLoadedMain Then Return Links.Count + InterPLinks.Count
         DB.DBDoc.GetLinkedFiles(Me, DA)
         m_LinksLoadedMain = True
-        Return CInt(Links.Count + InterPLinks.Count)
+        Return Links.Count + InterPLinks.Count
     End Function
 
     Public Function DB_ReadAllLinks(Optional ByVal bForceRead As Boolean = False) As Boolean Implements I_SMAPDocument.DB_ReadAllLinks
@@ -534,10 +534,10 @@ Partial Public Class DBDocument
             Me.InterPReferences.Clear()
             m_RefLoaded = False
         End If
-        If m_RefLoaded Then Return CInt(Me.References.Count + Me.InterPReferences.Count)
+        If m_RefLoaded Then Return Me.References.Count + Me.InterPReferences.Count
         DB.DBDoc.GetReferecedFiles(Me, DA)
         m_RefLoaded = True
-        Return CInt(Me.References.Count + Me.InterPReferences.Count)
+        Return Me.References.Count + Me.InterPReferences.Count
     End Function
     Public ReadOnly Property DB_ReferencesLoaded() As Boolean Implements I_SMAPDocument.DB_ReferencesLoaded
         Get
