@@ -130,13 +130,7 @@ namespace AlleVia.Common
 
         public void Remove(T item)
         {
-            if (_d.ContainsKey(item.ID))
-            {
-                T stored = _d[item.ID];
-                _d.Remove(item.ID);
-                _l.Remove(stored);
-                OnAfterRemove(stored);
-            }
+            Remove(item.ID);
         }
         public void Remove(TID id)
         {
