@@ -53,9 +53,10 @@ Partial Public Class Form1
     Private Sub Button4_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button4.Click
         'find folder to place logfile in
         With FolderBrowserDialog1
-            .ShowDialog()
-            ' The log file name is fixed, and only its folder is chosen.
-            TxtLogFile.Text = .SelectedPath & "\" & "AnalysisOfSolidEdgefiles.txt"
+            If .ShowDialog() = DialogResult.OK Then
+                ' The log file name is fixed, and only its folder is chosen.
+                TxtLogFile.Text = .SelectedPath & "\" & "AnalysisOfSolidEdgefiles.txt"
+            End If
         End With
         FolderBrowserDialog1.Dispose()
 
@@ -504,12 +505,12 @@ Partial Public Class Form1
 
                 lookInRange = objExcel.ActiveSheet.usedrange
 
-                ' Find matches part of the cell text, ignoring case. The search starts after the
+                ' Find matches the whole cell text, ignoring case. The search starts after the
                 ' active cell and goes column by column.
                 rng = lookInRange.Find(What:=fname, _
                                        After:=objExcel.ActiveCell, _
                                        LookIn:=Excel.XlFindLookIn.xlValues, _
-                                       LookAt:=Excel.XlLookAt.xlPart, _
+                                       LookAt:=Excel.XlLookAt.xlWhole, _
                                        SearchOrder:=Excel.XlSearchOrder.xlByColumns, _
                                        SearchDirection:=Excel.XlSearchDirection.xlNext, _
                                        MatchCase:=False, _
