@@ -86,6 +86,18 @@ Partial Public Class Form1
 
         Catch ex As Exception
             CheckSEProperty = False
+        Finally
+            If Not my_properties Is Nothing Then
+                Try
+                    my_properties.Close()
+                Catch
+                End Try
+                While System.Runtime.InteropServices.Marshal.IsComObject(my_properties) AndAlso System.Runtime.InteropServices.Marshal.ReleaseComObject(my_properties) > 0
+                End While
+
+                my_properties = Nothing
+                CleanUpMemory()
+            End If
         End Try
 
     End Function
