@@ -73,6 +73,11 @@ Module Module1
             'shouldn't run into this error, but just in case
             MsgBoxCustom("Can not determine what version of Solid Edge is loaded", _
                    MsgBoxStyle.OkOnly, "Data Prep - Analyze Files")
+        Finally
+            If seInstallObject IsNot Nothing Then
+                If System.Runtime.InteropServices.Marshal.IsComObject(seInstallObject) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(seInstallObject)
+                seInstallObject = Nothing
+            End If
         End Try
     End Sub
 
@@ -98,9 +103,9 @@ Module Module1
         End If
 
         If sTitle IsNot Nothing Then
-            MsgBox(sPrompt, Buttons, Title)
+            result = MsgBox(sPrompt, Buttons, sTitle)
         Else
-            MsgBox(sPrompt, Buttons, Nothing)
+            result = MsgBox(sPrompt, Buttons, Nothing)
         End If
 
         Return result
