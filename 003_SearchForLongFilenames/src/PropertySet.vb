@@ -97,7 +97,6 @@ Partial Public Class PropertySet
         ' A named spec lets storage create the name-to-ID mapping. The ID passed to WriteMultiple
         ' is the lowest ID it may assign to the new name.
         spec.ulKind = PropSpecKind.LPWStr ' We only use Unicode strings.
-        spec.PROPID = Marshal.StringToCoTaskMemUni(name)
 
         ' Set the value into the propVariant.
         Dim propVar As PropVariant = Nothing
@@ -111,6 +110,7 @@ Partial Public Class PropertySet
         Try
             ' We can now send the property onto the IPropertyStorage
             ' interface.
+            spec.PROPID = Marshal.StringToCoTaskMemUni(name)
             oStorage = Me.Open()
             ' One property per call. The property is recorded locally only if this write does not
             ' throw.
@@ -140,6 +140,7 @@ Partial Public Class PropertySet
             ' up the propvariant as it should be finished by the 
             ' garbage collector.  I need to look into disposing of
             ' propvariants in any other way.
+            Marshal.FreeCoTaskMem(spec.PROPID)
             If Not IsNothing(oStorage) Then
                 Marshal.ReleaseComObject(oStorage)
                 oStorage = Nothing
