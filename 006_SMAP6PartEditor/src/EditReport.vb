@@ -118,7 +118,7 @@ Public Class EditReport
             si.lm = lm
             si.Read(strFile)
         Catch ex As Exception
-            lm.Log(ex)
+            Log(ex)
         End Try
 
         ' A multi-part file edits only the single stream of the chosen variant. Its variation
@@ -131,6 +131,7 @@ Public Class EditReport
             Case SMAPInfo.STREAM_TYPE.MULTISTREAM
                 ' Aktuelle Variante sicherstellen
                 If nVariant >= si.ms.nPartCount Then nVariant = 0
+                Me.nVariant = nVariant
                 ' A variant at or beyond nPartCount falls back to the first variant.
                 ss = si.ms.SS(nVariant)
                 ' Variationsattribute hinzufügen
@@ -141,7 +142,7 @@ Public Class EditReport
         Try
             bc.Read(strFile)
         Catch ex As Exception
-            lm.Log(ex)
+            Log(ex)
             ' A BC stream that fails to read is set to Nothing, and Write then deletes the BC
             ' stream from the file instead of writing it.
             bc = Nothing
@@ -151,7 +152,7 @@ Public Class EditReport
         Try
             pip.Read(strFile)
         Catch ex As Exception
-            lm.Log(ex)
+            Log(ex)
             ' As with BC, a piping stream that fails to read ends up deleted from the file by
             ' Write.
             pip = Nothing
@@ -767,6 +768,7 @@ Public Class EditReport
 
     Public Sub SetMode(ByVal nem As EDIT_MODE, ByVal pt As PART_TYPE) Implements I_EditControl.SetMode
         em = nem
+        ptype = pt
         Dim ec As I_EditControl
         For Each ec In colEditControls
             ec.SetMode(em, ptype)
@@ -858,6 +860,16 @@ Public Class EditReport
         If cats IsNot Nothing Then
             cats.Dispose()
             cats = Nothing
+        End If
+
+        If bc IsNot Nothing Then
+            bc.Dispose()
+            bc = Nothing
+        End If
+
+        If pip IsNot Nothing Then
+            pip.Dispose()
+            pip = Nothing
         End If
     End Sub
 #End Region
