@@ -159,8 +159,10 @@ Public Overridable Property Report() As EditReport Implements I_EditControl.Repo
         ' The preview button also needs a code. txtPreviewCode_TextChanged keeps this in step.
         Me.btnPreviewCode.Enabled = (em >= EDIT_MODE.EDIT_SMAP_NOCHAR) And txtPreviewCode.TextLength > 0
 
-        frmCat.SetMode(em, er.ptype)
-        Me.frmVisNavCat.SetMode(em, er.ptype)
+        If Not er Is Nothing Then
+            frmCat.SetMode(em, er.ptype)
+            Me.frmVisNavCat.SetMode(em, er.ptype)
+        End If
         ' The mode is stored last. Validate, txtVersion_Leave and the file-name and preview
         ' handlers read it.
         Me.em = em
@@ -241,6 +243,7 @@ Public Overridable Property Report() As EditReport Implements I_EditControl.Repo
 
                     ' GUIDs are assigned before the lookup below, which matches properties by
                     ' guidProp.
+                    Dim lmPrev As LogMan = SharedLogBase.lm
                     Try
                         SharedLogBase.lm = New EmptyLogMan(False)
                         DataGuide.dg.AssignGUIDs(er.ss.si)
@@ -248,6 +251,8 @@ Public Overridable Property Report() As EditReport Implements I_EditControl.Repo
                         RaiseEvent WantFocus()
                         lm.Log(ex)
                         Return False
+                    Finally
+                        SharedLogBase.lm = lmPrev
                     End Try
                     With er.ss.si.pm
                         Dim n As Integer
@@ -319,6 +324,7 @@ Public Overridable Property Report() As EditReport Implements I_EditControl.Repo
             ' For default-language streams, GUIDs are assigned in EDIT_SMAP_NOCHAR and above. In
             ' EDIT_SMAP_CHAR_LD they are assigned only while the part has no GUID.
             If (em >= EDIT_MODE.EDIT_SMAP_NOCHAR OrElse (em >= EDIT_MODE.EDIT_SMAP_CHAR_LD And [Global].IsEmptyGuid(er.ss.SD.guidPart))) And (SmapLang = DefLang) Then
+                Dim lmPrev2 As LogMan = SharedLogBase.lm
                 Try
                     SharedLogBase.lm = New EmptyLogMan(False)
                     DataGuide.dg.AssignGUIDs(er.ss.si)
@@ -326,6 +332,8 @@ Public Overridable Property Report() As EditReport Implements I_EditControl.Repo
                     RaiseEvent WantFocus()
                     lm.Log(ex)
                     Return False
+                Finally
+                    SharedLogBase.lm = lmPrev2
                 End Try
             End If
         End If
