@@ -29,11 +29,12 @@ Public Class ctrFrameDesign
             Me.lblPartType.Text = AlleVia.Common.Singleton(Of AlleVia.Common.LRS).Instance("strPartType", "#<strPartType>") & ":"
 
             Try
-                ' If this throws, htPartTypes stays Nothing, the loop below fails into the outer
-                ' Catch, and the combo stays empty.
+                ' If this throws, the error is logged, htPartTypes is left empty and the combo
+                ' stays empty.
                 Me.htPartTypes = StdCodeHelper.GetPartTypesByCatalog(CAT_ID.FRAME_PROFILE, True)
             Catch ex As Exception
-
+                SharedLogBase.Log(ex)
+                Me.htPartTypes = New Collections.Specialized.OrderedDictionary
             End Try
 
             For Each de As DictionaryEntry In htPartTypes
@@ -132,8 +133,10 @@ Public Class ctrFrameDesign
                     Me.cmbPartType.SelectedIndex = -1
                 End If
             Else
-                Me.cmbPartType.SelectedIndex = 0
-                er.PartType = CStr(htPartTypes.Item(Me.cmbPartType.SelectedItem))
+                If Me.cmbPartType.Items.Count > 0 Then
+                    Me.cmbPartType.SelectedIndex = 0
+                    er.PartType = CStr(htPartTypes.Item(Me.cmbPartType.SelectedItem))
+                End If
             End If
         Else
             ' Unchecking always drops the part type to an empty string.
