@@ -450,7 +450,19 @@ Friend Class frmCategory
             ' The edited node is replaced by a new CatNode appended to the same sibling list and
             ' tagged again as user-made.
             c.Remove(e.Node)
+            Dim oldNode As CatNode = CType(e.Node, CatNode)
             Dim newNode As New CatNode(e.Label, "", -1, EMPTY_GUID, 0, 0, 0)
+            newNode.catGUID = oldNode.catGUID
+            newNode.Specification = oldNode.Specification
+            newNode.Norm = oldNode.Norm
+            newNode.Catalog = oldNode.Catalog
+            newNode.nPartVersion = oldNode.nPartVersion
+            newNode.VNC = oldNode.VNC
+            While oldNode.Nodes.Count > 0
+                Dim child As TreeNode = oldNode.Nodes(0)
+                oldNode.Nodes.RemoveAt(0)
+                newNode.Nodes.Add(child)
+            End While
             c.Add(newNode)
             newNode.Tag = "my"
             tvwCat.Refresh()
