@@ -25,7 +25,7 @@ Partial Friend Class frmMain
         Try
             cmbLanguage.SelectedItem = Base.Utils.LangToString(AlleVia.Common.Singleton(Of AlleVia.Common.LRS).Instance.Language)
         Catch ex As Exception
-            cmbLanguage.SelectedItem = 0
+            If cmbLanguage.Items.Count > 0 Then cmbLanguage.SelectedIndex = 0
         End Try
 
         ' These two tabs are always removed and are never added back.
@@ -154,7 +154,7 @@ Partial Friend Class frmMain
             ' Any answer other than No returns False, which keeps the dialog open. No switches the
             ' result to Cancel, so the form closes without accepting the data.
             If MsgBox(AlleVia.Common.Singleton(Of AlleVia.Common.LRS).Instance("peInvalidData", "#<peInvalidData>"),
-            MsgBoxStyle.YesNo Or MsgBoxStyle.Critical Or MsgBoxStyle.Question, Base.LogMan.strApp) <> MsgBoxResult.No Then
+            MsgBoxStyle.YesNo Or MsgBoxStyle.Question, Base.LogMan.strApp) <> MsgBoxResult.No Then
                 Return False
             Else
                 DialogResult = DialogResult.Cancel
