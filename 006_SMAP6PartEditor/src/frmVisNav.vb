@@ -137,7 +137,7 @@ Partial Public Class frmVisNav
             ' The format check uses the end text, but the existence check uses the full code.
             ' Choosing OK reuses the existing user node.
             If repVisNav.UserNodeExists(Me.VNC) Then
-                If MsgBox(AlleVia.Common.Singleton(Of AlleVia.Common.LRS).Instance("peUserNodeAlreadyExist", "#<peUserNodeAlreadyExist>"), MsgBoxStyle.OkCancel + MsgBoxStyle.Question + MsgBoxStyle.Critical, LogMan.strApp) <> MsgBoxResult.Ok Then
+                If MsgBox(AlleVia.Common.Singleton(Of AlleVia.Common.LRS).Instance("peUserNodeAlreadyExist", "#<peUserNodeAlreadyExist>"), MsgBoxStyle.OkCancel + MsgBoxStyle.Question, LogMan.strApp) <> MsgBoxResult.Ok Then
                     Return False
                 End If
             End If
@@ -212,6 +212,7 @@ Partial Public Class frmVisNav
     End Sub
 
     Private Sub LoadImage()
+        DisposeImage()
         ' A missing file shows the template image.
         If FileServer.FileExists(txtEndImage.Text) Then
             Me.pbxEndCat.Image = FileServer.ReadBitmap(txtEndImage.Text)
@@ -224,13 +225,15 @@ Partial Public Class frmVisNav
     ''' instead.
     ''' </summary>
     Protected Overridable Function GetExtractPreview() As String
+        Dim bmpPreview As Bitmap = Nothing
         Try
-            Dim bmpPreview As Bitmap = utils.ExtractPreview(Me.er.strFilePath, 0, 0)
+            bmpPreview = utils.ExtractPreview(Me.er.strFilePath, 0, 0)
             Dim strGen As String = Base.FileServer.BuildPath(FileServer.GetTempDirectory, "VisNavPreview.png")
             Base.FileServer.WriteBitmap(bmpPreview, strGen, System.Drawing.Imaging.ImageFormat.Png)
             bmpPreview.Dispose()
             Return strGen
         Catch ex As Exception
+            If bmpPreview IsNot Nothing Then bmpPreview.Dispose()
             Return VisNavHelper.ImageTemplatePath
         End Try
     End Function
