@@ -168,8 +168,7 @@ Partial Public Class fxgEditCharacteristics
     Public Overrides Function Validate(ByVal val As PART_TYPE, ByVal lm As LogMan) As Boolean
         Validate = True
 
-        ' Any exception ends the check silently and keeps the result reached so far, which is True
-        ' if nothing was reported yet.
+        ' Any exception ends the check. It is logged and the result becomes False.
         Try
 
             Dim ctg As New Category()
@@ -206,7 +205,8 @@ Partial Public Class fxgEditCharacteristics
             End If
 
         Catch ex As Exception
-
+            SharedLogBase.Log(ex)
+            Validate = False
         End Try
 
     End Function
