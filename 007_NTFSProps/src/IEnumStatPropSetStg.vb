@@ -11,8 +11,8 @@ Friend Interface IEnumStatPropSetStg
     <PreserveSig()> _
     Function [Next]( _
     <InAttribute()> ByVal celt As Integer, _
-    <OutAttribute()> ByVal rgelt As StatPropSetStg, _
-    <OutAttribute()> ByVal pceltFetched As Integer) As Integer
+    <OutAttribute()> ByRef rgelt As StatPropSetStg, _
+    <OutAttribute()> ByRef pceltFetched As Integer) As Integer
 
     <PreserveSig()> _
     Function Skip( _
@@ -24,6 +24,6 @@ Friend Interface IEnumStatPropSetStg
     <PreserveSig()> _
     Function Clone( _
     <OutAttribute(), MarshalAs(UnmanagedType.Interface)> _
-        ByVal ppenum As IEnumStatPropSetStg) As Integer
+        ByRef ppenum As IEnumStatPropSetStg) As Integer
 
 End Interface
