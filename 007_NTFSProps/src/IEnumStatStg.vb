@@ -16,7 +16,7 @@ Friend Interface IEnumStatStg
     Function [Next]( _
 <InAttribute()> ByVal celt As Integer, _
 <InAttribute(), OutAttribute()> ByRef rgelt As System.Runtime.InteropServices.ComTypes.STATSTG, _
-<OutAttribute()> ByVal pceltFetched As Integer) As Integer
+<OutAttribute()> ByRef pceltFetched As Integer) As Integer
 
     <PreserveSig()> _
     Function Skip( _
@@ -28,6 +28,6 @@ Friend Interface IEnumStatStg
     <PreserveSig()> _
     Function Clone( _
 <OutAttribute(), _
-MarshalAs(UnmanagedType.Interface)> ByVal ppenum As IEnumStatStg) As Integer
+MarshalAs(UnmanagedType.Interface)> ByRef ppenum As IEnumStatStg) As Integer
 
 End Interface
