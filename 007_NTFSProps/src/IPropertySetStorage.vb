@@ -42,6 +42,6 @@ Friend Interface IPropertySetStorage
     <PreserveSig()> _
     Function [Enum]( _
 <OutAttribute(), MarshalAs(UnmanagedType.Interface)> _
-ByVal ppenum As IEnumStatPropSetStg) As Integer
+ByRef ppenum As IEnumStatPropSetStg) As Integer
 
 End Interface
