@@ -16,7 +16,7 @@ Friend Interface IStorage
 ByVal grfMode As STGM, _
 ByVal reserved1 As Integer, _
 ByVal reserved2 As Integer, _
-<OutAttribute()> ByVal ppstm As IStream) As Integer
+<OutAttribute()> ByRef ppstm As IStream) As Integer
 
     <PreserveSig()> _
     Function OpenStream( _
@@ -24,7 +24,7 @@ ByVal reserved2 As Integer, _
 ByVal reserved1 As Integer, _
 ByVal grfMode As STGM, _
 ByVal reserved2 As Integer, _
-<OutAttribute(), MarshalAs(UnmanagedType.Interface)> ByVal ppstm As IStream) As Integer
+<OutAttribute(), MarshalAs(UnmanagedType.Interface)> ByRef ppstm As IStream) As Integer
 
     ''' <summary>
     ''' Create and open methods hand back the new object through their last argument, and the
@@ -36,7 +36,7 @@ ByVal reserved2 As Integer, _
 ByVal grfMode As STGM, _
 ByVal reserved1 As Integer, _
 ByVal reserved2 As Integer, _
-<OutAttribute(), MarshalAs(UnmanagedType.Interface)> ByVal ppstg As IStorage) As Integer
+<OutAttribute(), MarshalAs(UnmanagedType.Interface)> ByRef ppstg As IStorage) As Integer
 
     <PreserveSig()> _
 Function OpenStorage( _
@@ -45,7 +45,7 @@ ByVal pstgPriority As Integer, _
 ByVal grfMode As STGM, _
 ByVal snbExclude As Integer, _
 ByVal reserved As Integer, _
-<OutAttribute(), MarshalAs(UnmanagedType.Interface)> ByVal ppstg As IStorage) As Integer
+<OutAttribute(), MarshalAs(UnmanagedType.Interface)> ByRef ppstg As IStorage) As Integer
 
     ''' <summary>
     ''' rgiidExclude is meant to hold ciidExclude Guids. Passed ByRef as a single Guid, only one can
@@ -81,7 +81,7 @@ ByVal grfCommitFlags As StgC) As Integer
 ByVal reserved1 As Integer, _
 ByVal reserved2 As Integer, _
 ByVal reserved3 As Integer, _
-<OutAttribute(), MarshalAs(UnmanagedType.Interface)> ByVal ppenum As IEnumStatStg) As Integer
+<OutAttribute(), MarshalAs(UnmanagedType.Interface)> ByRef ppenum As IEnumStatStg) As Integer
 
     <PreserveSig()> _
     Function DestroyElement( _
@@ -115,7 +115,7 @@ ByVal grfMask As Integer) As Integer
 
     <PreserveSig()> _
     Function Stat( _
-<OutAttribute()> ByVal pstatstg As System.Runtime.InteropServices.ComTypes.STATSTG, _
+<OutAttribute()> ByRef pstatstg As System.Runtime.InteropServices.ComTypes.STATSTG, _
 ByVal grfStatFlag As StatFlag) As Integer
 
 End Interface
