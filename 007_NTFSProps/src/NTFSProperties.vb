@@ -80,7 +80,7 @@ Public Class NTFSProperties
         ' The open mode and format values are shared with GetFileCustomInfo, so change both calls
         ' together.
         hRslt = NativeMethods.StgOpenStorageEx(filename, _
-                                            18, _
+                                            16, _
                                             CType(4, StgFmt), 0, 0, 0, _
                                             IID_IPropertySetStorage, _
                                             iPropertySetStorage)
@@ -97,6 +97,7 @@ Public Class NTFSProperties
 
         ' Any nonzero result is treated as failure here, because VB converts the Integer to True.
         If hRslt Then
+            System.Runtime.InteropServices.Marshal.ReleaseComObject(iPropertySetStorage)
             ' This hex literal is a negative Integer, so it compares equal to the signed HRESULT.
             If hRslt = &H80030002 Then
                 Return result
@@ -111,6 +112,8 @@ Public Class NTFSProperties
         hRslt = iTargetProperty.Enum(iEnumSTATPROPSTG)
 
         If hRslt <> 0 Then
+            System.Runtime.InteropServices.Marshal.ReleaseComObject(iTargetProperty)
+            System.Runtime.InteropServices.Marshal.ReleaseComObject(iPropertySetStorage)
             Throw New Exception(String.Format("IPropertyStorage.Enum failed with {0} &H{1}: {2}", hRslt, Convert.ToString(hRslt, 16), CType(hRslt, StorageHResults).ToString))
         End If
 
@@ -196,6 +199,7 @@ Public Class NTFSProperties
         Loop Until pCeltFetched = 0
 
         System.Runtime.InteropServices.Marshal.ReleaseComObject(iEnumSTATPROPSTG)
+        System.Runtime.InteropServices.Marshal.ReleaseComObject(iTargetProperty)
         System.Runtime.InteropServices.Marshal.ReleaseComObject(iPropertySetStorage)
 
         Return result
@@ -226,7 +230,7 @@ Public Class NTFSProperties
             Dim iTargetProperty As IPropertyStorage
 
             hRslt = NativeMethods.StgOpenStorageEx(filename, _
-                                                18, _
+                                                16, _
                                                 CType(4, StgFmt), 0, 0, 0, _
                                                 IID_IPropertySetStorage, _
                                                 iPropertySetStorage)
@@ -242,8 +246,9 @@ Public Class NTFSProperties
             hRslt = iPropertySetStorage.Open(FMTID_UserDefinedProperties, STGM.ShareExclusive, iTargetProperty)
 
             If hRslt Then
+                System.Runtime.InteropServices.Marshal.ReleaseComObject(iPropertySetStorage)
                 If hRslt = &H80030002 Then
-                    GetFileCustomInfo = ""
+                    Return ""
                 Else
                     Throw New Exception(String.Format("IPropertySetStorage.Open failed with {0} &H{1}: {2}", hRslt, Convert.ToString(hRslt, 16), CType(hRslt, StorageHResults).ToString))
                 End If
@@ -254,6 +259,8 @@ Public Class NTFSProperties
             hRslt = iTargetProperty.Enum(iEnumSTATPROPSTG)
 
             If hRslt <> 0 Then
+                System.Runtime.InteropServices.Marshal.ReleaseComObject(iTargetProperty)
+                System.Runtime.InteropServices.Marshal.ReleaseComObject(iPropertySetStorage)
                 Throw New Exception(String.Format("IPropertyStorage.Enum failed with {0} &H{1}: {2}", hRslt, Convert.ToString(hRslt, 16), CType(hRslt, StorageHResults).ToString))
             End If
 
@@ -276,26 +283,29 @@ Public Class NTFSProperties
                     iPROPSPEC.ulKind = PRSPEC_PROPID
                     Dim tagPROPVARIANT As [Variant]
 
-                    hRslt = iTargetProperty.ReadMultiple(1, iPROPSPEC, tagPROPVARIANT)
                     ' String = here follows the project's Option Compare setting.
                     If iNextStatPROPSTG.lpwstrName = oString Then
+                        hRslt = iTargetProperty.ReadMultiple(1, iPROPSPEC, tagPROPVARIANT)
                         ' Each match releases the enumerator and the storage itself, because
                         ' Return skips the releases after the loop.
                         If oString = "Document Number" Then
                             Dim oword As String = tagPROPVARIANT.GetString
                             System.Runtime.InteropServices.Marshal.ReleaseComObject(iEnumSTATPROPSTG)
+                            System.Runtime.InteropServices.Marshal.ReleaseComObject(iTargetProperty)
                             System.Runtime.InteropServices.Marshal.ReleaseComObject(iPropertySetStorage)
                             Return oword
                         End If
                         If oString = "Revision Number" Then
                             Dim oword As String = tagPROPVARIANT.GetString
                             System.Runtime.InteropServices.Marshal.ReleaseComObject(iEnumSTATPROPSTG)
+                            System.Runtime.InteropServices.Marshal.ReleaseComObject(iTargetProperty)
                             System.Runtime.InteropServices.Marshal.ReleaseComObject(iPropertySetStorage)
                             Return oword
                         End If
                         If oString = "Teamcenter Item Type" Then
                             Dim oword As String = tagPROPVARIANT.GetString
                             System.Runtime.InteropServices.Marshal.ReleaseComObject(iEnumSTATPROPSTG)
+                            System.Runtime.InteropServices.Marshal.ReleaseComObject(iTargetProperty)
                             System.Runtime.InteropServices.Marshal.ReleaseComObject(iPropertySetStorage)
                             Return oword
                         End If
@@ -305,6 +315,7 @@ Public Class NTFSProperties
             Loop Until pCeltFetched = 0
 
             System.Runtime.InteropServices.Marshal.ReleaseComObject(iEnumSTATPROPSTG)
+            System.Runtime.InteropServices.Marshal.ReleaseComObject(iTargetProperty)
             System.Runtime.InteropServices.Marshal.ReleaseComObject(iPropertySetStorage)
 
         Catch ex As Exception
