@@ -78,6 +78,7 @@ End Enum
 ''' Field order and sizes must match the native structure, because it is filled in by the
 ''' system.
 ''' </summary>
+<StructLayout(LayoutKind.Sequential, Pack:=4)> _
 Friend Structure StatPropSetStg
     Public fmtid As Guid 'The identifier for the property set contained in this property
     Public clsid As Guid ' The CLSID of the property set.
