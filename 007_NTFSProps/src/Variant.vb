@@ -31,7 +31,7 @@ Friend Structure [Variant]
     End Function
 
     Public Function GetInteger() As Integer
-        Return Ptr.ToInt32()
+        Return BitConverter.ToInt32(BitConverter.GetBytes([Long]), 0)
     End Function
 
 End Structure
