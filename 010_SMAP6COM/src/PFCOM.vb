@@ -166,6 +166,7 @@ Public Class PFCOM
     End Function
 
     Protected Function IsPFFilterEmpty() As Boolean
+        If PFFilter Is Nothing Then Return True
         If PFFilter IsNot Nothing Then
             If PFFilter.Length = 0 Or PFFilter.Length = 1 AndAlso PFFilter(0) = "" Then Return True
         End If
@@ -772,6 +773,7 @@ Public Class PFCOM
             '
             Try
                 tCATIA = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\\Calvalin Solutions\\Standard Parts", True)
+                If tCATIA IsNot Nothing Then tCATIA.Close()
             Catch ex As Exception
                 LocalError = LocalError + &H8&
             End Try

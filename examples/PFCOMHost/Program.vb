@@ -27,6 +27,7 @@ Module Program
             If props(5, i) = "20" Then Console.WriteLine("GetDocPropsByID: {0} = {1} (CAD variable {2})", props(1, i), props(2, i), props(6, i))
         Next
         Console.WriteLine("GetLicense: " & pf.GetLicense(id).ToString)
+        pf.PFFilter = New String() {"select aGUID from documents"} ' without a filter SelectPart shows no window
         Console.WriteLine("SelectPart: " & pf.SelectPart(id) & " (" & messages.ToString & ")")
         Dim file As String = pf.GeneratePart(id, False)
         Console.WriteLine("GeneratePart: " & file & If(System.IO.File.Exists(file), "", " (missing)"))
