@@ -329,6 +329,7 @@ Public Class BCStream
     ''' </summary>
     Public ReadOnly Property nPartCount() As Integer
         Get
+            If bcs.Var.Rows.Count = 0 Then Return 0
             Dim dv As New DataView(bcs.Var)
             dv.RowFilter = "idAttr = " & bcs.Var.Rows(0)("idAttr")
             Return dv.Count
