@@ -473,6 +473,7 @@ Public Class DBCache
                 Catch
                 End Try
 
+                RemoveHandler Base.Settings.AfterLoadSAC, AddressOf Base.DB.Administrative.OnNewSACLoaded
                 AddHandler Base.Settings.AfterLoadSAC, AddressOf Base.DB.Administrative.OnNewSACLoaded
             End If
             ' UseDBChanged fires only when the value actually changes.
@@ -532,6 +533,7 @@ Public Class DebugDisplay
     Shared F As New ddDebugForm
     Public Shared Sub InitForm()
         F.Show()
+        bInit = True
     End Sub
     Public Shared Sub dd_NEW(ByVal typ As ClassType)
         If Not bInit Then
