@@ -44,13 +44,13 @@ Public Class Category
             ' An unknown language falls back to DefaultLanguage; if that is also missing, nothing
             ' changes.
             If HasLang(Value) Then
-                m_Branch = LangStr("BRANCH@" & CStr(Value))
-                m_Spec = LangStr("SPEC@" & CStr(Value))
+                If m_LangStr IsNot Nothing Then m_Branch = LangStr("BRANCH@" & CStr(Value))
+                If m_LangStr IsNot Nothing Then m_Spec = LangStr("SPEC@" & CStr(Value))
                 m_lang = Value
             Else
                 If HasLang(DefaultLanguage) Then
-                    m_Branch = LangStr("BRANCH@" & CStr(DefaultLanguage))
-                    m_Spec = LangStr("SPEC@" & CStr(DefaultLanguage))
+                    If m_LangStr IsNot Nothing Then m_Branch = LangStr("BRANCH@" & CStr(DefaultLanguage))
+                    If m_LangStr IsNot Nothing Then m_Spec = LangStr("SPEC@" & CStr(DefaultLanguage))
                     m_lang = DefaultLanguage
                 End If
             End If
@@ -289,6 +289,7 @@ Public Class Category
                 xPIPCSdef = UGSDBWriter.ReadPipStreamDEF(xPIp)
             Catch ex As Exception
                 xPIp = Nothing
+                HasPIP = False
             End Try
             Try
                 xBC = New BCStream
@@ -299,6 +300,7 @@ Public Class Category
             End Try
         End If
 
+        Try
         ' Subscribers may set Abort to stop before any category data is taken over.
         RaiseEvent SIReadComplete(Abort)
         If Abort Then Return False
@@ -404,11 +406,13 @@ Public Class Category
         propdoc = Nothing
         smapID = Nothing
 
-        Try
-            xsmap.Dispose()
-        Catch
+            Return True
+        Finally
+            Try
+                xsmap.Dispose()
+            Catch
+            End Try
         End Try
-        Return True
     End Function
     Private Sub readStdCustProps()
         Dim entry As DictionaryEntry
