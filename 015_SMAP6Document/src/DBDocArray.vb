@@ -90,8 +90,8 @@ End Function
 ''' under the new one.
 ''' </summary>
 Public Overridable Sub OnDocIDChanged(oldId As Integer)
-  If DocbyID.Contains(oldId) Then
-    Dim Temp As I_Document = DocbyID.Item(oldId)
+  If DocbyID.Contains(oldId.ToString) Then
+    Dim Temp As I_Document = CType(DocbyID.Item(oldId.ToString), I_Document)
     Delete(oldId)
     Add(Temp)
   End If
@@ -254,7 +254,7 @@ Public Overloads Sub Fill(ByRef T As System.Data.DataTable, Pfilter As PropertyI
       R = T.NewRow
       R.Item("visible") = True
       R.Item("id_doc") = D.Id
-      If Me.mUseViewIndex Then R.Item("view_index") = T.Rows.IndexOf(R)
+      If Me.mUseViewIndex Then R.Item("view_index") = T.Rows.Count
 
       If docAttLoc.Count > 0 Then
         For Each Att As DOCATTRIB In docAttLoc

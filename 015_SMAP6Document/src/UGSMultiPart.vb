@@ -20,8 +20,8 @@ Public Class UGSMultiPart
     Public Overrides Sub Delete(ByVal id As Integer)
         ' The GUID entry is removed before MyBase.Delete, while the document can still be read
         ' from DocbyID to get its GUID.
-        If DocbyID.ContainsKey(id) Then
-            DocByGuid.Remove(Base.[Global].GuidFromString(CType(DocbyID(id), Base.I_Document).GUIDVer.GUID))
+        If DocbyID.ContainsKey(id.ToString) Then
+            DocByGuid.Remove(Base.[Global].GuidFromString(CType(DocbyID(id.ToString), Base.I_Document).GUIDVer.GUID))
         End If
         MyBase.Delete(id)
     End Sub
