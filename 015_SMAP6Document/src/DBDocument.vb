@@ -41,10 +41,10 @@ Partial Public Class DBDocument
             ' Falls back to the default language; if neither is present, both Lang and PartName
             ' stay unchanged.
             If HasLang(Value) Then
-                PartName = LangStr("PARTNAME@" + CInt(Value).ToString)
+                If m_LangStr IsNot Nothing Then PartName = LangStr("PARTNAME@" + CInt(Value).ToString)
                 m_lang = Value
             ElseIf HasLang(Settings.DefaultLanguage) Then
-                PartName = LangStr("PARTNAME@" + CInt(Settings.DefaultLanguage).ToString)
+                If m_LangStr IsNot Nothing Then PartName = LangStr("PARTNAME@" + CInt(Settings.DefaultLanguage).ToString)
                 m_lang = Settings.DefaultLanguage
             End If
         End Set
@@ -499,6 +499,7 @@ Partial Public Class DBDocument
             If w.Links.Count = 0 Then DB_ReadAllLinks(w, DA, bForceRead)
         Next
         DA = Nothing
+        Return True
     End Function
 
     Public Function DB_ReadAllLinks(ByVal DA As I_SMAPDocArray, Optional ByVal bForceRead As Boolean = False) As Boolean Implements I_SMAPDocument.DB_ReadAllLinks
@@ -509,6 +510,7 @@ Partial Public Class DBDocument
         For Each w In CType(Links, DBLinkArray)
             If w.Links.Count = 0 Then DB_ReadAllLinks(w, DA, bForceRead)
         Next
+        Return True
     End Function
 
     Protected Function DB_ReadAllLinks(ByVal W As DBDocument, ByVal DA As I_SMAPDocArray, Optional ByVal bForceRead As Boolean = False) As Boolean
@@ -517,6 +519,7 @@ Partial Public Class DBDocument
         For Each w1 In CType(W.Links, DBLinkArray)
             If w1.Links.Count = 0 Then DB_ReadAllLinks(w1, DA, bForceRead)
         Next
+        Return True
     End Function
     ''' <summary>
     ''' Reads the main Direct Referemces in DB
@@ -549,13 +552,14 @@ Partial Public Class DBDocument
     ''' </summary>
     ''' <returns></returns>
     Public Function DB_ReadAllReferences(Optional ByVal bForceRead As Boolean = False) As Boolean Implements I_SMAPDocument.DB_ReadAllReferences
-        If DB_ReadMainReferences(False) = -1 Then Return False
+        If DB_ReadMainReferences(bForceRead) = -1 Then Return False
         Dim w As DBDocument
         For Each w In CType(References, DBLinkArray)
             ' Walks the reference tree depth first; each child reads its own references and then
             ' recurses into them.
             w.DB_ReadAllReferences(w, bForceRead)
         Next
+        Return True
     End Function
     Public Function DB_ReadAllReferences(ByVal DA As I_SMAPDocArray, Optional ByVal bForceRead As Boolean = False) As Boolean Implements I_SMAPDocument.DB_ReadAllReferences
         If DB_ReadMainReferences(DA, bForceRead) = -1 Then Return False
@@ -563,6 +567,7 @@ Partial Public Class DBDocument
         For Each w In CType(References, DBLinkArray)
             w.DB_ReadAllReferences(w, DA, bForceRead)
         Next
+        Return True
     End Function
 
     Protected Function DB_ReadAllReferences(ByVal W As DBDocument, Optional ByVal bForceRead As Boolean = False) As Boolean
