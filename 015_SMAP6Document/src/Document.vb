@@ -55,6 +55,7 @@ Public Class Document
     Public Sub New(ByRef PropDef As I_PropArray)
         Me.New()
         m_Props = New PropMan(PropDef)
+        AddHandler m_Props.PropValChange, AddressOf onPropManValChange
     End Sub
     ''' <summary>
     ''' The row is taken from the shared cache dataset and must exist before any setter runs,
