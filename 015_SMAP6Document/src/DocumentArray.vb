@@ -246,7 +246,7 @@ Public MustInherit Class DocArray : Implements I_DocArray, IDisposable
             doc = (CType(DocbyID(id.ToString), I_Document))
         End If
         DocbyID.Remove(id.ToString)
-        DocbyName.Remove(doc.FilePath)
+        If doc IsNot Nothing Then DocbyName.Remove(doc.FilePath)
         doc = Nothing
     End Sub
 
@@ -256,7 +256,7 @@ Public MustInherit Class DocArray : Implements I_DocArray, IDisposable
             doc = (CType(DocbyName(Filepath), I_Document))
         End If
 
-        DocbyID.Remove(doc.ID.ToString)
+        If doc IsNot Nothing Then DocbyID.Remove(doc.ID.ToString)
         DocbyName.Remove(Filepath)
         doc = Nothing
     End Sub
