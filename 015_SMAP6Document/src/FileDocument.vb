@@ -392,8 +392,9 @@ Partial Public Class FileDocument
             If m_NCF Then
                 ' Substring(4) drops exactly four characters, so this yields DATPrefix plus the
                 ' rest of the name only when LNKPrefix is four characters long. If the new name
-                ' lacks the prefix, the data part is copied under that name with no extension.
-                If s.StartsWith(Me.LNKPrefix) Then s = Me.DATPrefix & s.Substring(4) & "." & Me.DisplayExtension()
+                ' lacks the prefix, the data part is copied under that name with its display extension.
+                If s.StartsWith(Me.LNKPrefix) Then s = Me.DATPrefix & s.Substring(4)
+                s = s & "." & Me.DisplayExtension()
                 CADMan.im_Copy_file(Me.DisplayPath, FileServer.BuildPath(FileServer.GetParentFolderName(newPath), s))
             End If
             If bChangeLoc Then
@@ -569,8 +570,8 @@ Partial Public Class FileDocument
 
             CADMan.rvmGetMainLinks(Me, False, False, GlobaImportColl)
 
-            If (ChecklnkExist(Links)) Then Exit Sub
-            If (ChecklnkExist(InterPLinks)) Then Exit Sub
+            If (ChecklnkExist(Links)) Then bAbort = True : Exit Sub
+            If (ChecklnkExist(InterPLinks)) Then bAbort = True : Exit Sub
 
             m_LinksLoadedMain = True
 
@@ -596,6 +597,7 @@ Partial Public Class FileDocument
             If (m_LinksLoadedAll And Not bForceRead) Then Exit Sub
 
             Me.Links.Clear()
+            Me.InterPLinks.Clear()
 
             ' The root document is seeded into the collection so that links pointing back to it
             ' resolve to this instance.
@@ -623,6 +625,7 @@ Partial Public Class FileDocument
         Dim i As Integer
 
         For i = 0 To iL.Count - 1
+            If bAbort Then Exit For
 
             Dim pathtoUse As String
             Dim sDoc As FileDocument
