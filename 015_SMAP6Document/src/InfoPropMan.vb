@@ -61,7 +61,7 @@ Public Class InfoPropMan
                 ' Empty names are skipped. A name repeated within one language is logged for each
                 ' extra occurrence and fails the check, while the same name in different languages
                 ' is allowed.
-                If Len(strName(curLang, iProp)) > 0 Then
+                If HasLang(iProp, curLang) AndAlso Len(strName(curLang, iProp)) > 0 Then
                     If ht.ContainsKey(strName(curLang, iProp)) Then
                         lm.Log(New DuplicateCharNameException(strName(curLang, iProp), curLang))
                         bResult = False
@@ -546,10 +546,10 @@ Public Class InfoPropMan
             Return rowType(iProp).nUnitClass
         End Get
         Set(ByVal Value As UNIT_CLASS)
-            rowType(iProp).nUnitClass = Value
             If (rowType(iProp).nUnitClass <> UNIT_CLASS.NULL) And (rowType(iProp).nUnitClass <> Value) Then
                 guidProp(iProp) = EMPTY_GUID
             End If
+            rowType(iProp).nUnitClass = Value
         End Set
     End Property
     Public Property nUnit(ByVal iProp As Integer) As UNIT
