@@ -130,11 +130,11 @@ Public Class LangData
 	Public Property strPartFileName() As String
 		Get
                ' The getter repairs the path, but the setter stores the raw value, and the change
-               ' test compares raw values.
+               ' test compares repaired values.
                Return FileServer.RepairPath(row.strPartFileName)
 		End Get
 		Set(ByVal value As String)
-               If (Not bForceKeepGUID AndAlso row.strPartFileName.Length > 0) And Not (row.strPartFileName = value) Then
+               If (Not bForceKeepGUID AndAlso row.strPartFileName.Length > 0) And Not (FileServer.RepairPath(row.strPartFileName) = FileServer.RepairPath(value)) Then
                    SD.guidPart = EMPTY_GUID
                End If
                row.strPartFileName = value
@@ -154,7 +154,7 @@ Public Class LangData
 		Set(ByVal value As String)
                ' The folder comparison ignores slashes at the ends but, unlike the category path,
                ' is case sensitive.
-               If (Not bForceKeepGUID AndAlso row.strPartFolder.Length > 0) And Not (FileServer.TrimSlash(row.strPartFolder) = FileServer.TrimSlash(value)) Then
+               If (Not bForceKeepGUID AndAlso row.strPartFolder.Length > 0) And Not (FileServer.TrimSlash(FileServer.RepairPath(row.strPartFolder)) = FileServer.TrimSlash(FileServer.RepairPath(value))) Then
                    SD.guidPart = EMPTY_GUID
                End If
                row.strPartFolder = value
