@@ -383,13 +383,15 @@ Friend Class OldStreamMan
                     End If
                 Catch ex As Exception
                     si.Log(New FirstOldStreamException("SI.readold.propproblem: iPart=" & i1 & " iProp=" & i0 & ": " & ex.Message))
-                    si.Log(New FirstOldStreamException("SI.readold.propdetails: uc=" & pi.UnitClass.ToString _
-                                    & " u=" & pi.Unit _
-                                    & " dt=" & pi.nType _
-                                    & " vf=" & pi.nValFormat _
-                                    & " num=" & pi.numVal _
-                                    & " str=" & pi.strVal _
-                                    & " dsp=" & pi.strDisplayValueWithUnit(-1, UNIT.NL_none)))
+                    If pi IsNot Nothing Then
+                        si.Log(New FirstOldStreamException("SI.readold.propdetails: uc=" & pi.UnitClass.ToString _
+                                        & " u=" & pi.Unit _
+                                        & " dt=" & pi.nType _
+                                        & " vf=" & pi.nValFormat _
+                                        & " num=" & pi.numVal _
+                                        & " str=" & pi.strVal _
+                                        & " dsp=" & pi.strDisplayValueWithUnit(-1, UNIT.NL_none)))
+                    End If
                 End Try
             Next i0
             shp.SD(i1).nPriority = osm.getInt
