@@ -202,14 +202,16 @@ Public Class OrganizerReader
               pTable.Columns.Add("#Nr.#", GetType(System.String))
             Case Else
               Try
-                ' A duplicate title makes Columns.Add raise; the exception is swallowed and that
-                ' column is not added.
+                ' A duplicate title makes Columns.Add raise; that column is then added under a
+                ' generated name with the title as its caption.
                 pColumn = pTable.Columns.Add(Me.fArchive(0, pCur), GetType(System.String))
                 ' The last array row carries the column's history property, not data. It is kept
                 ' in ExtendedProperties under HistoryProperty, where SaveToBuffer reads it back.
                 pColumn.ExtendedProperties.Add(orgHistoryPropertyKey, Me.fArchive(Me.fArchive.GetUpperBound(0), pCur))
               Catch ex As Exception
-                'nothing
+                pColumn = pTable.Columns.Add()
+                pColumn.Caption = Me.fArchive(0, pCur)
+                pColumn.ExtendedProperties.Add(orgHistoryPropertyKey, Me.fArchive(Me.fArchive.GetUpperBound(0), pCur))
               End Try
           End Select
         Next
@@ -245,7 +247,9 @@ Public Class OrganizerReader
                 pColumn = pTable.Columns.Add(Me.fArchiveSecond(0, pCur), GetType(System.String))
                 pColumn.ExtendedProperties.Add(orgHistoryPropertyKey, Me.fArchiveSecond(Me.fArchiveSecond.GetUpperBound(0), pCur))
               Catch ex As Exception
-                'nothing
+                pColumn = pTable.Columns.Add()
+                pColumn.Caption = Me.fArchiveSecond(0, pCur)
+                pColumn.ExtendedProperties.Add(orgHistoryPropertyKey, Me.fArchiveSecond(Me.fArchiveSecond.GetUpperBound(0), pCur))
               End Try
           End Select
         Next
@@ -1451,8 +1455,9 @@ Public Class OrganizerReader
       ' the copy.
       pCur = GetFilledArchiveRowsCount(True) - 1
       If pCur >= Nothing Then
-        ' The target is the first empty row of this archive.
+        ' The target is the first empty row of this archive, or a new row when every row is filled.
         pCN = GetFilledArchiveRowsCount()
+        If pCN = pArchive.Rows.Count Then pArchive.Rows.Add(pArchive.NewRow) : KillDBNull(pArchive)
         For pCur2 = 1 To pArchive.Columns.Count - 1
           For pCur1 = 1 To pArchiveSecond.Columns.Count - 1
             ' Columns are matched by trimmed, case-insensitive name.
