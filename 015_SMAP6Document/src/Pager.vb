@@ -20,6 +20,9 @@ Public Class Pager
     Public Sub Dispose() Implements System.IDisposable.Dispose
         ' Drops the filter and sort temp tables created by onFilterChanged.
         deleteTempTbls()
+        If m_Filter IsNot Nothing Then
+            RemoveHandler m_Filter.AfterUpdate, AddressOf onFilterChanged
+        End If
         _is_disposed = True
     End Sub
 
@@ -318,10 +321,10 @@ Public Class Pager
     End Property
 
     Public Sub EventRememberStart()
-        m_Data.EventRememberStart()
+        CType(Data, MultiDocArray).EventRememberStart()
     End Sub
     Public Sub EventRememberEnd()
-        m_Data.EventRememberEnd()
+        CType(Data, MultiDocArray).EventRememberEnd()
     End Sub
 
 
