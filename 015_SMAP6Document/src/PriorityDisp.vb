@@ -6,6 +6,7 @@ Imports SMAP6.Base
 ''' </summary>
 Public Class PriorityDisp
     Private Shared prs As dsPrior
+    Private Shared subscribed As Boolean
     ''' <summary>
     ''' Disposes the current dataset before reading it again. When nothing is loaded yet, it only
     ''' loads.
@@ -23,7 +24,10 @@ Public Class PriorityDisp
         prs = DB.Administrative.ReadPriority
         ' init also runs when DB.Administrative raises NewDBInfo, so the table is reread from the
         ' new database source.
-        AddHandler DB.Administrative.NewDBInfo, AddressOf init
+        If Not subscribed Then
+            AddHandler DB.Administrative.NewDBInfo, AddressOf init
+            subscribed = True
+        End If
     End Sub
     Public Shared Property PriorityStr(ByVal id As Integer) As String
         Get
