@@ -383,11 +383,11 @@ Public Class PropItem
                         objValue = UnitMan.ValueFromStringAndUnit(value, UnitClass, Unit, nValFormat)
                     Catch ex As UnitClassMismatchException
                         UnitClass = ex.ucWant
-                        strDisplayValue = value
+                        strDisplayValue(0) = value
                         Return
                     Catch ex As UnitMismatchException
                         Unit = ex.uWant
-                        strDisplayValue = value
+                        strDisplayValue(0) = value
                         Return
                     End Try
                 End If
@@ -511,24 +511,27 @@ Public Class PropItem
         ' back to a single value, so detection can move on to the next class.
         bDetectingMultiVal = True
         Try
-            nMultiValClass = MULTI_VAL_CLASS.interval
-            strDisplayValue = Value
-        Catch ex As Exception
-            UnitClass = uc
-            Unit = u
-            nValFormat = nvf
             Try
-                nMultiValClass = MULTI_VAL_CLASS.vector
+                nMultiValClass = MULTI_VAL_CLASS.interval
                 strDisplayValue = Value
-            Catch ex2 As Exception
+            Catch ex As Exception
                 UnitClass = uc
                 Unit = u
                 nValFormat = nvf
-                nMultiValClass = MULTI_VAL_CLASS.single
-                strDisplayValue = Value
+                Try
+                    nMultiValClass = MULTI_VAL_CLASS.vector
+                    strDisplayValue = Value
+                Catch ex2 As Exception
+                    UnitClass = uc
+                    Unit = u
+                    nValFormat = nvf
+                    nMultiValClass = MULTI_VAL_CLASS.single
+                    strDisplayValue = Value
+                End Try
             End Try
+        Finally
+            bDetectingMultiVal = False
         End Try
-        bDetectingMultiVal = False
     End Sub
 
     ''' <summary>
@@ -1047,9 +1050,9 @@ Public Class PropItem
         Dim p As New PropItem(Me.m_iProp, Me.m_iPart, Me.m_nLangID)
         p.m_bIsDefault = Me.m_bIsDefault
         p.m_guidProp = Me.m_guidProp
-        p.m_multiNumVal = Me.m_multiNumVal
-        p.m_multiStrVal = Me.m_multiStrVal
-        p.m_multiValFormat = Me.m_multiValFormat
+        p.m_multiNumVal = If(Me.m_multiNumVal Is Nothing, Nothing, CType(Me.m_multiNumVal.Clone(), Double()))
+        p.m_multiStrVal = If(Me.m_multiStrVal Is Nothing, Nothing, CType(Me.m_multiStrVal.Clone(), String()))
+        p.m_multiValFormat = If(Me.m_multiValFormat Is Nothing, Nothing, CType(Me.m_multiValFormat.Clone(), VAL_FORMAT()))
         p.m_nMultiValClass = Me.m_nMultiValClass
         p.m_numVal = Me.m_numVal
         p.m_nUnit = Me.m_nUnit
