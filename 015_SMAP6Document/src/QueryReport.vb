@@ -163,8 +163,8 @@ Public Class QueryReport
   End Sub
 
   ''' <summary>
-  ''' A missing file returns before any event is raised. Otherwise read errors are swallowed, but
-  ''' the end and change events still fire.
+  ''' A missing file returns before any event is raised. Otherwise a read error drops the rows read
+  ''' so far and is logged, and the end and change events still fire.
   ''' </summary>
   Public Sub LoadFromFile(ByVal filePath As String)
     If Not Base.FileServer.FileExists(filePath) Then Return
@@ -176,6 +176,8 @@ Public Class QueryReport
       SynchronizeProps()
       LoadFromDB()
     Catch ex As Exception
+      Me.Clear()
+      SharedLogBase.Log(ex)
     Finally
       RaiseEvent EndLoadData()
       RaiseEvent ReportDataChanged(m_DS)
@@ -184,7 +186,7 @@ Public Class QueryReport
 
 
   Public Sub SaveToFile()
-    If srcFName Is Nothing Then Return
+    If String.IsNullOrEmpty(srcFName) Then Return
     SaveToFile(Base.FileServer.BuildPath(Base.FileServer.GetTempDirectory, srcFName))
   End Sub
 
@@ -193,6 +195,7 @@ Public Class QueryReport
 
       Base.FileServer.WriteXML(Me, filePath, XmlWriteMode.IgnoreSchema)
     Catch ex As Exception
+      SharedLogBase.Log(ex)
     End Try
   End Sub
 
