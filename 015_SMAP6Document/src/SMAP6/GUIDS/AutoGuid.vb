@@ -51,8 +51,12 @@ Namespace Global.SMAP6.GUIDS
                     ' Setting INVALID disposes the current client and clears it. Any authority
                     ' built on that client keeps its reference to the disposed client.
                     Case GUID_DB.INVALID : If Not gdbc Is Nothing Then gdbc.Dispose() : gdbc = Nothing
-                    Case GUID_DB.SQLITE : gdbc = New AccessGUIDDBClient(GUIDDBName)
-                    Case GUID_DB.MSSQL : gdbc = New MSSQLGuidDBClient(DBServer, GUIDDBName, DBServerUser, DBServerPwd)
+                    Case GUID_DB.SQLITE
+                        If Not gdbc Is Nothing Then gdbc.Dispose() : gdbc = Nothing
+                        gdbc = New AccessGUIDDBClient(GUIDDBName)
+                    Case GUID_DB.MSSQL
+                        If Not gdbc Is Nothing Then gdbc.Dispose() : gdbc = Nothing
+                        gdbc = New MSSQLGuidDBClient(DBServer, GUIDDBName, DBServerUser, DBServerPwd)
                     Case Else : Throw New NotSupportedException("gdbc=" & value.ToString())
                 End Select
                 If Not gdbc Is Nothing Then gdbc.lm = SharedLogBase.lm
@@ -169,8 +173,11 @@ Namespace Global.SMAP6.GUIDS
             End If
             ' Set on every call so that one caller's choice does not carry over to the next.
             ga.bWritePartGUID = bWritePartGUID
-            bRes = ga.AssignGUIDs(si, False)
-            If bSilent Then lm = olm
+            Try
+                bRes = ga.AssignGUIDs(si, False)
+            Finally
+                If bSilent Then lm = olm
+            End Try
             Return bRes
         End Function
 
