@@ -334,6 +334,10 @@ Public Class SMAPInfo
         Catch ex As StreamAccessException
             If Not Me.sm Is Nothing Then Me.sm.Dispose()
             Me.ReadPre55(strFilePath, bHeaderOnly)
+        Catch ex As Exception
+            If Not Me.sm Is Nothing Then Me.sm.Dispose()
+            FileServer.CleanAfterUse(strStreamFilePath)
+            Throw
         End Try
 
         ' sync part names
@@ -424,6 +428,7 @@ Public Class SMAPInfo
             sm.Dispose()
 
         Catch ex As StreamReadException
+            Me.sm.Dispose()
             Throw ex
         Catch ex As Exception
             CType(Me.stream, IDisposable).Dispose()
@@ -455,7 +460,7 @@ Public Class SMAPInfo
                 FileServer.ClearReadOnly(strFilePath)
                 ' Removes the stream under every name, old and current, so the file holds only
                 ' the stream written now. Errors here are ignored.
-                Me.DeleteAll()
+                SMAPInfo.DeleteAll(strFilePath)
             Catch ex As Exception
             End Try
 
@@ -472,8 +477,11 @@ Public Class SMAPInfo
             ' object was read with.
             StreamVersion = CurrentVersion
             Me.m_bHeaderOnly = False
-            Serialize(sm)
-            sm.Dispose()
+            Try
+                Serialize(sm)
+            Finally
+                sm.Dispose()
+            End Try
 
 
             If Me.nStreamType = STREAM_TYPE.MULTISTREAM And Not Me.gs Is Nothing Then
@@ -488,6 +496,7 @@ Public Class SMAPInfo
             FileServer.UploadAfterEdit(strStreamFilePath, False, Nothing)
         Catch ex As Exception
             Try
+                If bReadOnly Then FileServer.SetReadOnly(strFilePath)
                 FileServer.CheckIn(strStreamFilePath)
             Catch
             End Try
