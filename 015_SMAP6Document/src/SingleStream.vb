@@ -36,9 +36,9 @@ Public Class SingleStream : Inherits LogBase : Implements I_TopStream, I_Indexed
         Get
             ' Check if document's default language is available else return the first existent
             If (Me.m_nLangID = Nothing) Then
-                ' The first language is used only when the document has more than one language and
+                ' The first language is used only when the document has at least one language and
                 ' lacks the application language. Otherwise the application language is returned.
-                If (Me.si.Langs.Length > 1 AndAlso Not Me.HasLang(Singleton(Of LRS).Instance.Language)) Then
+                If (Me.si.Langs.Length > 0 AndAlso Not Me.HasLang(Singleton(Of LRS).Instance.Language)) Then
                     Return Me.si.Langs(0)
                 Else
                     Return Singleton(Of LRS).Instance.Language
