@@ -40,9 +40,10 @@ Public Class SmartLoader
         ElseIf res.Tables(0).Rows.Count = 1 Then
             If State = smState.nNewAll Then Return "#"
             If State = smState.YesAll Then Return res.Tables(0).Rows(0)(0)
-            Dim fQ As New frmQuestion(m_ICO, m_Caption)
+            Using fQ As New frmQuestion(m_ICO, m_Caption)
             fQ._SetValues(FILEPATH)
             State = fQ.ShowDialog()
+            End Using
             If State = smState.Yes Or State = smState.YesAll Then Return res.Tables(0).Rows(0)(0)
             Return "#"
         Else
@@ -51,7 +52,7 @@ Public Class SmartLoader
             Dim i As Integer
             ' i is still 0 here, so the first match is used.
             If Not bVisible Or State = smState.YesAll Then Return res.Tables(0).Rows(i)(0)
-            Dim frm As New frmSmartImp(m_ICO, m_Caption)
+            Using frm As New frmSmartImp(m_ICO, m_Caption)
             frm._SetValues(FILEPATH)
             For i = 0 To res.Tables(0).Rows.Count - 1
                 frm.lbFiles.Items.Add(CStr(res.Tables(0).Rows(i)(0)))
@@ -60,6 +61,7 @@ Public Class SmartLoader
             frm.lbFiles.SelectedIndex = 0
             State = frm.ShowDialog
             If State = smState.Yes Or State = smState.YesAll Then Return CStr(frm.lbFiles.SelectedItem)
+            End Using
             Return "#"
         End If
     End Function
