@@ -26,9 +26,11 @@ Public Class StatusResolver
             Return data.Contains(str)
         End Function
         Public Function GetStatusStr() As String
+            If data.Count = 0 Then Return Nothing
             Return data(CInt(Singleton(Of LRS).Instance.Language) - 1)
         End Function
         Public Function GetStatusStr(ByVal lang As Language) As String
+            If data.Count = 0 Then Return Nothing
             Return data(CInt(lang) - 1)
         End Function
 
@@ -130,7 +132,11 @@ Public Class StatusResolver
                 s = DirectCast(StatusStr(CStr(CInt(STATUS.IsReviewed))), StatusML).GetStatusStr(lang) & " " & CInt((id_status - STATUS.IsReviewed) + 1).ToString
             Case Else
                 s = CStr(CInt(id_status))
-                s = DirectCast(StatusStr(s), StatusML).GetStatusStr(lang)
+                If StatusStr.Contains(s) Then
+                    s = DirectCast(StatusStr(s), StatusML).GetStatusStr(lang)
+                Else
+                    s = Nothing
+                End If
         End Select
         Return s
     End Function
