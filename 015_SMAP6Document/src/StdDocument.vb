@@ -81,8 +81,11 @@ Public Class StdDocument
                 If pd.ID < 0 Then Properties.pd.Add(pd)
             Next
             Properties.vd = si.pm.vd
-            Synchronize()
-            DB.DBDoc._DeleteUGSrecord = True
+            Try
+                Synchronize()
+            Finally
+                DB.DBDoc._DeleteUGSrecord = True
+            End Try
             m_AfterGener = False
             OnDataChange()
         Else ' Generieren fehlgeschlagen
@@ -100,15 +103,19 @@ Public Class StdDocument
             ' built the part and put back afterwards.
             Dim OriCad As Cad.CADClient = CadServer.CADMan
             CadServer.CADMan = xCAD
-            m_AfterGener = True
+            Try
+                m_AfterGener = True
 
-            LoadVirtualProps(False)
-            DB.DBDoc._DeleteUGSrecord = False
-            Synchronize()
-            DB.DBDoc._DeleteUGSrecord = True
-            m_AfterGener = False
-            OnDataChange()
-            CadServer.CADMan = OriCad
+                LoadVirtualProps(False)
+                DB.DBDoc._DeleteUGSrecord = False
+                Synchronize()
+                DB.DBDoc._DeleteUGSrecord = True
+                m_AfterGener = False
+                OnDataChange()
+            Finally
+                DB.DBDoc._DeleteUGSrecord = True
+                CadServer.CADMan = OriCad
+            End Try
         End If
     End Sub
 
@@ -498,12 +505,12 @@ Public Class StdDocument
 
                     ' For managed storage the part is built at the local path, not the managed
                     ' target. The upload further down moves it to storage.
-                    GenerateInCAD(siio, idVariant, strMother, strTarLocal, cm, bShowEdit)
-
-                    cm.ManagedMode = oldCADMode
-                    If bHasCreatedCAD Then cm.Quit()
-
-                    If FileServer.CheckExistingManaged(strTarget) Then FileServer.DownloadForEdit(strTarget)
+                    Try
+                        GenerateInCAD(siio, idVariant, strMother, strTarLocal, cm, bShowEdit)
+                    Finally
+                        cm.ManagedMode = oldCADMode
+                        If bHasCreatedCAD Then cm.Quit()
+                    End Try
 
             End Select
 
