@@ -48,8 +48,11 @@ Public MustInherit Class StreamBase
 			' Any failure, including one inside Serialize, is rethrown as StreamReadException
 			' with only the original message, so the inner type and stack trace are lost.
 			sm = New StreamReader(strFile, strStreamName)
-			Serialize(sm)
-			sm.Dispose()
+			Try
+				Serialize(sm)
+			Finally
+				sm.Dispose()
+			End Try
 		Catch ex As Exception
 			Throw New StreamReadException(ex.Message)
 		End Try
@@ -67,15 +70,21 @@ Public MustInherit Class StreamBase
 			Catch ex As Exception
 
 			End Try
-			sm = New StreamWriter(strFile, strStreamName)
-			Serialize(sm)
-			sm.Dispose()
 			Try
-				If IsReadOnly Then
-					FileServer.SetReadOnly(strFile)
-				End If
-			Catch e As Exception
+				sm = New StreamWriter(strFile, strStreamName)
+				Try
+					Serialize(sm)
+				Finally
+					sm.Dispose()
+				End Try
+			Finally
+				Try
+					If IsReadOnly Then
+						FileServer.SetReadOnly(strFile)
+					End If
+				Catch e As Exception
 
+				End Try
 			End Try
 
 		Catch ex As Exception
@@ -87,12 +96,15 @@ Public MustInherit Class StreamBase
 		Dim sf As String = FileServer.DownloadForRead(strFile)
 		' Check-out and upload happen only when the stream exists; files without it are left
 		' untouched.
-		If StreamLib.Open(sf, strStreamName) = 0 Then
-			FileServer.CheckOut(strFile)
-			StreamLib.Delete(sf, strStreamName)
-			FileServer.UploadAfterEdit(strFile, False, Nothing)
-		End If
-		StreamLib.Close()
+		Try
+			If StreamLib.Open(sf, strStreamName) = 0 Then
+				FileServer.CheckOut(strFile)
+				StreamLib.Delete(sf, strStreamName)
+				FileServer.UploadAfterEdit(strFile, False, Nothing)
+			End If
+		Finally
+			StreamLib.Close()
+		End Try
 	End Sub
 
 
