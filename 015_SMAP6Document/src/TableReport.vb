@@ -119,6 +119,7 @@ Public Class TableReport
                 RemoveHandler m_DS.DataChange, AddressOf Rebind
             End If
             Me.m_DS = Nothing
+            Me.propStorage = Nothing
         Catch ex As Exception
 
         End Try
@@ -139,8 +140,10 @@ Public Class TableReport
                 RemoveHandler m_DS.DataChange, AddressOf Rebind
             End If
             m_DS = Value
-            Rebind()
-            AddHandler m_DS.DataChange, AddressOf Rebind
+            If m_DS IsNot Nothing Then
+                Rebind()
+                AddHandler m_DS.DataChange, AddressOf Rebind
+            End If
         End Set
     End Property
     Protected m_DS As I_Reportable
