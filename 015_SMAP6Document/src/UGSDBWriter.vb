@@ -8,7 +8,7 @@ Public Class UGSDBWriter
     ''' Registers each piping CS name and returns the IDs it is given, indexed by CS position.
     ''' </summary>
     Friend Shared Function ReadPipStreamDEF(ByVal xpip As PipingStream) As Integer()
-        Dim arrRes(xpip.pps.CS.Count) As Integer
+        Dim arrRes(xpip.pps.CS.Count - 1) As Integer
         For i As Integer = 0 To xpip.pps.CS.Count - 1
             arrRes(i) = UGS.cs_Add(xpip.pps.CS(i).strName)
         Next
@@ -28,9 +28,12 @@ Public Class UGSDBWriter
         For i = 0 To xpip.pps.CS.Count - 1
             ' This changes the RowFilter of the shared default view of the Var table.
             xpip.pps.Var.DefaultView.RowFilter = " iVar=" & ipart & " AND iCS=" & i
-            ' Only stmUlt is reset for each CS. The other locals keep the previous CS's values
-            ' when an attribute row is missing.
+            ' All locals are reset for each CS, so a missing attribute row does not carry over
+            ' the previous CS's values.
             stmUlt = "#"
+            mval = 0 : strdisp = Nothing : nUnit = 0 : nUnitClass = 0 : nValFormat = 0
+            iio = 0 : ict = 0 : isn = 0
+            icd = arrID(i)
             For j As Integer = 0 To xpip.pps.Var.DefaultView.Count - 1
                 With xpip.pps.Var.DefaultView(j)
                     ' The attribute row supplies the unit and unit class for the CD value.
