@@ -431,10 +431,10 @@ Public Class UserDocument
             Synchronize()
             ImportHist.NewName = nFN
 
-            ' Both import branches end without a Return statement, so the function yields
-            ' False after a completed import and after redirecting to an existing path. Only
-            ' the early exit for a document already in the SMAP folders returns True.
+            ' A completed import returns True. The redirect branch ends without a Return
+            ' statement, so the function yields False after redirecting to an existing path.
             RaiseEvent AfterImport(Me)
+            Return True
         Else
             Me.FilePath = pNewPth
             ImportHist.ToImport = False
@@ -654,9 +654,9 @@ Public Class UserDocument
                         pSMAPManagProps.Status.SetValueByOldOne()
                         Me.WriteManagementProps(pSMAPManagProps, "None")
                     End Try
-                    ' The result of this move decides the return value, both after a
-                    ' successful second move and after the rollback above.
-                    bChangeSucces = Me.Move(sDestinationFileName) 'Move throuht fs
+                    ' The result of this move decides the return value after a successful
+                    ' second move; after the rollback above the result stays False.
+                    If bChangeSucces Then bChangeSucces = Me.Move(sDestinationFileName) 'Move throuht fs
 
                 End If
             Catch
@@ -959,10 +959,10 @@ Public Class UserDocument
             Dim newestIdx As Integer = 0
             For Each de As DictionaryEntry In tmpUserDocs
                 pOrig = CType(de.Value, UserDocument)
-                ' A later entry must match or exceed both running maxima. After an entry with
-                ' revision 1 and version 5, an entry with revision 2 and version 0 is not
-                ' picked. The result therefore depends on iteration order.
-                If pOrig.Revision.ToInteger >= maxRev AndAlso pOrig.Version.ToInteger >= maxVer Then
+                ' A higher revision wins; within the same revision the higher version wins.
+                ' After an entry with revision 1 and version 5, an entry with revision 2 and
+                ' version 0 is picked. On an exact tie the later entry wins.
+                If pOrig.Revision.ToInteger > maxRev OrElse (pOrig.Revision.ToInteger = maxRev AndAlso pOrig.Version.ToInteger >= maxVer) Then
                     newestIdx = pOrig.ID
                     maxRev = pOrig.Revision.ToInteger
                     maxVer = pOrig.Version.ToInteger
@@ -1114,7 +1114,7 @@ Public Class UserDocument
                 ' This uses the same selection rule as GetLastRevision, so a document's
                 ' last-revision flag agrees with what GetLastRevision returns for the same
                 ' chain.
-                If pOrig.Revision.ToInteger >= maxRev AndAlso pOrig.Version.ToInteger >= maxVer Then
+                If pOrig.Revision.ToInteger > maxRev OrElse (pOrig.Revision.ToInteger = maxRev AndAlso pOrig.Version.ToInteger >= maxVer) Then
                     newestID = pOrig.ID
                     maxRev = pOrig.Revision.ToInteger
                     maxVer = pOrig.Version.ToInteger
