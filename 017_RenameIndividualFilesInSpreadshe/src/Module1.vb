@@ -394,18 +394,17 @@ Module Module1
                                 Exit Function
                             End If
 
-                            If Not WriteSEPropertyToFileOriginal Then
-                                'Custom property not found so add it to custom prop collection
-                                propertySets.Item("Custom").add(PropName, PropValue)
-                                propertySets.Save()
-                                WriteSEPropertyToFileOriginal = True
-                            End If
-
                         Catch generatedExceptionName As Exception
-
+                            Throw
                         End Try
                     Next prop
                 Next propertySet
+                If Not WriteSEPropertyToFileOriginal Then
+                    'Custom property not found so add it to custom prop collection
+                    propertySets.Item("Custom").add(PropName, PropValue)
+                    propertySets.Save()
+                    WriteSEPropertyToFileOriginal = True
+                End If
             Catch generatedExceptionName As Exception
 
                 MsgBoxCustom("Error in function to write property values to linked file")
@@ -460,6 +459,7 @@ Module Module1
                                              , ByVal PropName3 As String, ByVal PropValue3 As String) As Boolean
         Dim propertySet As SolidEdge.SolidEdgeFileProperties.Interop.Properties = Nothing
         Dim prop As SolidEdge.SolidEdgeFileProperties.Interop.Property = Nothing
+        Dim blnPropertyFailed As Boolean = False
 
         SEFilePropertiesType = Type.GetTypeFromProgID("SolidEdge.FileProperties")
 
@@ -484,16 +484,15 @@ Module Module1
                         End If
 
                     Catch ex As Exception
-                        ' This is overwritten by the True below once Save succeeds. A failed
-                        ' assignment on one property therefore does not change the result.
-                        WriteSEPropertyToFileOriginal = False
+                        ' Recorded so the result after Save reports the failed assignment.
+                        blnPropertyFailed = True
                     End Try
                 Next prop
             Next propertySet
 
             ' One Save after all assignments, so the document is written only once.
             propertySets.Save()
-            WriteSEPropertyToFileOriginal = True
+            WriteSEPropertyToFileOriginal = Not blnPropertyFailed
             If Not prop Is Nothing Then
                 Do While Marshal.ReleaseComObject(prop) > 0
                 Loop
