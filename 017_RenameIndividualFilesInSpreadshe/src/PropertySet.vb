@@ -224,10 +224,12 @@ Partial Public Class PropertySet
         ' Kind 0 identifies the property by the string in PROPID. Here PROPID holds a pointer
         ' to unmanaged Unicode memory, not a number.
         spec.ulKind = 0
-        spec.PROPID = Marshal.StringToCoTaskMemUni(name)
 
         Dim propVal As New PropVariant
         propVal.FromObject(value, Me.Unicode)
+
+        Dim namePtr As IntPtr = Marshal.StringToCoTaskMemUni(name)
+        spec.PROPID = namePtr
 
         Dim p As [Property] = Nothing
         Dim stg As IPropertyStorage = Nothing
@@ -252,6 +254,7 @@ Partial Public Class PropertySet
             m_initialised = False
             Throw New ApplicationException("Error adding property", ex)
         Finally
+            Marshal.FreeCoTaskMem(namePtr)
             If Not IsNothing(stg) Then
                 Marshal.ReleaseComObject(stg)
                 stg = Nothing
