@@ -113,6 +113,9 @@ Module CallDLL
         Options.ExportPath = string260
 
         retval = ReadOptions(Options)
+        If retval = 0 Then
+            SetFileDefaults()
+        End If
 
     End Sub
     Public Sub SaveDefaults()
