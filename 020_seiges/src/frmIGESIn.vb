@@ -19,7 +19,7 @@ Friend Class frmIGESIn
     Private Sub btnBrowse_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles btnBrowse.Click
         Dim result As Short
         cdOpenConfigfileOpen.FileName = txtConfigFilename.Text
-        cdOpenConfigfileOpen.ShowDialog()
+        If cdOpenConfigfileOpen.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
         Options.TemplateFile = cdOpenConfigfileOpen.FileName
         result = CallDLL.GetIgesOptions(Options)
         ' Reloading copies the newly read options into the controls. It also re-centres the form
@@ -39,7 +39,7 @@ Friend Class frmIGESIn
 
         'Make sure something is selected in the filList list
         For i = 0 To filList.Items.Count - 1 Step 1
-            If filList.GetSelected(i) = True Then Exit For
+            If FileProcessMode = AllFiles OrElse filList.GetSelected(i) = True Then Exit For
         Next i
         ' The search loop leaves i at Items.Count only when nothing is selected. An empty list
         ' gives 0 > -1 and is rejected too.
@@ -67,7 +67,7 @@ Friend Class frmIGESIn
 
         'Process the selected files
         For i = 0 To filList.Items.Count - 1 Step 1
-            If filList.GetSelected(i) = True Then
+            If FileProcessMode = AllFiles OrElse filList.GetSelected(i) = True Then
                 lblFile.Text = filList.Items.Item(i)
 
                 ' The first file that returns non-zero stops the batch, and the remaining selected
