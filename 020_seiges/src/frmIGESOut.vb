@@ -10,7 +10,7 @@ Friend Class frmIGESOut
 	
 	Private Sub btnBrowse_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles btnBrowse.Click
 		cdOpenConfigfileOpen.FileName = txtConfigFilename.Text
-		cdOpenConfigfileOpen.ShowDialog()
+		If cdOpenConfigfileOpen.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
 		Options.TemplateFile = cdOpenConfigfileOpen.FileName
 		result = GetIgesOptions(Options)
 		' Reload the form so the controls show the options read from the chosen file.
@@ -28,7 +28,7 @@ Friend Class frmIGESOut
 		
 		' If nothing is selected, or the list is empty, the loop ends with f equal to Count.
 		For f = 0 To filList.Items.Count - 1
-			If filList.GetSelected(f) = True Then Exit For
+			If FileProcessMode = AllFiles Or filList.GetSelected(f) = True Then Exit For
 		Next f
 		If f = filList.Items.Count Then
 			ErrMessage("No files selected")
@@ -48,7 +48,7 @@ Friend Class frmIGESOut
 		If Dir(newFilePath, vbDirectory) = "" Then MkDir((newFilePath))
 		
 		For p = 0 To filList.Items.Count - 1
-			If filList.GetSelected(p) = True Then
+			If FileProcessMode = AllFiles Or filList.GetSelected(p) = True Then
 				lblFile.Text = filList.Items(p)
 				
 				If ProcessFile(filDir.Path, newFilePath, CStr(filList.Items(p))) <> 0 Then
@@ -132,7 +132,7 @@ Friend Class frmIGESOut
 			Dim f As Short
 			
 			Select Case Index
-				' The list is cleared and disabled, but processing only converts selected files.
+				' The list is cleared and disabled; processing then converts every listed file.
 				Case AllFiles
 					FileProcessMode = AllFiles
 					For f = 0 To filList.Items.Count - 1
