@@ -80,6 +80,6 @@ ByRef ppenum As IEnumStatPropStg) As Integer
 
     <PreserveSig()> _
     Function Stat( _
-        <OutAttribute()> ByVal pstatpsstg As StatPropSetStg) As Integer
+        <OutAttribute()> ByRef pstatpsstg As StatPropSetStg) As Integer
 
 End Interface
