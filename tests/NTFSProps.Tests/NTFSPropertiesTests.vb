@@ -32,4 +32,12 @@ Public Class NTFSPropertiesTests
     Public Sub GetFileCustomInfo_NotNtfs_Empty()
         Assert.That(NTFSProperties.GetFileCustomInfo(file, "Document Number"), [Is].EqualTo(""))
     End Sub
+
+    ' STATPROPSETSTG: FILETIMEs are 4-byte aligned, so mtime follows grfFlags at 36 and the record is 64 bytes.
+    <Test>
+    Public Sub StatPropSetStg_MatchesNativeLayout()
+        Dim t = GetType(NTFSProperties).Assembly.GetType("NTFSProps.StatPropSetStg")
+        Assert.That(Runtime.InteropServices.Marshal.OffsetOf(t, "mtime").ToInt32(), [Is].EqualTo(36))
+        Assert.That(Runtime.InteropServices.Marshal.SizeOf(t), [Is].EqualTo(64))
+    End Sub
 End Class
