@@ -83,6 +83,18 @@ Public Class PropItemTests
         pi.strUnit = "-"
         Assert.That(pi.UnitClass, [Is].EqualTo(UNIT_CLASS.none))
     End Sub
+
+    <Test>
+    Public Sub VectorTakesAnotherUnitAndACloneHasItsOwnValues()
+        Dim vec As New PropItem
+        vec.strDisplayValueWithUnit = "( 1; 2 ) mm"
+        vec.strDisplayValue = "( 2 in; 3 in )"
+        Assert.That(vec.Unit, [Is].EqualTo(UNIT.INCH))
+        Assert.That(vec.numVal(1), [Is].EqualTo(0.0762).Within(0.000000001))
+        Dim copy As PropItem = vec.Clone
+        copy.numVal(1) = 0
+        Assert.That(vec.numVal(1), [Is].EqualTo(0.0762).Within(0.000000001))
+    End Sub
 End Class
 
 <TestFixture>
@@ -295,5 +307,32 @@ Public Class OrganizerTests
         Dim plain As New OrganizerReader
         plain.LoadFromString("<x/>", True)
         Assert.That(plain.DecodeBuffer, [Is].False)
+    End Sub
+End Class
+
+<TestFixture>
+Public Class DocumentListTests
+    <Test>
+    Public Sub DocumentIsKeptUnderItsNewIdAndAnUnknownIdDeletesNothing()
+        Dim a As New DBDocArray
+        Dim d As DBDocument = CType(a.getNew(0), DBDocument)
+        d.FilePath = Path.Combine(Path.GetTempPath, "A100.par")
+        a.Add(d)
+        Dim oldId As Integer = d.ID
+        d.ID = 42
+        a.OnDocIDChanged(oldId)
+        Assert.That(a(42), [Is].SameAs(d))
+        a.Delete(7)
+        Assert.That(a.Count, [Is].EqualTo(1))
+    End Sub
+
+    <Test>
+    Public Sub RunningLanguageWithoutTextsKeepsTheNames()
+        Dim d As New DBDocument With {.ID_Cat = 1, .PartName = "Bolt M12"}
+        d.Lang = Singleton(Of LRS).Instance.Language
+        Assert.That(d.PartName, [Is].EqualTo("Bolt M12"))
+        Dim c As New Category With {.Branch = "Screws", .Specification = "ISO 4017"}
+        c.Lang = Singleton(Of LRS).Instance.Language
+        Assert.That(New String() {c.Branch, c.Specification}, [Is].EqualTo(New String() {"Screws", "ISO 4017"}))
     End Sub
 End Class
