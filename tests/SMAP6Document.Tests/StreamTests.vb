@@ -176,4 +176,25 @@ Public Class StreamTests
         gs.Delete(f)
         Assert.That(gs.HasStream(f), [Is].False)
     End Sub
+
+    <Test>
+    Public Sub EmptyBoltStreamIsRead()
+        Dim f = NewPart()
+        Call New BCStream().Write(f)
+        Dim back As New BCStream
+        back.Read(f)
+        Assert.That(back.nPartCount, [Is].EqualTo(0))
+    End Sub
+
+    <Test>
+    Public Sub NamesWrittenBackAsReadKeepThePartGuid()
+        Dim si As New SMAPInfo(SMAPInfo.STREAM_TYPE.SINGLESTREAM)
+        si.ids.LangInfo.AddLangInfoRow(Language.English, "Screws", "")
+        si.ids.PartInfo.AddPartInfoRow(0, 0, "0123456789abcdef0123456789abcdef")
+        si.ids.PartLangInfo.AddPartLangInfoRow(0, Language.English, "Screw", "sub/m12.par", "C:/parts")
+        Dim ld As LangData = si.ss.LD(Language.English)
+        ld.strPartFileName = ld.strPartFileName
+        ld.strPartFolder = ld.strPartFolder
+        Assert.That(si.ids.PartInfo(0).guidPart, [Is].EqualTo("0123456789abcdef0123456789abcdef"))
+    End Sub
 End Class
