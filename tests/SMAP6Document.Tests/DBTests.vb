@@ -215,4 +215,20 @@ Public Class DataBaseJobTests
         Assert.That(res.Take(3), [Is].EqualTo(res.Skip(3)))
         Assert.That(res.Take(3).Where(Function(s) IsEmptyGuid(s)), [Is].Empty)
     End Sub
+
+    ''' <summary>Of the revisions made from one original, the last is the one of the highest revision, then version.</summary>
+    <Test>
+    Public Sub LastRevisionIsTheHighestRevisionThenVersion()
+        Dim revs() As Integer = {1, 2, 1}, vers() As Integer = {5, 0, 6}, paths(2) As String
+        For i As Integer = 0 To 2
+            Dim d As New DBDocument(NewFile("REV" & i & ".par"))
+            d.File_PropsLoaded = True
+            If i > 0 Then d(DOCATTRIB.o_ID_doc_parent) = "REV0.par"
+            d.Revision = New SmapVersion(revs(i), 0)
+            d.Version = New SmapVersion(vers(i), 0)
+            d.Synchronize()
+            paths(i) = d.FilePath
+        Next
+        Assert.That(New UserDocument(paths(2)).GetLastRevision().FilePath, [Is].EqualTo(paths(1)))
+    End Sub
 End Class
