@@ -197,4 +197,12 @@ Public Class StreamTests
         ld.strPartFolder = ld.strPartFolder
         Assert.That(si.ids.PartInfo(0).guidPart, [Is].EqualTo("0123456789abcdef0123456789abcdef"))
     End Sub
+
+    <Test>
+    Public Sub APartInOneOtherLanguageIsShownInThatLanguage()
+        Dim si As New SMAPInfo(SMAPInfo.STREAM_TYPE.SINGLESTREAM)
+        si.ids.LangInfo.AddLangInfoRow(Language.German, "Normteile\Schrauben", "DIN 933")
+        si.ids.PartLangInfo.AddPartLangInfoRow(0, Language.German, "Schraube M12", "m12.par", "C:\parts")
+        Assert.That(si.ss.LD.strPartName, [Is].EqualTo("Schraube M12"))
+    End Sub
 End Class
