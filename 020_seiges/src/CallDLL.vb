@@ -85,9 +85,12 @@ Module CallDLL
 
         Options.exportBodyExportOption = 2001
 
-        ' Options goes ByRef, so the library may replace any field set above. The returned status
-        ' is kept in Status but not acted on.
+        ' Options goes ByRef, so the library may replace any field set above. A zero status
+        ' (nothing read) puts the file defaults back.
         Status = GetIgesOptions(Options)
+        If Status = 0 Then
+            SetFileDefaults()
+        End If
 
     End Sub
     Public Sub SaveDefaults()
