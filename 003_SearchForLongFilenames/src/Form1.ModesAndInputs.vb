@@ -39,7 +39,7 @@ Partial Public Class Form1
     ''' </summary>
     Private Sub Button10_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button10.Click
         With FolderBrowserDialog2
-            .ShowDialog()
+            If .ShowDialog() <> DialogResult.OK Then Exit Sub
             TxtLogFile.Text = .SelectedPath & "\" & "AnalysisOfSolidEdgefiles.txt"
             TxtFolder1.Text = .SelectedPath
         End With
