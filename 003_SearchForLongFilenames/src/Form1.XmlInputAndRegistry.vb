@@ -52,7 +52,7 @@ Partial Public Class Form1
 
         If RBNonManaged.Checked = True Then
             With FolderBrowserDialog2
-                .ShowDialog()
+                If .ShowDialog() <> DialogResult.OK Then Exit Sub
                 ' The log file is placed inside the chosen folder.
                 TxtLogFile.Text = .SelectedPath & "\" & "AnalysisOfSolidEdgefiles.txt"
                 TxtFolder.Text = .SelectedPath
