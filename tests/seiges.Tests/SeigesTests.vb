@@ -77,6 +77,26 @@ Public Class SeigesTests
         Assert.IsTrue(File.Exists(Path.Combine(work, "export", "q.log")))
     End Sub
 
+    <Test> Public Sub AllFilesMode_ImportAndExport_ConvertEveryListedFile()
+        File.WriteAllText(Path.Combine(work, "a.igs"), "IGES A")
+        File.WriteAllText(Path.Combine(work, "p.x_t"), "XT P")
+        StartMain()
+        Options.ImportPath = work
+        Options.ExportPath = work
+        Dim i As New frmIGESIn()
+        i.Show()
+        i._FileMode_0.Checked = True
+        Dim o As New frmIGESOut()
+        o.Show()
+        o._FileMode_0.Checked = True
+        Assert.IsEmpty(CatchMessageBoxes(Sub()
+                                             i.cmdProcess.PerformClick()
+                                             o.cmdProcess.PerformClick()
+                                         End Sub))
+        Assert.IsTrue(File.Exists(Path.Combine(work, "import", "a.x_t")))
+        Assert.IsTrue(File.Exists(Path.Combine(work, "export", "p.igs")))
+    End Sub
+
     <Test> Public Sub Import_MissingInput_ShowsErrorAndStopsBatch()
         File.WriteAllText(Path.Combine(work, "a.igs"), "IGES A")
         File.WriteAllText(Path.Combine(work, "b.igs"), "IGES B")
