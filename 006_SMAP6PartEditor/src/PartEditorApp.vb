@@ -64,7 +64,7 @@ Public Class PartEditorApp
                                 Return EDIT_RESULT.NO_CHANGE
                         End Select
                     Else
-                        If lm.Log(Singleton(Of LRS).Instance("peFileReadOnly", "#<peFileReadOnly>") & vbNewLine & vbNewLine & FileServer.GetDisplayPath(strPath), MsgBoxStyle.OkCancel Or MsgBoxStyle.Critical Or MsgBoxStyle.Question) = MsgBoxResult.Ok Then
+                        If lm.Log(Singleton(Of LRS).Instance("peFileReadOnly", "#<peFileReadOnly>") & vbNewLine & vbNewLine & FileServer.GetDisplayPath(strPath), MsgBoxStyle.OkCancel Or MsgBoxStyle.Question) = MsgBoxResult.Ok Then
                             em = EDIT_MODE.READ_ONLY
                         Else
                             rp.Dispose()
