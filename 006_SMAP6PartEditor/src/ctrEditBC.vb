@@ -281,8 +281,7 @@ Public Class ctrEditBC
                 If cmbBCType.SelectedIndex >= 0 AndAlso _
                     MsgBox(AlleVia.Common.LRS.Instance("peConfirmRemoveBCStream", "#<peConfirmRemoveBCStream>"), _
                             MsgBoxStyle.YesNo Or _
-                            MsgBoxStyle.Question Or _
-                            MsgBoxStyle.Critical, _
+                            MsgBoxStyle.Question, _
                             LogMan.strApp) _
                         <> MsgBoxResult.Yes Then
                     ' This re-enters the handler with the box checked and bc still set, so that
