@@ -161,7 +161,7 @@ Partial Public Class ctrEditPiping
             End If
         Else 'delete objects if confirmed 
             If Not (er.pip Is Nothing) Then
-                Dim r As MsgBoxResult = MsgBox(Singleton(Of LRS).Instance("peConfirmRemovePipingStream", "#<peConfirmRemovePipingStream>"), MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question, LogMan.strApp)
+                Dim r As MsgBoxResult = MsgBox(Singleton(Of LRS).Instance("peConfirmRemovePipingStream", "#<peConfirmRemovePipingStream>"), MsgBoxStyle.YesNo + MsgBoxStyle.Question, LogMan.strApp)
                 If r <> MsgBoxResult.Yes Then
                     ' Restoring the tick raises CheckedChanged again. With pip still present, that
                     ' pass only refreshes the view.
