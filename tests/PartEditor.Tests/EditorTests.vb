@@ -232,10 +232,12 @@ Public Class EditorTests
                          "frmCategory", CType(Sub(c As Form)
                                                   Dim tv As TreeView = FormDriver.Member(c, "tvwCat")
                                                   Fire(c, "cmdNew_Click", Nothing, Nothing)
+                                                  CType(FormDriver.Member(c, "txtSpecification"), TextBox).Text = "Hex bolts"
                                                   Fire(c, "tvwCat_AfterLabelEdit", tv, New NodeLabelEditEventArgs(tv.SelectedNode, "Bolts"))
                                                   Fire(c, "btnOK_Click", Nothing, EventArgs.Empty)
                                               End Sub, Action(Of Form))), [Is].EqualTo(EDIT_RESULT.NEW_CAT))
         Assert.That(Read(f).ids.LangInfo(0).strCatPath, [Is].EqualTo("Standard\Screws\Bolts"))
+        Assert.That(Read(f).ids.LangInfo(0).strCatSpec, [Is].EqualTo("Hex bolts"), "the renamed user category keeps its specification")
     End Sub
 
     <Test>
