@@ -240,6 +240,17 @@ Public Class EditorTests
         Assert.That(Read(f).ids.LangInfo(0).strCatSpec, [Is].EqualTo("Hex bolts"), "the renamed user category keeps its specification")
     End Sub
 
+    ''' <summary>The check on OK silences the shared log only while it assigns GUIDs.</summary>
+    <Test>
+    Public Sub SharedLogIsGivenBackAfterOk()
+        Using app As New PartEditorApp(), d As New Driver("frmMain", CType(AddressOf Ok, Action(Of Form)))
+            Dim lmApp = SharedLogBase.lm
+            app.Edit(NewPart(), EDIT_MODE.EDIT_SMAP_NOCHAR)
+            d.Check()
+            Assert.That(SharedLogBase.lm, [Is].SameAs(lmApp))
+        End Using
+    End Sub
+
     <Test>
     Public Sub BoltClassAndPartTypeAreSet()
         Dim f = NewPart()
