@@ -154,6 +154,7 @@ Public Class PFCOMTests
     Public Sub SelectPartIsRefusedAndBehindTheCheckGivesThePartShownChosen()
         Dim log As New MemoryLogMan
         SharedLogBase.lm = log
+        pf.PFFilter = {"select aGUID from documents"}
         Assert.That(pf.SelectPart(ids(1)), [Is].EqualTo(-1))
         StringAssert.Contains("granted no licence", log.ToString)
         Dim p As New PastTheCheck, ticks = 0
@@ -165,6 +166,9 @@ Public Class PFCOMTests
                                    If p.Form.Visible Then CType(p.Form.GetType.GetProperty("btnAction", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(p.Form), Button).PerformClick()
                                End Sub
             t.Start()
+            ' Without a filter no window shows.
+            Assert.That(p.SelectPart(ids(1)), [Is].EqualTo(-1))
+            p.PFFilter = {"select aGUID from documents"}
             Assert.That(p.SelectPart(ids(1)), [Is].EqualTo(ids(1)), log.ToString)
         End Using
     End Sub
