@@ -21,6 +21,8 @@ Partial Public Class ctrEditPiping
             'read values
             htPartTypes = SMAP6.Base.StdCodeHelper.GetPartTypesByCatalog(CAT_ID.cidPipeStream, True)
         Catch ex As Exception
+            SharedLogBase.Log(ex)
+            htPartTypes = New System.Collections.Specialized.OrderedDictionary
         End Try
 
         Dim de As System.Collections.DictionaryEntry
