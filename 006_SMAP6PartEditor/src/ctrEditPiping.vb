@@ -21,6 +21,8 @@ Partial Public Class ctrEditPiping
             'read values
             htPartTypes = SMAP6.Base.StdCodeHelper.GetPartTypesByCatalog(CAT_ID.cidPipeStream, True)
         Catch ex As Exception
+            SharedLogBase.Log(ex)
+            htPartTypes = New System.Collections.Specialized.OrderedDictionary
         End Try
 
         Dim de As System.Collections.DictionaryEntry
@@ -161,7 +163,7 @@ Partial Public Class ctrEditPiping
             End If
         Else 'delete objects if confirmed 
             If Not (er.pip Is Nothing) Then
-                Dim r As MsgBoxResult = MsgBox(Singleton(Of LRS).Instance("peConfirmRemovePipingStream", "#<peConfirmRemovePipingStream>"), MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question, LogMan.strApp)
+                Dim r As MsgBoxResult = MsgBox(Singleton(Of LRS).Instance("peConfirmRemovePipingStream", "#<peConfirmRemovePipingStream>"), MsgBoxStyle.YesNo + MsgBoxStyle.Question, LogMan.strApp)
                 If r <> MsgBoxResult.Yes Then
                     ' Restoring the tick raises CheckedChanged again. With pip still present, that
                     ' pass only refreshes the view.

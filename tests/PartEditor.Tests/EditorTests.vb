@@ -232,10 +232,23 @@ Public Class EditorTests
                          "frmCategory", CType(Sub(c As Form)
                                                   Dim tv As TreeView = FormDriver.Member(c, "tvwCat")
                                                   Fire(c, "cmdNew_Click", Nothing, Nothing)
+                                                  CType(FormDriver.Member(c, "txtSpecification"), TextBox).Text = "Hex bolts"
                                                   Fire(c, "tvwCat_AfterLabelEdit", tv, New NodeLabelEditEventArgs(tv.SelectedNode, "Bolts"))
                                                   Fire(c, "btnOK_Click", Nothing, EventArgs.Empty)
                                               End Sub, Action(Of Form))), [Is].EqualTo(EDIT_RESULT.NEW_CAT))
         Assert.That(Read(f).ids.LangInfo(0).strCatPath, [Is].EqualTo("Standard\Screws\Bolts"))
+        Assert.That(Read(f).ids.LangInfo(0).strCatSpec, [Is].EqualTo("Hex bolts"), "the renamed user category keeps its specification")
+    End Sub
+
+    ''' <summary>The check on OK silences the shared log only while it assigns GUIDs.</summary>
+    <Test>
+    Public Sub SharedLogIsGivenBackAfterOk()
+        Using app As New PartEditorApp(), d As New Driver("frmMain", CType(AddressOf Ok, Action(Of Form)))
+            Dim lmApp = SharedLogBase.lm
+            app.Edit(NewPart(), EDIT_MODE.EDIT_SMAP_NOCHAR)
+            d.Check()
+            Assert.That(SharedLogBase.lm, [Is].SameAs(lmApp))
+        End Using
     End Sub
 
     <Test>
