@@ -324,7 +324,7 @@ Public Overridable Property Report() As EditReport Implements I_EditControl.Repo
             ' For default-language streams, GUIDs are assigned in EDIT_SMAP_NOCHAR and above. In
             ' EDIT_SMAP_CHAR_LD they are assigned only while the part has no GUID.
             If (em >= EDIT_MODE.EDIT_SMAP_NOCHAR OrElse (em >= EDIT_MODE.EDIT_SMAP_CHAR_LD And [Global].IsEmptyGuid(er.ss.SD.guidPart))) And (SmapLang = DefLang) Then
-                Dim lmPrev2 As LogMan = SharedLogBase.lm
+                Dim lmPrev As LogMan = SharedLogBase.lm
                 Try
                     SharedLogBase.lm = New EmptyLogMan(False)
                     DataGuide.dg.AssignGUIDs(er.ss.si)
@@ -333,7 +333,7 @@ Public Overridable Property Report() As EditReport Implements I_EditControl.Repo
                     lm.Log(ex)
                     Return False
                 Finally
-                    SharedLogBase.lm = lmPrev2
+                    SharedLogBase.lm = lmPrev
                 End Try
             End If
         End If
