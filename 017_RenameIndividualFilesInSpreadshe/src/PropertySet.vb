@@ -228,8 +228,7 @@ Partial Public Class PropertySet
         Dim propVal As New PropVariant
         propVal.FromObject(value, Me.Unicode)
 
-        Dim namePtr As IntPtr = Marshal.StringToCoTaskMemUni(name)
-        spec.PROPID = namePtr
+        spec.PROPID = Marshal.StringToCoTaskMemUni(name)
 
         Dim p As [Property] = Nothing
         Dim stg As IPropertyStorage = Nothing
@@ -254,7 +253,7 @@ Partial Public Class PropertySet
             m_initialised = False
             Throw New ApplicationException("Error adding property", ex)
         Finally
-            Marshal.FreeCoTaskMem(namePtr)
+            Marshal.FreeCoTaskMem(spec.PROPID)
             If Not IsNothing(stg) Then
                 Marshal.ReleaseComObject(stg)
                 stg = Nothing
