@@ -6,7 +6,6 @@ Imports SMAP6.Base
 ''' </summary>
 Public Class PriorityDisp
     Private Shared prs As dsPrior
-    Private Shared subscribed As Boolean
     ''' <summary>
     ''' Disposes the current dataset before reading it again. When nothing is loaded yet, it only
     ''' loads.
@@ -24,10 +23,8 @@ Public Class PriorityDisp
         prs = DB.Administrative.ReadPriority
         ' init also runs when DB.Administrative raises NewDBInfo, so the table is reread from the
         ' new database source.
-        If Not subscribed Then
-            AddHandler DB.Administrative.NewDBInfo, AddressOf init
-            subscribed = True
-        End If
+        RemoveHandler DB.Administrative.NewDBInfo, AddressOf init
+        AddHandler DB.Administrative.NewDBInfo, AddressOf init
     End Sub
     Public Shared Property PriorityStr(ByVal id As Integer) As String
         Get
