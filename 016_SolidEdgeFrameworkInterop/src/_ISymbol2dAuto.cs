@@ -285,10 +285,6 @@ namespace SolidEdge.Framework.Interop
         [System.Runtime.InteropServices.DispIdAttribute(20583)]
         [System.Runtime.CompilerServices.IndexerName("Name")]
         string this[[System.Runtime.InteropServices.In(), System.Runtime.InteropServices.Optional()] [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Struct)] object Recurse] {
-            // LCIDConversion(1) makes the runtime insert the calling thread's locale ID as the
-            // second native argument. The native signature therefore has one more parameter than
-            // the one shown.
-            [System.Runtime.InteropServices.LCIDConversion(1)]
             [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)]
             [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
             get;
