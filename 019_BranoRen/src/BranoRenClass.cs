@@ -1400,7 +1400,7 @@ namespace BranoRen
             {
                 try
                 {
-                    pipeClient.Connect();
+                    pipeClient.Connect(5000);
 
                     System.IO.StreamWriter writer = new System.IO.StreamWriter(pipeClient);
                     writer.WriteLine(msg);
@@ -1409,6 +1409,10 @@ namespace BranoRen
                     pipeClient.Close();
                 }
                 catch (System.IO.IOException e)
+                {
+                    Console.WriteLine("ERROR: {0}", e.Message);
+                }
+                catch (TimeoutException e)
                 {
                     Console.WriteLine("ERROR: {0}", e.Message);
                 }
@@ -1428,7 +1432,7 @@ namespace BranoRen
             {
                 try
                 {
-                    pipeClient.Connect();
+                    pipeClient.Connect(5000);
                     writer.WriteLine(msg);
                     writer.Flush();
 
@@ -1454,6 +1458,10 @@ namespace BranoRen
                     pipeClient.Close();
                 }
                 catch (System.IO.IOException e)
+                {
+                    Console.WriteLine("ERROR: {0}", e.Message);
+                }
+                catch (TimeoutException e)
                 {
                     Console.WriteLine("ERROR: {0}", e.Message);
                 }

@@ -317,6 +317,15 @@ namespace BranoRen.Tests
         }
 
         [Test]
+        public void PauseWithNoRecorderRunning_ReturnsInsteadOfWaitingForItsPipe()
+        {
+            ISERecord record = NewAddIn();
+            Thread pause = new Thread(() => record.Pause()) { IsBackground = true };
+            pause.Start();
+            Assert.IsTrue(pause.Join(30000), "Pause still waits for a recorder that was never started");
+        }
+
+        [Test]
         public void RecordWholeScreen_WritesTheVideoFile()
         {
             ISERecord record = NewAddIn();
