@@ -24,7 +24,7 @@ Module Utils
     ''' </summary>
     Sub Set_SE_Path(ByRef SEPath As String)
 
-        Const Bufsize As Integer = 2 * 1024
+        Const Bufsize As Integer = 32 * 1024
         Dim lpBuffer As String
         Dim lpName As String
         Dim EnvStr As String

@@ -35,6 +35,18 @@ Public Class SeINVENTORTests
         Assert.AreEqual("/opt/se\schema", Options.SchemaDir)
     End Sub
 
+    <Test> Public Sub Start_PathLongerThan2048_IsKeptAndGetsTheSEFolder()
+        Dim old As String = Environment.GetEnvironmentVariable("PATH")
+        Dim longPath As String = String.Join(";", Enumerable.Repeat("/opt/tools/bin", 200))
+        Try
+            Environment.SetEnvironmentVariable("PATH", longPath)
+            StartMain()
+            Assert.AreEqual(longPath & ";/opt/se", Environment.GetEnvironmentVariable("PATH"))
+        Finally
+            Environment.SetEnvironmentVariable("PATH", old)
+        End Try
+    End Sub
+
     <Test> Public Sub Import_TwoInventorFiles_WritesXtAndLogInTarget()
         File.WriteAllText(Path.Combine(work, "shaft 1.ipt"), "IPT SHAFT")
         File.WriteAllText(Path.Combine(work, "top.iam"), "IAM TOP")
