@@ -7,6 +7,7 @@ using System.Threading.Tasks;
 using AlleVia.Common;
 using AlleVia.Common.Asynchronous;
 using AlleVia.Common.Listeners;
+using AlleVia.Common.Units;
 using NUnit.Framework;
 
 namespace AlleViaCommon.Tests
@@ -121,6 +122,17 @@ namespace AlleViaCommon.Tests
         public void IntervalPrintsItsLimits()
         {
             Assert.AreEqual("<1; 2>", new DoubleInterval(1, false, 2, true).ToString());
+        }
+
+        [Test]
+        public void TextThatIsNoNumberIsRejected()
+        {
+            double real = 1.5;
+            int whole = 3;
+            Assert.IsFalse(Convertor.ParseReal("abc", ref real));
+            Assert.IsFalse(Convertor.ParseInt("abc", ref whole));
+            Assert.AreEqual(1.5, real);
+            Assert.AreEqual(3, whole);
         }
     }
 }

@@ -179,16 +179,19 @@ namespace AlleVia.Common.Units
         {
             if (text != "")
             {
-                // A failed parse leaves number unchanged but still reports true.
+                // A failed parse leaves number unchanged and reports false.
                 if (_double.Parse(text))
+                {
                     number = _double.ValueHolder.NumVal;
-                return true;
+                    return true;
+                }
             }
             else
             {
                 number = 0;
                 return true;
             }
+            return false;
         }
 
 
