@@ -134,5 +134,13 @@ namespace AlleViaCommon.Tests
             Assert.AreEqual(1.5, real);
             Assert.AreEqual(3, whole);
         }
+
+        [Test]
+        public void PropertyKeepsTheUnitItIsGiven()
+        {
+            PropDef length = new Property(Unit_Class.LENGTH, "width", Prop_Type.CUSTOM).PropDef;
+            var p = new Property(length, length.UnitClass.Units[(int)AlleVia.Common.Units.Unit.ft]);
+            Assert.AreEqual((int)AlleVia.Common.Units.Unit.ft, p.ValueHolder.UNIT);
+        }
     }
 }

@@ -63,8 +63,8 @@ namespace AlleVia.Common.Units
         {
             _propdef = pd;
             _value = new ValueHolder();
-            _value.UNIT = u.ID;
             InitValHolder();
+            _value.UNIT = u.ID;
         }
 
         /// <summary>
