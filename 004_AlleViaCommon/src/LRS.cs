@@ -563,7 +563,7 @@ namespace AlleVia.Common
                 }
                 _namespaces[ns] = p;
                 // Each namespace remembers the recipe of its provider; LoadNamespaceInternal
-                // replaces it with the default recipe when the namespace is first loaded.
+                // gives the default recipe only to a namespace that has none.
                 _recipes[ns] = r;
             }
         }
@@ -935,7 +935,8 @@ namespace AlleVia.Common
             {
                 list = new LRSNamespaceItem(ns);
                 _items[idxLang][ns] = list;
-                _recipes[ns] = _defaultRecipe;
+                if (!_recipes.ContainsKey(ns))
+                    _recipes[ns] = _defaultRecipe;
                 if (_namespaces.ContainsKey(ns))
                 {
                     var items = _namespaces[ns].LoadNamespace(ns, lng);

@@ -57,6 +57,15 @@ namespace AlleViaCommon.Tests
         }
     }
 
+    /// <summary>
+    /// A provider of one namespace whose menu item has no translated texts.
+    /// </summary>
+    class UntranslatedMenu : ILRSProvider
+    {
+        public System.Collections.Generic.IEnumerable<string> GetNamespaces() => new[] { "RecipeForms" };
+        public System.Collections.Generic.IEnumerable<LRSItem> LoadNamespace(string ns, Language lng) => new[] { new LRSItem("FormY.menu") };
+    }
+
     [TestFixture]
     public class LrsTests
     {
@@ -126,6 +135,27 @@ namespace AlleViaCommon.Tests
             // A recipe text without translation is marked with '#'.
             Assert.AreEqual("#close default", close.Text);
             Assert.AreEqual("Copy!", copy.Text);
+            form.Dispose();
+        }
+
+        [Test]
+        public void ProviderRecipeIsUsedForItsNamespace()
+        {
+            // A recipe without steps translates no menu item, so none is marked as missing.
+            LRS.Instance.AddProvider(new UntranslatedMenu(), new Recipe());
+            var form = new Form();
+            var menu = new MenuStrip { Name = "menu" };
+            var open = new ToolStripMenuItem("open default") { Name = "mnuOpen" };
+            menu.Items.Add(open);
+            form.Controls.Add(menu);
+
+            var lr = new LangRes(new System.ComponentModel.Container()) { Parent = form, Namespace = "RecipeForms", ControlClass = "FormY" };
+            lr.BeginInit();
+            foreach (var c in new System.ComponentModel.IComponent[] { form, menu, open })
+                lr.SetLRSable(c, LRSOption.Yes);
+            lr.EndInit();
+
+            Assert.AreEqual("open default", open.Text);
             form.Dispose();
         }
 
