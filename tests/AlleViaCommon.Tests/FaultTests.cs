@@ -92,6 +92,18 @@ namespace AlleViaCommon.Tests
         }
 
         [Test]
+        public void PointSettingSavedAgainIsReadBack()
+        {
+            var corner = new SettingsProperty("Corner") { PropertyType = typeof(System.Drawing.Point), SerializeAs = SettingsSerializeAs.String };
+            var values = new SettingsPropertyValueCollection { new SettingsPropertyValue(corner) { PropertyValue = new System.Drawing.Point(1, 2) } };
+            new TestSettingsProvider { RootFolder = _dir }.SetPropertyValues(new SettingsContext(), values);
+            values["Corner"].PropertyValue = new System.Drawing.Point(3, 4);
+            new TestSettingsProvider { RootFolder = _dir }.SetPropertyValues(new SettingsContext(), values);
+            var read = new TestSettingsProvider { RootFolder = _dir }.GetPropertyValues(new SettingsContext(), new SettingsPropertyCollection { corner });
+            Assert.AreEqual(new System.Drawing.Point(3, 4), read["Corner"].PropertyValue);
+        }
+
+        [Test]
         public void FolderAsMainArchivePopulatesTheWorkingDir()
         {
             string name = Path.GetFileName(LanguagePack.Dir) + ".txt";

@@ -294,13 +294,13 @@ namespace AlleVia.Common.Persistence
 					{
 						newAttribute.Value = "false";
 						//store the value
-						node.InnerText = setProp.PropertyValue.ToString();
+						node.FirstChild.InnerText = setProp.SerializedValue.ToString();
 					}
 					else
 					{
 						//set the null marker to true and do not store the value
 						newAttribute.Value = "true";
-						node.InnerText = "";
+						node.FirstChild.InnerText = "";
 					}
 					// Appending an attribute whose name already exists replaces the old one.
 					node.Attributes.Append(newAttribute);
