@@ -678,13 +678,13 @@ namespace OfficePropUtils
                             && !propertyName[prop].ToString().Equals("Manager", StringComparison.CurrentCultureIgnoreCase)
                             && !propertyName[prop].ToString().Equals("Company", StringComparison.CurrentCultureIgnoreCase)
                             && !propertyName[prop].ToString().Equals("HyperlinkBase", StringComparison.CurrentCultureIgnoreCase)
-                            && !propertyName[prop].ToString().Equals("contentStatus", StringComparison.CurrentCultureIgnoreCase)
+                            && !CoreElementName(propertyName[prop].ToString()).Equals("contentStatus", StringComparison.CurrentCultureIgnoreCase)
                             && !propertyName[prop].ToString().Equals("category", StringComparison.CurrentCultureIgnoreCase)
                             && !propertyName[prop].ToString().Equals("Title", StringComparison.CurrentCultureIgnoreCase)
                             && !propertyName[prop].ToString().Equals("Subject", StringComparison.CurrentCultureIgnoreCase)
-                            && !propertyName[prop].ToString().Equals("creator", StringComparison.CurrentCultureIgnoreCase)
+                            && !CoreElementName(propertyName[prop].ToString()).Equals("creator", StringComparison.CurrentCultureIgnoreCase)
                             && !propertyName[prop].ToString().Equals("Keywords", StringComparison.CurrentCultureIgnoreCase)
-                            && !propertyName[prop].ToString().Equals("description", StringComparison.CurrentCultureIgnoreCase))
+                            && !CoreElementName(propertyName[prop].ToString()).Equals("description", StringComparison.CurrentCultureIgnoreCase))
                         {
                             // create a new custom property
                             var PID = "2";
@@ -854,16 +854,16 @@ namespace OfficePropUtils
                     for (int i = 0; i < propertyName.Count; i++)
                     {
                         XmlNode node = null;
-                        var path = String.Format(@"dc:{0}", propertyName[i].ToString().ToLower());
+                        var path = String.Format(@"dc:{0}", CoreElementName(propertyName[i].ToString()).ToLower());
                         if (!path.Contains(" "))
                         {
                             node = rootNode.SelectSingleNode(path, ns);
                             if (node == null)
                             {
                                 if (propertyName[i].ToString().Equals("title", StringComparison.CurrentCultureIgnoreCase)
-                                    || propertyName[i].ToString().Equals("creator", StringComparison.CurrentCultureIgnoreCase)
+                                    || CoreElementName(propertyName[i].ToString()).Equals("creator", StringComparison.CurrentCultureIgnoreCase)
                                     || propertyName[i].ToString().Equals("subject", StringComparison.CurrentCultureIgnoreCase)
-                                    || propertyName[i].ToString().Equals("description", StringComparison.CurrentCultureIgnoreCase))
+                                    || CoreElementName(propertyName[i].ToString()).Equals("description", StringComparison.CurrentCultureIgnoreCase))
                                 {
                                     // CreateElement with a prefixed name keeps the dc prefix,
                                     // which the namespace binding maps to the Dublin Core URI.
@@ -882,11 +882,11 @@ namespace OfficePropUtils
                             }
                             if (node == null)
                             {
-                                path = String.Format(@"cp:{0}", propertyName[i].ToString());
+                                path = String.Format(@"cp:{0}", CoreElementName(propertyName[i].ToString()));
                                 // cp:contentStatus is camel-case, so its name is kept as given;
                                 // every other cp name is lower-cased, for example "Keywords"
                                 // becomes cp:keywords.
-                                if (propertyName[i].ToString() != "contentStatus")
+                                if (CoreElementName(propertyName[i].ToString()) != "contentStatus")
                                     path = path.ToLower();
                                 node = rootNode.SelectSingleNode(path, ns);
                                 if (node != null)
@@ -896,10 +896,10 @@ namespace OfficePropUtils
                                 }
                                 if (node == null) // create a new document properties
                                 {
-                                    // Only exact-case "contentStatus" and "category" are created,
-                                    // so "Category" updates an existing element but never adds
-                                    // one.
-                                    if (propertyName[i].ToString() == "contentStatus" || propertyName[i].ToString() == "category") // always have a cp: prefix
+                                    // Only exact-case "contentStatus" (or Status) and "category"
+                                    // are created, so "Category" updates an existing element but
+                                    // never adds one.
+                                    if (CoreElementName(propertyName[i].ToString()) == "contentStatus" || propertyName[i].ToString() == "category") // always have a cp: prefix
                                     {
                                         node = summaryPropertyDoc.CreateElement(path, @"http://schemas.openxmlformats.org/package/2006/metadata/core-properties");
                                         node.InnerText = propertyValue[i].ToString();
