@@ -7,6 +7,7 @@ using System.Threading.Tasks;
 using AlleVia.Common;
 using AlleVia.Common.Asynchronous;
 using AlleVia.Common.Listeners;
+using AlleVia.Common.Units;
 using NUnit.Framework;
 
 namespace AlleViaCommon.Tests
@@ -91,6 +92,18 @@ namespace AlleViaCommon.Tests
         }
 
         [Test]
+        public void PointSettingSavedAgainIsReadBack()
+        {
+            var corner = new SettingsProperty("Corner") { PropertyType = typeof(System.Drawing.Point), SerializeAs = SettingsSerializeAs.String };
+            var values = new SettingsPropertyValueCollection { new SettingsPropertyValue(corner) { PropertyValue = new System.Drawing.Point(1, 2) } };
+            new TestSettingsProvider { RootFolder = _dir }.SetPropertyValues(new SettingsContext(), values);
+            values["Corner"].PropertyValue = new System.Drawing.Point(3, 4);
+            new TestSettingsProvider { RootFolder = _dir }.SetPropertyValues(new SettingsContext(), values);
+            var read = new TestSettingsProvider { RootFolder = _dir }.GetPropertyValues(new SettingsContext(), new SettingsPropertyCollection { corner });
+            Assert.AreEqual(new System.Drawing.Point(3, 4), read["Corner"].PropertyValue);
+        }
+
+        [Test]
         public void FolderAsMainArchivePopulatesTheWorkingDir()
         {
             string name = Path.GetFileName(LanguagePack.Dir) + ".txt";
@@ -121,6 +134,25 @@ namespace AlleViaCommon.Tests
         public void IntervalPrintsItsLimits()
         {
             Assert.AreEqual("<1; 2>", new DoubleInterval(1, false, 2, true).ToString());
+        }
+
+        [Test]
+        public void TextThatIsNoNumberIsRejected()
+        {
+            double real = 1.5;
+            int whole = 3;
+            Assert.IsFalse(Convertor.ParseReal("abc", ref real));
+            Assert.IsFalse(Convertor.ParseInt("abc", ref whole));
+            Assert.AreEqual(1.5, real);
+            Assert.AreEqual(3, whole);
+        }
+
+        [Test]
+        public void PropertyKeepsTheUnitItIsGiven()
+        {
+            PropDef length = new Property(Unit_Class.LENGTH, "width", Prop_Type.CUSTOM).PropDef;
+            var p = new Property(length, length.UnitClass.Units[(int)AlleVia.Common.Units.Unit.ft]);
+            Assert.AreEqual((int)AlleVia.Common.Units.Unit.ft, p.ValueHolder.UNIT);
         }
     }
 }
