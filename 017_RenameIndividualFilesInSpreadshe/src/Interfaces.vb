@@ -265,7 +265,7 @@ Friend Structure PropVariant
             ' VT_I4 value is the low 4 bytes at offset 8.
             Me.longValue = CInt(value)
         ElseIf value.GetType Is GetType(Long) Then
-            Me.variantType = VarEnum.VT_I4
+            Me.variantType = VarEnum.VT_I8
             Me.longValue = CLng(value)
         ElseIf value.GetType Is GetType(Short) Then
             Me.variantType = VarEnum.VT_I2

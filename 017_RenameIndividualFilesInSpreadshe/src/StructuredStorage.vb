@@ -287,6 +287,7 @@ Friend Class ManagedPropertySetStorage
 
     Private Shared Function VariantType(ByVal value As Object) As Long
         If TypeOf value Is Integer Then Return [Variant].VT_I4
+        If TypeOf value Is Long Then Return [Variant].VT_I8
         If TypeOf value Is Double Then Return [Variant].VT_R8
         If TypeOf value Is Boolean Then Return [Variant].VT_BOOL
         If TypeOf value Is Date Then Return [Variant].VT_FILETIME

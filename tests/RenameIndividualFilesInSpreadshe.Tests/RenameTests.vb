@@ -157,6 +157,15 @@ Public Class RenameTests
         Assert.That(t.GetMethod("ToObject", flags).Invoke(value, {True}), [Is].EqualTo(DateTime.FromOADate(45000.5)))
     End Sub
 
+    <Test>
+    Public Sub PropVariant_LongValue_IsStoredWhole()
+        Dim t = GetType(Form1).Assembly.GetType("RenameIndividualFilesInSpreadsheet.PropVariant")
+        Dim value As ValueType = DirectCast(Activator.CreateInstance(t), ValueType)
+        Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        t.GetMethod("FromObject", flags).Invoke(value, {5000000000L, True})
+        Assert.That(t.GetMethod("ToObject", flags).Invoke(value, {True}), [Is].EqualTo(5000000000L))
+    End Sub
+
     Private Shared Function CommandLine(p As Diagnostics.Process) As String
         Try
             Return File.ReadAllText("/proc/" & p.Id & "/cmdline").Replace(ChrW(0), " ")
