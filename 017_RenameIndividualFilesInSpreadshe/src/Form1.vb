@@ -353,7 +353,7 @@ Public Class Form1
 
             Catch e1 As Exception
                 fTextStream.WriteLine("Error reading row in spreadsheet - row# " & intStartRow.ToString)
-
+                Continue For
             End Try
 
             If FSO Is Nothing Then

@@ -76,6 +76,16 @@ Public Class RenameTests
     End Sub
 
     <Test>
+    Public Sub Process_RowThatCannotBeRead_IsSkipped()
+        Start()
+        MakeCad(Path.Combine(d, "old", "bracket.par"))
+        RunRows({Path.Combine(d, "old"), "bracket.par", Path.Combine(d, "new"), "B-100.par", Nothing, "B-100"},
+                {Path.Combine(d, "old"), "a.x", Path.Combine(d, "new"), "A-1.x"})
+        Assert.That(Prop(Path.Combine(d, "new", "B-100.par"), "ProjectInformation", "Document Number"), [Is].EqualTo("B-100"))
+        Assert.That(Log(), Does.Contain("Error reading row in spreadsheet - row# 3"))
+    End Sub
+
+    <Test>
     Public Sub Process_OfficeFile_GetsCoreAndCustomProperties()
         Start()
         Dim book As New NPOI.XSSF.UserModel.XSSFWorkbook()
