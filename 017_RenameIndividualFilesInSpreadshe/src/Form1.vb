@@ -1260,7 +1260,13 @@ FoundCustomProperty:
                     End Try
 
                 Else
-                    SEProperties.Add(arrayOfprops(lngPropertiesCounter), strPropValue)
+                    ' A custom property already in the file, as on a rerun, gets the new value;
+                    ' reading a missing one throws, and it is added.
+                    Try
+                        SEProperties(arrayOfprops(lngPropertiesCounter)).Value = strPropValue
+                    Catch ex As Exception
+                        SEProperties.Add(arrayOfprops(lngPropertiesCounter), strPropValue)
+                    End Try
 
                 End If
 
