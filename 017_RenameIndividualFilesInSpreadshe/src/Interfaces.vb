@@ -152,10 +152,14 @@ Friend Structure PropVariant
 
     ''' <summary>
     ''' For VT_BLOB the byte count is read through intValue at offset 8 and the data pointer
-    ''' through this field.
+    ''' through this field in a 32-bit process, or through blobValue64 in a 64-bit one, where
+    ''' the pointer is aligned to offset 16.
     ''' </summary>
     <FieldOffset(12)>
     Friend blobValue As IntPtr
+
+    <FieldOffset(16)>
+    Friend blobValue64 As IntPtr
 
     ''' <summary>
     ''' When returnAllTypes is False, null, clipboard, blob and unrecognised types all become
@@ -219,7 +223,7 @@ Friend Structure PropVariant
                     ' The array is sized from the byte count, so a count of zero yields an
                     ' empty array.
                     Dim bytes(intValue - 1) As Byte
-                    Marshal.Copy(blobValue, bytes, 0, intValue)
+                    Marshal.Copy(If(IntPtr.Size = 8, blobValue64, blobValue), bytes, 0, intValue)
                     Return bytes
                 End If
             Case Else

@@ -1,4 +1,5 @@
 Imports System.IO
+Imports System.Runtime.InteropServices
 Imports NUnit.Framework
 Imports RenameIndividualFilesInSpreadsheet
 Imports SolidEdge.SolidEdgeFileProperties.Interop
@@ -174,6 +175,26 @@ Public Class RenameTests
         Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
         t.GetMethod("FromObject", flags).Invoke(value, {5000000000L, True})
         Assert.That(t.GetMethod("ToObject", flags).Invoke(value, {True}), [Is].EqualTo(5000000000L))
+    End Sub
+
+    <Test>
+    Public Sub PropVariant_Blob_IsReadFromItsData()
+        Dim t = GetType(Form1).Assembly.GetType("RenameIndividualFilesInSpreadsheet.PropVariant")
+        Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Dim data As Byte() = {1, 2, 3}
+        Dim native = Marshal.AllocHGlobal(24), blob = Marshal.AllocHGlobal(data.Length)
+        Try
+            Marshal.Copy(data, 0, blob, data.Length)
+            Marshal.Copy(New Byte(23) {}, 0, native, 24)
+            Marshal.WriteInt16(native, 0, CShort(VarEnum.VT_BLOB))
+            Marshal.WriteInt32(native, 8, data.Length)
+            Marshal.WriteIntPtr(native, 8 + IntPtr.Size, blob)
+            Dim value = Marshal.PtrToStructure(native, t)
+            Assert.That(t.GetMethod("ToObject", flags).Invoke(value, {True}), [Is].EqualTo(data))
+        Finally
+            Marshal.FreeHGlobal(blob)
+            Marshal.FreeHGlobal(native)
+        End Try
     End Sub
 
     Private Shared Function CommandLine(p As Diagnostics.Process) As String
