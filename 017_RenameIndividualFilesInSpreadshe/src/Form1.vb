@@ -188,6 +188,7 @@ Public Class Form1
             fTextStream = FSO.CreateTextFile(strpath & "FileRename-" & strdate & ".log", True, False)
         Catch e1 As Exception
             MsgBoxCustom("error creating log file " & strpath & "FileRename-" & strdate & ".log", , "File Rename")
+            Exit Sub
         End Try
 
         fTextStream.WriteLine("Log created " & System.DateTime.Now.ToString)

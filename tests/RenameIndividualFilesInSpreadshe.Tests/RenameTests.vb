@@ -127,6 +127,18 @@ Public Class RenameTests
     End Sub
 
     <Test>
+    Public Sub Process_LogThatCannotBeCreated_StopsWithAMessage()
+        Start()
+        MakeBook(Path.Combine(d, "modify.xlsx"), "Unmanaged|Insight", {Header})
+        dialogs.Expect(DirectCast(Member(form, "OpenFileDialog1"), CommonDialog), Path.Combine(d, "modify.xlsx"))
+        Handler(form, "Button1_Click")
+        Dim logName = Path.Combine(d, "FileRename-" & CStr(Member(GetType(Form1).Assembly.GetType("RenameIndividualFilesInSpreadsheet.Module1"), "strdate")) & ".log")
+        Directory.CreateDirectory(logName)
+        Handler(form, "Button3_Click")
+        Assert.That(dialogs.Messages, Has.Some.Contains("error creating log file " & logName))
+    End Sub
+
+    <Test>
     Public Sub ViewLogfile_OpensTheLogInNotepad()
         Start()
         RunRows()
