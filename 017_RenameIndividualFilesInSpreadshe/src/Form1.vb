@@ -539,7 +539,7 @@ Public Class Form1
 
 
         ' Excel is closed and quit under en-US, and the user's culture is restored afterwards.
-        objActiveExcelSheet.Close()
+        objActiveExcelSheet.Close(True)
         objExcel.Quit()
 
         Try

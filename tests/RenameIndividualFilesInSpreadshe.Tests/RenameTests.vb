@@ -118,6 +118,15 @@ Public Class RenameTests
     End Sub
 
     <Test>
+    Public Sub Process_ImageFile_GetsANoteInTheWorkbook()
+        Start()
+        Directory.CreateDirectory(Path.Combine(d, "old"))
+        File.WriteAllText(Path.Combine(d, "old", "photo.jpg"), "image")
+        RunRows({Path.Combine(d, "old"), "photo.jpg", Path.Combine(d, "new"), "P-2.jpg"})
+        Assert.That(CellText(Path.Combine(d, "modify.xlsx"), "Unmanaged|Insight", 2, 5), Does.Contain("File does not appear to be a file with editable properties."))
+    End Sub
+
+    <Test>
     Public Sub Process_MissingSourceFile_IsLogged()
         Start()
         RunRows({Path.Combine(d, "old"), "gone.par", Path.Combine(d, "new"), "G-1.par"})
