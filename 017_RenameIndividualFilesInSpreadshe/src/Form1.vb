@@ -188,6 +188,7 @@ Public Class Form1
             fTextStream = FSO.CreateTextFile(strpath & "FileRename-" & strdate & ".log", True, False)
         Catch e1 As Exception
             MsgBoxCustom("error creating log file " & strpath & "FileRename-" & strdate & ".log", , "File Rename")
+            Exit Sub
         End Try
 
         fTextStream.WriteLine("Log created " & System.DateTime.Now.ToString)
@@ -353,7 +354,7 @@ Public Class Form1
 
             Catch e1 As Exception
                 fTextStream.WriteLine("Error reading row in spreadsheet - row# " & intStartRow.ToString)
-
+                Continue For
             End Try
 
             If FSO Is Nothing Then
@@ -538,7 +539,7 @@ Public Class Form1
 
 
         ' Excel is closed and quit under en-US, and the user's culture is restored afterwards.
-        objActiveExcelSheet.Close()
+        objActiveExcelSheet.Close(True)
         objExcel.Quit()
 
         Try
@@ -1260,7 +1261,13 @@ FoundCustomProperty:
                     End Try
 
                 Else
-                    SEProperties.Add(arrayOfprops(lngPropertiesCounter), strPropValue)
+                    ' A custom property already in the file, as on a rerun, gets the new value;
+                    ' reading a missing one throws, and it is added.
+                    Try
+                        SEProperties(arrayOfprops(lngPropertiesCounter)).Value = strPropValue
+                    Catch ex As Exception
+                        SEProperties.Add(arrayOfprops(lngPropertiesCounter), strPropValue)
+                    End Try
 
                 End If
 
