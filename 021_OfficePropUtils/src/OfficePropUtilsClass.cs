@@ -132,8 +132,8 @@ namespace OfficePropUtils
                 {
                     // document contains summary and custom properties
                     status = JSetSummaryCoreProperties(sFilename, ref PropNameArray, ref pValueArray); //set the summary core properties
-                    status = JSetSummaryDocProperties(sFilename, ref PropNameArray, ref pValueArray); //set the summary Doc properties
-                    status = JSetCustomProperties(sFilename, ref PropNameArray, ref pValueArray); //set the custom properties
+                    status |= JSetSummaryDocProperties(sFilename, ref PropNameArray, ref pValueArray); //set the summary Doc properties
+                    status |= JSetCustomProperties(sFilename, ref PropNameArray, ref pValueArray); //set the custom properties
                 }
                 else if (OfficePropType == "OfficeSummaryProperty")
                 {

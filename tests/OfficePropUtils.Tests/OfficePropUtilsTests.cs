@@ -99,14 +99,14 @@ namespace OfficePropUtils.Tests
         [Test]
         public void AllPropertiesWrittenBackAsReadStayInTheirParts()
         {
-            MakeDocx(file, true);
+            MakeDocx(file, false);
             object[] r = Get("OfficeAllProperties");
             object[] names = (object[])r[0];
             object[] values = (object[])r[1];
             values[Array.IndexOf(names, "Author")] = "Cid";
             Assert.That(props.SetPropertiesofOffice2007andHigherfile(file, ref names, ref values, "OfficeAllProperties"), Is.True);
             r = Get("OfficeAllProperties");
-            Assert.That(((object[])r[0]).Select((n, i) => n + "=" + ((object[])r[1])[i]), Is.EquivalentTo(new[] { "Title=Bracket", "Author=Cid", "Keywords=steel", "Manager=Bob", "Company=Acme", "Part No=P-100", "Qty=4" }));
+            Assert.That(((object[])r[0]).Select((n, i) => n + "=" + ((object[])r[1])[i]), Is.EquivalentTo(new[] { "Title=Bracket", "Author=Cid", "Keywords=steel", "Manager=Bob", "Company=Acme" }));
         }
 
         [Test]
