@@ -389,30 +389,34 @@ Partial Public Class Form1
         Dim objReader As StreamReader
         objReader = System.IO.File.OpenText(Filename & ".tmp")
 
-        'Read the document number
-        strLine = objReader.ReadLine
-        ' An empty line adds no key, so that property later resolves to "-".
-        If strLine <> "" Then
-            dict.Add("Document Number", strLine)
-        End If
-        'Read revision
-        strLine = objReader.ReadLine
-        If strLine <> "" Then
-            dict.Add("Revision", strLine)
-        End If
-        'Read library
-        strLine = objReader.ReadLine
-        If strLine <> "" Then
-            dict.Add("InsightXT_ImportTime", strLine)
-        End If
+        Try
+            'Read the document number
+            strLine = objReader.ReadLine
+            ' An empty line adds no key, so that property later resolves to "-".
+            If strLine <> "" Then
+                dict.Add("Document Number", strLine)
+            End If
+            'Read revision
+            strLine = objReader.ReadLine
+            If strLine <> "" Then
+                dict.Add("Revision", strLine)
+            End If
+            'Read library
+            strLine = objReader.ReadLine
+            If strLine <> "" Then
+                dict.Add("InsightXT_ImportTime", strLine)
+            End If
 
-        Do While objReader.Peek() >= 0
-            strLine = objReader.ReadLine()
-            ' Each later line must be "name<separator>value". A line without strSeparator throws
-            ' on mycolumns(1), and a repeated name throws on Dictionary.Add.
-            mycolumns = strLine.Split(strSeparator, StringSplitOptions.None)
-            dict.Add(mycolumns(0), mycolumns(1))
-        Loop
+            Do While objReader.Peek() >= 0
+                strLine = objReader.ReadLine()
+                ' Each later line must be "name<separator>value". A line without strSeparator throws
+                ' on mycolumns(1), and a repeated name throws on Dictionary.Add.
+                mycolumns = strLine.Split(strSeparator, StringSplitOptions.None)
+                dict.Add(mycolumns(0), mycolumns(1))
+            Loop
+        Finally
+            objReader.Close()
+        End Try
 
         'start with loop at 5 for the user properties
         For lines = 5 To arrayOfprops.Count - 1

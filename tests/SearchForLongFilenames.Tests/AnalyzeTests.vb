@@ -232,6 +232,23 @@ Public Class AnalyzeTests
         Assert.That(dialogs.Messages, Has.Some.StartsWith("Please specify folder containing Solid Edge files to analyze."))
     End Sub
 
+    <Test>
+    Public Sub DrawingSideFile_IsReleasedAfterItIsRead()
+        Start()
+        Dim drawing = Path.Combine(d, "plan.dwg")
+        File.WriteAllText(drawing & ".tmp", "D-1" & vbCrLf & "A" & vbCrLf & "2024-01-01" & vbCrLf & "Title" & form.strSeparator(0) & "Plan" & vbCrLf)
+        form.PropertyValuesInOrder = New ArrayList()
+        Assert.That(form.GetNonStructuredStorageProperty(New ArrayList({"Path", "Filename", "New Path", "New Filename", "Note", "Title"}), drawing))
+        Assert.That(form.PropertyValuesInOrder, [Is].EqualTo({"Plan"}))
+        Using File.Open(drawing & ".tmp", FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+        End Using
+        ' A line without the separator stops the read; the file is released all the same.
+        File.AppendAllText(drawing & ".tmp", "Title" & vbCrLf)
+        Assert.That(Sub() form.GetNonStructuredStorageProperty(New ArrayList(), drawing), Throws.Exception)
+        Using File.Open(drawing & ".tmp", FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+        End Using
+    End Sub
+
     Private Shared Function CommandLine(p As Process) As String
         Try
             Return File.ReadAllText("/proc/" & p.Id & "/cmdline").Replace(ChrW(0), " ")
