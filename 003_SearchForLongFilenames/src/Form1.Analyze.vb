@@ -149,6 +149,8 @@ Partial Public Class Form1
                TxtStartingFile.Text = "" Then
                 MsgBoxCustom("Please enter spreadsheet containing filenames including path in the first column", _
                              MsgBoxStyle.Critical + MsgBoxStyle.OkOnly)
+                LogFiletxtStream.Close()
+                LogFiletxtStream = Nothing
                 Exit Sub
             End If
             If CBCreateSpreadsheet.Checked = True Then
@@ -694,7 +696,7 @@ Partial Public Class Form1
             LogFiletxtStream.WriteLine("Total Files Processed: " & intFileNameCount.ToString)
 
             ' Without broken-link analysis the log is closed here. With it, the log stays open for
-            ' the broken-link section and is closed there only when FindBrokenLinks returns 0.
+            ' the broken-link section and is closed there, whatever FindBrokenLinks returns.
             If CHKBXBrokenLink.Checked = False Then
                 LogFiletxtStream.Close()
                 LogFiletxtStream = Nothing
@@ -726,8 +728,8 @@ Partial Public Class Form1
                     objRevMgr.Quit()
                     objRevMgr = Nothing
 
-                    ' A return of 0 is the only case that reads the results, closes the log and
-                    ' sets Button5 and Button6. Any other value leaves all of these as they were.
+                    ' A return of 0 is the only case that reads the results and sets Button5 and
+                    ' Button6. Any other value leaves these as they were; the log is closed either way.
                     If lngErrorReturn = 0 Then
                         ReadBrokenAnalysisFiles()
                         strNumberOfFilesWithBrokenLinks = CountFilesWithBrokenLinks(strLogFileDirectory & strLogFileName)
@@ -766,6 +768,10 @@ Partial Public Class Form1
 
 
                 End Try
+                If Not LogFiletxtStream Is Nothing Then
+                    LogFiletxtStream.Close()
+                    LogFiletxtStream = Nothing
+                End If
             End If
             LblStatus.Text = "Sorting and formatting the spreadsheet"
             Try
@@ -969,6 +975,10 @@ Partial Public Class Form1
 
 
             End Try
+            If Not LogFiletxtStream Is Nothing Then
+                LogFiletxtStream.Close()
+                LogFiletxtStream = Nothing
+            End If
         End If
         Try
             ' Activating sheet 2 and then sheet 1 leaves the workbook showing its first sheet.

@@ -249,6 +249,31 @@ Public Class AnalyzeTests
         End Using
     End Sub
 
+    <Test>
+    Public Sub StoppedRuns_ReleaseTheReportFile()
+        Start()
+        Pick("FolderBrowserDialog1", "Button4_Click", Path.Combine(d, "cad"))
+        Directory.CreateDirectory(Path.Combine(d, "cad"))
+        Ctl(Of RadioButton)("RBSpecifyFolderNewAtT").Checked = False
+        Ctl(Of RadioButton)("RBStartWithFile").AutoCheck = False
+        Ctl(Of RadioButton)("RBStartWithFile").Checked = True
+        FormDriver.Handler(form, "Button2_Click")
+        Assert.That(dialogs.Messages, Has.Some.StartsWith("Please enter spreadsheet containing filenames"))
+        Using File.Open(Path.Combine(d, "cad", "AnalysisOfSolidEdgefiles.txt"), FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+        End Using
+        ' A broken-link analysis that fails (its log folder is a file) also leaves the report free.
+        Finish()
+        Start()
+        File.WriteAllText(Path.Combine(d, "logs"), "")
+        MakePart(Path.Combine(d, "cad", "top.asm"), {"Document Number", "T-1"})
+        Pick("FolderBrowserDialog2", "Button10_Click", Path.Combine(d, "cad"))
+        Ctl(Of CheckBox)("CHKBXBrokenLink").Checked = True
+        FormDriver.Handler(form, "Button2_Click")
+        Assert.That(dialogs.Messages, Has.Some.StartsWith("Error performing broken link analysis"))
+        Using File.Open(Path.Combine(d, "cad", "AnalysisOfSolidEdgefiles.txt"), FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+        End Using
+    End Sub
+
     Private Shared Function CommandLine(p As Process) As String
         Try
             Return File.ReadAllText("/proc/" & p.Id & "/cmdline").Replace(ChrW(0), " ")
