@@ -534,7 +534,7 @@ lablifiles:
                     Do Until oStream.AtEndOfStream
                         FName = oStream.ReadLine
                         Dim strExtension As String
-                        strExtension = Mid(FName, Len(FName) - 2, Len(FName))
+                        strExtension = Strings.Right(FName, 3)
                         If chkPart.Checked And UCase(strExtension) = "PAR" Then
                             ListBox1.Items.Add(FName)
                             If strFileNames.Contains(FName) = False Then strFileNames.Add(FName)

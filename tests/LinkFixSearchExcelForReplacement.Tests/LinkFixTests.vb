@@ -75,6 +75,16 @@ Public Class LinkFixTests
     End Sub
 
     <Test>
+    Public Sub PreST_SummaryReportFileWithBlankLine_RepointsListedFiles()
+        Start("20")
+        RenameSheet("Path", "Filename")
+        File.WriteAllText(Path.Combine(d, "BrokenLinkFiles_1.txt"), vbCrLf & Path.Combine(d, "asm", "top.asm") & vbCrLf)
+        Pick("OpenFileDialog2", "Button6_Click", Path.Combine(d, "BrokenLinkFiles_1.txt"))
+        FormDriver.Handler(form, "Button2_Click")
+        Assert.That(LinksOf(Path.Combine(d, "asm", "top.asm")), [Is].EqualTo(Expected()))
+    End Sub
+
+    <Test>
     Public Sub ST_BrokenLinksSheet_RepointsToAlternates()
         Start("110")
         MakeBook(Path.Combine(d, "analyze.xlsx"), "Teamcenter", New Object()() {New Object() {"Path"}}, "BrokenLinks", New Object()() {
