@@ -45,6 +45,7 @@ Public Class Form1
             fTextStream = FSO.CreateTextFile(strPath & "LinkFixupAfterRename-" & strDate & ".log")
         Catch ex As Exception
             MsgBoxCustom("error creating log file " & strPath & "LinkFixupAfterRename-" & strDate & ".log", , "Link Fix-up")
+            If fTextStream Is Nothing Then Exit Sub
         End Try
 
         fTextStream.WriteLine("Log created " + DateTime.Now.ToString)
@@ -152,6 +153,7 @@ Public Class Form1
                         fTextStream = FSO.CreateTextFile(strPath & "LinkFixupAfterRename-" & strDate & ".log")
                     Catch ex As Exception
                         MsgBoxCustom("error creating log file " & strPath & "LinkFixupAfterRename-" & strDate & ".log", , "Link Fix-up")
+                        Exit Sub
                     End Try
                 End If
                 WriteRegistrySettings()
@@ -1276,6 +1278,7 @@ lablifiles:
             fTextStream = FSO.CreateTextFile(strPath & "LinkFixupAfterRename-" & strDate & ".log")
         Catch ex As Exception
             MsgBoxCustom("error creating log file " & strPath & "LinkFixupAfterRename-" & strDate & ".log", , "Link Fix-up")
+            If fTextStream Is Nothing Then Exit Sub
         End Try
 
         fTextStream.WriteLine("Log created " + DateTime.Now.ToString)
@@ -1350,6 +1353,7 @@ lablifiles:
             fTextStream = FSO.CreateTextFile(strPath & "LinkFixupAfterRename-" & strDate & ".log")
         Catch ex As Exception
             MsgBoxCustom("error creating log file " & strPath & "LinkFixupAfterRename-" & strDate & ".log", , "Link Fix-up")
+            If fTextStream Is Nothing Then Exit Sub
         End Try
 
         fTextStream.WriteLine("Log created " + DateTime.Now.ToString)

@@ -120,6 +120,24 @@ Public Class LinkFixTests
         Assert.That(File.ReadAllText(log), Does.StartWith("Log created"))
     End Sub
 
+    <Test>
+    Public Sub SheetInFolderWithoutLog_GivesMessage()
+        Start("20")
+        Dim locked = Path.Combine(d, "locked")
+        Directory.CreateDirectory(locked)
+        MakeBook(Path.Combine(locked, "rename.xlsx"), "Unmanaged|Insight", New Object()() {New Object() {"Path", "Filename"}})
+        ' An immutable folder takes no new file, even for root.
+        Dim chattr = Process.Start("chattr", "+i " & locked)
+        chattr.WaitForExit()
+        Assert.That(chattr.ExitCode, [Is].EqualTo(0))
+        Try
+            Pick("OpenFileDialog1", "Button1_Click", Path.Combine(locked, "rename.xlsx"))
+        Finally
+            Process.Start("chattr", "-i " & locked).WaitForExit()
+        End Try
+        Assert.That(dialogs.Messages, Has.Some.StartsWith("error creating log file " & locked))
+    End Sub
+
     Private Shared Function CommandLine(p As Process) As String
         Try
             Return File.ReadAllText("/proc/" & p.Id & "/cmdline").Replace(ChrW(0), " ")
