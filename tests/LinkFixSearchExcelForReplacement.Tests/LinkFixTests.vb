@@ -75,6 +75,16 @@ Public Class LinkFixTests
     End Sub
 
     <Test>
+    Public Sub PreST_SummaryReportFileWithBlankLine_RepointsListedFiles()
+        Start("20")
+        RenameSheet("Path", "Filename")
+        File.WriteAllText(Path.Combine(d, "BrokenLinkFiles_1.txt"), vbCrLf & Path.Combine(d, "asm", "top.asm") & vbCrLf)
+        Pick("OpenFileDialog2", "Button6_Click", Path.Combine(d, "BrokenLinkFiles_1.txt"))
+        FormDriver.Handler(form, "Button2_Click")
+        Assert.That(LinksOf(Path.Combine(d, "asm", "top.asm")), [Is].EqualTo(Expected()))
+    End Sub
+
+    <Test>
     Public Sub ST_BrokenLinksSheet_RepointsToAlternates()
         Start("110")
         MakeBook(Path.Combine(d, "analyze.xlsx"), "Teamcenter", New Object()() {New Object() {"Path"}}, "BrokenLinks", New Object()() {
@@ -108,6 +118,24 @@ Public Class LinkFixTests
         viewer.Kill()
         Member(GetType(Form1).Assembly.GetType("LinkFixSearchExcelForReplacement.Module1"), "fTextStream").Close()
         Assert.That(File.ReadAllText(log), Does.StartWith("Log created"))
+    End Sub
+
+    <Test>
+    Public Sub SheetInFolderWithoutLog_GivesMessage()
+        Start("20")
+        Dim locked = Path.Combine(d, "locked")
+        Directory.CreateDirectory(locked)
+        MakeBook(Path.Combine(locked, "rename.xlsx"), "Unmanaged|Insight", New Object()() {New Object() {"Path", "Filename"}})
+        ' An immutable folder takes no new file, even for root.
+        Dim chattr = Process.Start("chattr", "+i " & locked)
+        chattr.WaitForExit()
+        Assert.That(chattr.ExitCode, [Is].EqualTo(0))
+        Try
+            Pick("OpenFileDialog1", "Button1_Click", Path.Combine(locked, "rename.xlsx"))
+        Finally
+            Process.Start("chattr", "-i " & locked).WaitForExit()
+        End Try
+        Assert.That(dialogs.Messages, Has.Some.StartsWith("error creating log file " & locked))
     End Sub
 
     Private Shared Function CommandLine(p As Process) As String
