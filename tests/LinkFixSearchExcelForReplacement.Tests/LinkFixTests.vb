@@ -123,19 +123,13 @@ Public Class LinkFixTests
     <Test>
     Public Sub SheetInFolderWithoutLog_GivesMessage()
         Start("20")
-        Dim locked = Path.Combine(d, "locked")
-        Directory.CreateDirectory(locked)
-        MakeBook(Path.Combine(locked, "rename.xlsx"), "Unmanaged|Insight", New Object()() {New Object() {"Path", "Filename"}})
-        ' An immutable folder takes no new file, even for root.
-        Dim chattr = Process.Start("chattr", "+i " & locked)
-        chattr.WaitForExit()
-        Assert.That(chattr.ExitCode, [Is].EqualTo(0))
-        Try
-            Pick("OpenFileDialog1", "Button1_Click", Path.Combine(locked, "rename.xlsx"))
-        Finally
-            Process.Start("chattr", "-i " & locked).WaitForExit()
-        End Try
-        Assert.That(dialogs.Messages, Has.Some.StartsWith("error creating log file " & locked))
+        MakeBook(Path.Combine(d, "rename.xlsx"), "Unmanaged|Insight", New Object()() {New Object() {"Path", "Filename"}})
+        ' A folder under each log name of the next seconds leaves no room for the log file.
+        For s = 0 To 10
+            Directory.CreateDirectory(Path.Combine(d, "LinkFixupAfterRename-" & DateTime.Now.AddSeconds(s).ToString("H_m_s M-d-yyyy") & ".log"))
+        Next
+        Pick("OpenFileDialog1", "Button1_Click", Path.Combine(d, "rename.xlsx"))
+        Assert.That(dialogs.Messages, Has.Some.StartsWith("error creating log file " & d))
     End Sub
 
     Private Shared Function CommandLine(p As Process) As String
