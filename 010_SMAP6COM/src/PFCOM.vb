@@ -100,6 +100,7 @@ Public Class PFCOM
 
     Protected Function BeforeSelect() As Boolean
         If IsPFFilterEmpty() OrElse Not ensureSharedRes() Then Return False
+        If mPFFilter.Any(Function(f) Not f.TrimStart().ToLower().StartsWith("select") OrElse f.TrimEnd().TrimEnd(";"c).Contains(";")) Then Return False ' one select each, as PFFilter asks: the data base runs each statement of a text
         EnsurePFFilterSet()
         Return True
     End Function
@@ -2022,6 +2023,7 @@ Public Class PFCOM
     Public Function SelectFromAppDB(ByVal SQL As String) As <MarshalAs(UnmanagedType.SafeArray, SafeArraySubType:=VarEnum.VT_VARIANT)> Object(,)
         Dim tSQL = SQL.ToLower()
         If Not tSQL.StartsWith("select") Then Return Nothing
+        If tSQL.TrimEnd().TrimEnd(";"c).Contains(";") Then Return Nothing ' one statement only: the data base runs each one of the text
         If tSQL.Contains(" update ") Then Return Nothing
         If tSQL.Contains(" insert ") Then Return Nothing
         If tSQL.Contains(" create ") Then Return Nothing

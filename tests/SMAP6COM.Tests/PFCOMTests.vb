@@ -172,4 +172,19 @@ Public Class PFCOMTests
             Assert.That(p.SelectPart(ids(1)), [Is].EqualTo(ids(1)), log.ToString)
         End Using
     End Sub
+
+    ''' <summary>A COM client's select (SelectFromAppDB, or a PFFilter behind the check) runs, but no statement after it.</summary>
+    <Test>
+    Public Sub AClientsSelectRunsButNoStatementAfterIt()
+        pf.SelectFromAppDB("select 1;" & vbLf & "create table probe (a)")
+        Dim p As New PastTheCheck
+        p.PFFilter = {"select aGUID from documents;" & vbLf & "create table probe2 (a)"}
+        Using t As New Timer With {.Interval = 200}
+            AddHandler t.Tick, Sub() If p.Form.Visible Then p.Form.Close()
+            t.Start()
+            Assert.That(p.SelectPart(ids(1)), [Is].EqualTo(-1))
+        End Using
+        Assert.That(pf.SelectFromAppDB("select count(*) from sqlite_master where name like 'probe%'"), [Is].EqualTo(New Object(,) {{0}}))
+        Assert.That(pf.SelectFromAppDB("select 6 * 7 as answer;"), [Is].EqualTo(New Object(,) {{42}}))
+    End Sub
 End Class
