@@ -214,7 +214,8 @@ Public Class ctrEditBC
         If er.bc Is Nothing Then
             ' If fastener, enable BC through the check box event.
             If er.ptype = PART_TYPE.FASTENER_SYSTEM Then
-                ' Change the display but post on to report.
+                ' Change the display but post on to report (a box left checked is cleared unseen first).
+                chkBC.Checked = False
                 bCodeChange = False
                 chkBC.Checked = True
             Else

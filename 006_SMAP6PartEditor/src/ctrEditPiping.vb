@@ -91,6 +91,7 @@ Partial Public Class ctrEditPiping
             If er.ptype = PART_TYPE.PIPING Then
                 ' Cleared first so that ticking the box runs chkPiping_CheckedChanged, which
                 ' creates piping for a PIPING part that has none.
+                chkPiping.Checked = False
                 bCodeChange = False
                 chkPiping.Checked = True
             Else

@@ -273,6 +273,28 @@ Public Class EditorTests
         Assert.That(pm.Custom("PartType"), [Is].EqualTo("11.3.1.1"))
     End Sub
 
+    ''' <summary>A fastener system without BC, and a piping part without piping, gets it on opening, also after a part of its kind left the box checked.</summary>
+    <Test>
+    Public Sub PartGetsItsBCOrPipingAfterAnotherLeftTheBoxChecked()
+        Dim files As New Dictionary(Of PART_TYPE, String)
+        For Each pt In {PART_TYPE.FASTENER_SYSTEM, PART_TYPE.PIPING}
+            files(pt) = NewPart()
+            Using app As New PartEditorApp()
+                For Each file_act In {Tuple.Create(NewPart(), CType(Sub(frm As Form) frm.DialogResult = DialogResult.Cancel, Action(Of Form))), Tuple.Create(files(pt), CType(AddressOf Ok, Action(Of Form)))}
+                    Using d As New Driver("frmMain", file_act.Item2)
+                        app.Edit(file_act.Item1, EDIT_MODE.EDIT_ALL, 0, pt)
+                        d.Check()
+                    End Using
+                Next
+            End Using
+        Next
+        Dim bcBack As New BCStream, pip As New PipingStream
+        bcBack.Read(files(PART_TYPE.FASTENER_SYSTEM))
+        pip.Read(files(PART_TYPE.PIPING))
+        Assert.That(bcBack.bcClass, [Is].EqualTo(BCStream.BC_CLASS.BOLT))
+        Assert.That(pip.pps.CS.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("strName"))), [Is].EqualTo({"INPUT_POINT_1", "OUTPUT_POINT_1"}))
+    End Sub
+
     <Test>
     Public Sub PipingPairIsAdded()
         Dim f = NewPart(True)
