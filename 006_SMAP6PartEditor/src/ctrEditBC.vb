@@ -123,7 +123,7 @@ Public Class ctrEditBC
 
         If Not er Is Nothing AndAlso Not er.bc Is Nothing Then
             Select Case BCStream.AllClasses(cmbBCType.SelectedIndex)
-                Case BCStream.BC_CLASS.BOLT
+                Case BCStream.BC_CLASS.BOLT, BCStream.BC_CLASS.BOLT_SCREW
                     ' Update the partType combos.
                     Dim ts As String() = er.PartType.Split(".")
                     ' Example: a part type "11.x.y.z" selects the node texts of "A.x", "B.y" and
