@@ -1,4 +1,5 @@
 Imports System.IO
+Imports System.Runtime.InteropServices
 Imports NUnit.Framework
 Imports RenameIndividualFilesInSpreadsheet
 Imports SolidEdge.SolidEdgeFileProperties.Interop
@@ -76,6 +77,16 @@ Public Class RenameTests
     End Sub
 
     <Test>
+    Public Sub Process_RowThatCannotBeRead_IsSkipped()
+        Start()
+        MakeCad(Path.Combine(d, "old", "bracket.par"))
+        RunRows({Path.Combine(d, "old"), "bracket.par", Path.Combine(d, "new"), "B-100.par", Nothing, "B-100"},
+                {Path.Combine(d, "old"), "a.x", Path.Combine(d, "new"), "A-1.x"})
+        Assert.That(Prop(Path.Combine(d, "new", "B-100.par"), "ProjectInformation", "Document Number"), [Is].EqualTo("B-100"))
+        Assert.That(Log(), Does.Contain("Error reading row in spreadsheet - row# 3"))
+    End Sub
+
+    <Test>
     Public Sub Process_OfficeFile_GetsCoreAndCustomProperties()
         Start()
         Dim book As New NPOI.XSSF.UserModel.XSSFWorkbook()
@@ -107,12 +118,33 @@ Public Class RenameTests
     End Sub
 
     <Test>
+    Public Sub Process_ImageFile_GetsANoteInTheWorkbook()
+        Start()
+        Directory.CreateDirectory(Path.Combine(d, "old"))
+        File.WriteAllText(Path.Combine(d, "old", "photo.jpg"), "image")
+        RunRows({Path.Combine(d, "old"), "photo.jpg", Path.Combine(d, "new"), "P-2.jpg"})
+        Assert.That(CellText(Path.Combine(d, "modify.xlsx"), "Unmanaged|Insight", 2, 5), Does.Contain("File does not appear to be a file with editable properties."))
+    End Sub
+
+    <Test>
     Public Sub Process_MissingSourceFile_IsLogged()
         Start()
         RunRows({Path.Combine(d, "old"), "gone.par", Path.Combine(d, "new"), "G-1.par"})
         Dim message = "Could not find the OLD file " & Path.Combine(d, "old", "gone.par")
         Assert.That(Log(), Does.Contain(message))
         Assert.That(DirectCast(Member(form, "RichTextBox1"), RichTextBox).Text, Does.Contain(message))
+    End Sub
+
+    <Test>
+    Public Sub Process_LogThatCannotBeCreated_StopsWithAMessage()
+        Start()
+        MakeBook(Path.Combine(d, "modify.xlsx"), "Unmanaged|Insight", {Header})
+        dialogs.Expect(DirectCast(Member(form, "OpenFileDialog1"), CommonDialog), Path.Combine(d, "modify.xlsx"))
+        Handler(form, "Button1_Click")
+        Dim logName = Path.Combine(d, "FileRename-" & CStr(Member(GetType(Form1).Assembly.GetType("RenameIndividualFilesInSpreadsheet.Module1"), "strdate")) & ".log")
+        Directory.CreateDirectory(logName)
+        Handler(form, "Button3_Click")
+        Assert.That(dialogs.Messages, Has.Some.Contains("error creating log file " & logName))
     End Sub
 
     <Test>
@@ -155,6 +187,35 @@ Public Class RenameTests
         t.GetField("variantType", flags).SetValue(value, Runtime.InteropServices.VarEnum.VT_DATE)
         t.GetField("doubleValue", flags).SetValue(value, 45000.5)
         Assert.That(t.GetMethod("ToObject", flags).Invoke(value, {True}), [Is].EqualTo(DateTime.FromOADate(45000.5)))
+    End Sub
+
+    <Test>
+    Public Sub PropVariant_LongValue_IsStoredWhole()
+        Dim t = GetType(Form1).Assembly.GetType("RenameIndividualFilesInSpreadsheet.PropVariant")
+        Dim value As ValueType = DirectCast(Activator.CreateInstance(t), ValueType)
+        Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        t.GetMethod("FromObject", flags).Invoke(value, {5000000000L, True})
+        Assert.That(t.GetMethod("ToObject", flags).Invoke(value, {True}), [Is].EqualTo(5000000000L))
+    End Sub
+
+    <Test>
+    Public Sub PropVariant_Blob_IsReadFromItsData()
+        Dim t = GetType(Form1).Assembly.GetType("RenameIndividualFilesInSpreadsheet.PropVariant")
+        Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Dim data As Byte() = {1, 2, 3}
+        Dim native = Marshal.AllocHGlobal(24), blob = Marshal.AllocHGlobal(data.Length)
+        Try
+            Marshal.Copy(data, 0, blob, data.Length)
+            Marshal.Copy(New Byte(23) {}, 0, native, 24)
+            Marshal.WriteInt16(native, 0, CShort(VarEnum.VT_BLOB))
+            Marshal.WriteInt32(native, 8, data.Length)
+            Marshal.WriteIntPtr(native, 8 + IntPtr.Size, blob)
+            Dim value = Marshal.PtrToStructure(native, t)
+            Assert.That(t.GetMethod("ToObject", flags).Invoke(value, {True}), [Is].EqualTo(data))
+        Finally
+            Marshal.FreeHGlobal(blob)
+            Marshal.FreeHGlobal(native)
+        End Try
     End Sub
 
     Private Shared Function CommandLine(p As Diagnostics.Process) As String

@@ -232,6 +232,48 @@ Public Class AnalyzeTests
         Assert.That(dialogs.Messages, Has.Some.StartsWith("Please specify folder containing Solid Edge files to analyze."))
     End Sub
 
+    <Test>
+    Public Sub DrawingSideFile_IsReleasedAfterItIsRead()
+        Start()
+        Dim drawing = Path.Combine(d, "plan.dwg")
+        File.WriteAllText(drawing & ".tmp", "D-1" & vbCrLf & "A" & vbCrLf & "2024-01-01" & vbCrLf & "Title" & form.strSeparator(0) & "Plan" & vbCrLf)
+        form.PropertyValuesInOrder = New ArrayList()
+        Assert.That(form.GetNonStructuredStorageProperty(New ArrayList({"Path", "Filename", "New Path", "New Filename", "Note", "Title"}), drawing))
+        Assert.That(form.PropertyValuesInOrder, [Is].EqualTo({"Plan"}))
+        Using File.Open(drawing & ".tmp", FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+        End Using
+        ' A line without the separator stops the read; the file is released all the same.
+        File.AppendAllText(drawing & ".tmp", "Title" & vbCrLf)
+        Assert.That(Sub() form.GetNonStructuredStorageProperty(New ArrayList(), drawing), Throws.Exception)
+        Using File.Open(drawing & ".tmp", FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+        End Using
+    End Sub
+
+    <Test>
+    Public Sub StoppedRuns_ReleaseTheReportFile()
+        Start()
+        Pick("FolderBrowserDialog1", "Button4_Click", Path.Combine(d, "cad"))
+        Directory.CreateDirectory(Path.Combine(d, "cad"))
+        Ctl(Of RadioButton)("RBSpecifyFolderNewAtT").Checked = False
+        Ctl(Of RadioButton)("RBStartWithFile").AutoCheck = False
+        Ctl(Of RadioButton)("RBStartWithFile").Checked = True
+        FormDriver.Handler(form, "Button2_Click")
+        Assert.That(dialogs.Messages, Has.Some.StartsWith("Please enter spreadsheet containing filenames"))
+        Using File.Open(Path.Combine(d, "cad", "AnalysisOfSolidEdgefiles.txt"), FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+        End Using
+        ' A broken-link analysis that fails (its log folder is a file) also leaves the report free.
+        Finish()
+        Start()
+        File.WriteAllText(Path.Combine(d, "logs"), "")
+        MakePart(Path.Combine(d, "cad", "top.asm"), {"Document Number", "T-1"})
+        Pick("FolderBrowserDialog2", "Button10_Click", Path.Combine(d, "cad"))
+        Ctl(Of CheckBox)("CHKBXBrokenLink").Checked = True
+        FormDriver.Handler(form, "Button2_Click")
+        Assert.That(dialogs.Messages, Has.Some.StartsWith("Error performing broken link analysis"))
+        Using File.Open(Path.Combine(d, "cad", "AnalysisOfSolidEdgefiles.txt"), FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+        End Using
+    End Sub
+
     Private Shared Function CommandLine(p As Process) As String
         Try
             Return File.ReadAllText("/proc/" & p.Id & "/cmdline").Replace(ChrW(0), " ")
